@@ -249,7 +249,7 @@ Public Class Form11
         Dim canvasb As New Bitmap(PictureBox1.Width, PictureBox1.Height)
         Dim gb As Graphics = Graphics.FromImage(canvasb)
         gb.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-        gb.DrawImage(monkonb, 0, 0, 500 * 1.02, 370)
+        gb.DrawImage(monkonb, 0, 0, CSng(500 * 1.02), 370)
         Dim awen As New Pen(Color.Black, 5)
 
         Dim rand As New Random()

@@ -1,0 +1,9 @@
+''' <summary>
+''' Start menu: one button per unit.
+''' </summary>
+Public Class Form1
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Form11.Show()
+        Form15.Show()
+    End Sub
+End Class

@@ -1,0 +1,38 @@
+Imports System.Threading
+
+''' <summary>
+''' Runs test bodies on one STA thread with a message loop, where the program's default form
+''' instances (My.Forms) live, as they do when the program runs.
+''' </summary>
+Public Module Ui
+    Private host As Control
+
+    Public Sub Run(body As Action)
+        If host Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    host = New Control()
+                                    host.CreateControl()
+                                    ready.Set()
+                                    System.Windows.Forms.Application.Run()
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            ready.WaitOne()
+        End If
+        Dim failure As Exception = Nothing
+        host.Invoke(Sub()
+                        Try
+                            body()
+                        Catch ex As Exception
+                            failure = ex
+                        Finally
+                            For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
+                                f.Close()
+                            Next
+                        End Try
+                    End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+End Module
