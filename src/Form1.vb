@@ -6,4 +6,8 @@ Public Class Form1
         Form11.Show()
         Form15.Show()
     End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Form21.Show()
+    End Sub
 End Class

@@ -44,7 +44,7 @@ Partial Class Form4
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Linen
-        Me.ClientSize = New System.Drawing.Size(300, 170)
+        Me.ClientSize = New System.Drawing.Size(300, 190)
         Me.Controls.Add(Me.Label1)
         Me.Name = "Form4"
         Me.Text = "解と因数"

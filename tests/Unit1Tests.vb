@@ -14,19 +14,6 @@ Public Class Unit1Tests
         Forms.Form11.Button2.PerformClick()
     End Sub
 
-    ''' <summary>
-    ''' True when a pixel of the given colour lies in the rectangle of the image.
-    ''' </summary>
-    Friend Shared Function Holds(img As Image, area As Rectangle, c As Color) As Boolean
-        Dim b As New Bitmap(img)
-        For x = area.Left To area.Right - 1
-            For y = area.Top To area.Bottom - 1
-                If b.GetPixel(x, y).ToArgb() = c.ToArgb() Then Return True
-            Next
-        Next
-        Return False
-    End Function
-
     <Fact>
     Public Sub StartButtonOpensUnitWithItsCaption()
         Ui.Run(Sub()

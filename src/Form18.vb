@@ -1,0 +1,6 @@
+''' <summary>
+''' Reference screen: the squares worth remembering.
+''' </summary>
+Public Class Form18
+
+End Class
