@@ -2,5 +2,6 @@
 ''' Only closed by the practice forms; it has no content of its own.
 ''' </summary>
 Public Class Form25
+    Inherits System.Windows.Forms.Form
 
 End Class
