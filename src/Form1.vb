@@ -11,6 +11,10 @@ Public Class Form1
         Form21.Show()
     End Sub
 
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        Form51.Show()
+    End Sub
+
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         Form76.Show()
     End Sub

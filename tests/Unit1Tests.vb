@@ -54,11 +54,17 @@ Public Class Unit1Tests
     Public Sub SingleRootModeTakesDoubleRootAlone()
         Ui.Run(Sub()
                    OpenAndAsk()
-                   Dim f = Forms.Form11
-                   Do While f.moncase <> 2
-                       Answer(f.kota1.ToString, f.kota2.ToString)
-                       f.Button1.PerformClick()
+                   Do While Forms.Form11.moncase <> 2
+                       Answer(Forms.Form11.kota1.ToString, Forms.Form11.kota2.ToString)
+                       ' Reopened before the sheet of 24 fills, so the sheet-full prompt never shows.
+                       If Forms.Form11.monsu > 20 Then
+                           Forms.Form11.Close()
+                           OpenAndAsk()
+                       Else
+                           Forms.Form11.Button1.PerformClick()
+                       End If
                    Loop
+                   Dim f = Forms.Form11
                    Dim before = CInt(f.Label8.Text)
                    f.Button7.PerformClick()
                    f.TextBox5.Text = f.kota1.ToString

@@ -38,16 +38,25 @@ Public Class Unit2Tests
     Public Sub WorkedSolutionDrawsEveryKindAndOpensReferences()
         Ui.Run(Sub()
                    OpenAndAsk()
-                   Dim f = Forms.Form21
                    Dim seen As New HashSet(Of Integer)
-                   For i = 1 To 20
-                       f.Button6.PerformClick()
-                       Assert.True(Forms.Form23.Visible)
-                       Forms.Form23.Button1.PerformClick()
-                       Assert.True(Holds(Forms.Form23.PictureBox1.Image, New Rectangle(0, 0, 500, 200), Color.Black))
-                       seen.Add(f.moncase)
-                       If seen.Count = 3 Then Exit For
-                       f.Button1.PerformClick()
+                   For i = 1 To 500
+                       Dim f = Forms.Form21
+                       If seen.Add(f.moncase) Then
+                           f.Button6.PerformClick()
+                           Assert.True(Forms.Form23.Visible)
+                           Forms.Form23.Button1.PerformClick()
+                           Assert.True(Holds(Forms.Form23.PictureBox1.Image, New Rectangle(0, 0, 500, 200), Color.Black))
+                           If seen.Count = 3 Then Exit For
+                       Else
+                           Answer(f.kota1.ToString, f.kota2.ToString)
+                       End If
+                       ' Reopened before the sheet of 24 fills, so the sheet-full prompt never shows.
+                       If f.monsu > 20 Then
+                           f.Close()
+                           OpenAndAsk()
+                       Else
+                           f.Button1.PerformClick()
+                       End If
                    Next
                    Assert.Equal(3, seen.Count)
                    Dim s = Forms.Form23
