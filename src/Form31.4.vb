@@ -639,5 +639,1072 @@ Partial Public Class Form31
         TextBox17.TextAlign = HorizontalAlignment.Center
     End Sub
 
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        ' rootkai True switches to the root-entry layout (TextBox17/18/19). Otherwise the plain
+        ' layout returns with both signs reset to none and the boxes back at 595 and 802. Every
+        ' root box is emptied either way.
+        If rootkai = True Then
+
+            Button7.Hide()
+            Button4.Hide()
+            uekaic = 2
+            PictureBox6.BringToFront()
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+            Label28.BringToFront()
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+            Button5.Text = "切替"
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+            TextBox17.Focus()
+            gamenhan = False
+
+            rootkai = False
+            Button8.Text = "無root"
+
+            Label27.Hide()
+            Label29.Hide()
+
+            Button9.Show()
+            Button10.Hide()
+            Button11.Show()
+
+        Else
+            PictureBox6.BringToFront()
+            fukai = 1
+            kotafugo = ""
+            kotafugoa = 1
+            fukaib = 1
+            kotafugo2 = ""
+            kotafugob = 1
+
+            Label1.Text = kotafugo
+            Label20.Text = kotafugo2
+            TextBox6.Left = 595
+            TextBox7.Left = 595
+            Label2.Left = 595
+            TextBox8.Left = 802
+            TextBox9.Left = 802
+            Label21.Left = 802
+            ' gamenhan decides whether Button5 toggles the plain boxes or the root boxes.
+            gamenhan = True
+
+            gamen = True
+            Button5.Text = "分数"
+            Button5.BackColor = Color.Aquamarine
+            Label25.BringToFront()
+            Label24.BringToFront()
+            Label15.BringToFront()
+            Label14.BringToFront()
+            TextBox5.BringToFront()
+            TextBox3.BringToFront()
+            TextBox5.Focus()
+            TextBox15.Text = ""
+            TextBox16.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox19.Text = ""
+
+            Button7.Show()
+            rootkai = True
+            Button8.Text = "root解"
+
+            Label27.Show()
+            Label29.Show()
+
+            Button9.Hide()
+            Button10.Hide()
+            Button11.Hide()
+            Button12.Hide()
+        End If
+    End Sub
+
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+        ' And does not short-circuit, so TextBox15.Focus() always runs and moves focus to
+        ' TextBox15 even when the box already has text. Focus() is called for this side effect as
+        ' well as for its Boolean result.
+        If TextBox15.Text.Length = 0 And TextBox15.Focus() Then
+            TextBox15.Text = "±"
+            TextBox15.Select(TextBox15.Text.Length, 0)
+            TextBox15.Focus()
+            ppho = 25
+        End If
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        ' Both operands of And are always evaluated, so this test moves focus to TextBox18. The
+        ' next test then moves it to TextBox17, whatever either box contains. The second test only
+        ' inserts "±" when the first one did not, because after the first insertion TextBox18 is
+        ' no longer empty.
+        If TextBox18.Text.Length = 0 And TextBox18.Focus() Then
+            TextBox18.Text = "±"
+            TextBox18.Select(TextBox18.Text.Length, 0)
+            ppho = 25
+        End If
+        If TextBox17.Focus() And TextBox18.Text.Length = 0 Then
+            TextBox18.Text = "±"
+            TextBox18.Select(TextBox18.Text.Length, 0)
+            ppho = 25
+            TextBox18.Focus()
+        End If
+    End Sub
+
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+
+        ' Button5's caption doubles as a mode flag here: "分数" means the TextBox15/16 layout and
+        ' "切替" means the TextBox17/18/19 layout. Renaming those captions elsewhere changes which
+        ' branch runs. As with And above, TextBox15.Focus() runs regardless of the length test.
+        If TextBox15.Text.Length > 0 And TextBox15.Focus() And Button5.Text = "分数" Then
+            TextBox16.BringToFront()
+            TextBox16.Focus()
+            TextBox16.Text = "±"
+            TextBox16.Select(TextBox16.Text.Length, 0)
+            TextBox16.Focus()
+            pdis = 27
+        Else
+            ' This moves focus on from TextBox17, so the test below always looks at TextBox18
+            ' rather than the radicand box.
+            If TextBox17.Focus() Then TextBox18.Focus()
+            If TextBox18.Text.Length > 0 And TextBox18.Focus() And Button5.Text = "切替" Then
+                TextBox19.BringToFront()
+                TextBox19.Focus()
+                TextBox19.Text = "±"
+                TextBox19.Select(TextBox19.Text.Length, 0)
+                TextBox19.Focus()
+                pdis = 27
+            End If
+        End If
+
+    End Sub
+
+    Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
+
+        ' While han is False, Enter only moves focus to Button1, whose own Enter handler calls
+        ' kurikaito, so checking takes two presses. When han is set, one press checks and clears
+        ' han again.
+        If e.KeyCode = Keys.Enter Then
+            If han = False Then
+                Button1.Focus()
+            Else
+                han = False
+                kurikaito()
+            End If
+        End If
+
+        ' The box still has focus while the key is down, so no LostFocus has run yet and gamen
+        ' must be set here. This key arrives through KeyDown even though this box's KeyPress
+        ' filter drops the '/' character, so nothing is typed.
+        If e.KeyCode = Keys.Divide Then
+            gamen = False
+            bunseikirikae()
+        End If
+
+        ' In an integer box, * jumps to the other answer's box. In the fraction boxes it swaps
+        ' between the two parts of the fraction instead.
+        If e.KeyCode = Keys.Multiply Then
+            If uekai = 3 Then TextBox5.Focus()
+            If uekai = 2 Then TextBox6.Focus()
+        End If
+
+        If e.KeyCode = Keys.Delete Then
+            jyukon()
+        End If
+
+        If e.KeyCode = Keys.Left Then
+            If uekai = 3 Then TextBox5.Focus()
+            If uekai = 2 Then TextBox6.Focus()
+        End If
+
+        ' This is the same switch to the root-entry layout as Button8's first branch. The five K
+        ' handlers and Button8 repeat the sizes and positions, so a change must be made in all
+        ' six. rootkai is left unchanged here, so the next Button8 click still branches on its
+        ' earlier value.
+        If e.KeyCode = Keys.K Then
+            Button7.Hide()
+            Button4.Hide()
+            Button9.Show()
+            Button8.Show()
+            Button8.Text = "無root"
+            Button11.Show()
+            Label27.Hide()
+            Label29.Hide()
+            Button5.Text = "切替"
+
+            uekaic = 2
+            PictureBox6.BringToFront()
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+
+
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+            TextBox17.Focus()
+            gamenhan = False
+        End If
+
+    End Sub
+
+    Private Sub TextBox5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox5.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If han = False Then
+                Button1.Focus()
+            Else
+                han = False
+                kurikaito()
+            End If
+        End If
+        If e.KeyCode = Keys.Divide Then
+            gamen = True
+            bunseikirikae()
+        End If
+
+        If e.KeyCode = Keys.Multiply Then
+            TextBox3.Focus()
+        End If
+
+        If e.KeyCode = Keys.Delete Then
+            jyukon()
+        End If
+
+        If e.KeyCode = Keys.Right Then
+            If uekaib = 3 Then TextBox3.Focus()
+            If uekaib = 2 Then TextBox8.Focus()
+        End If
+
+        If e.KeyCode = Keys.K Then
+            Button7.Hide()
+            Button4.Hide()
+            Button9.Show()
+            Button8.Show()
+            Button8.Text = "無root"
+            Button11.Show()
+            Label27.Hide()
+            Label29.Hide()
+            Button5.Text = "切替"
+
+            uekaic = 2
+            PictureBox6.BringToFront()
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+
+
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+            TextBox17.Focus()
+            gamenhan = False
+        End If
+
+    End Sub
+
+    Private Sub TextBox6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox6.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If han = False Then
+                Button1.Focus()
+            Else
+                han = False
+                kurikaito()
+            End If
+        End If
+
+        If e.KeyCode = Keys.Divide Then
+            gamen = True
+            bunseikirikae()
+        End If
+
+        If e.KeyCode = Keys.Multiply Then
+            TextBox7.Focus()
+        End If
+
+
+        ' The numpad + toggles between "+" (fukai=3) and no sign (fukai=1) using kotafugokai, not
+        ' fukai. After "-", the next + therefore goes by the flag's last state. uekai is pinned to
+        ' 2 because only the fraction boxes handle this key.
+        If e.KeyCode = Keys.Add Then
+            uekai = 2
+            If kotafugokai = True Then
+                kotafugo = "+"
+                kotafugoa = 1
+                fukai = 3
+                Label1.Text = kotafugo
+                kotafugokai = False
+                TextBox6.Left = 638
+                TextBox7.Left = 638
+                Label2.Left = 638
+            Else
+                kotafugo = ""
+                kotafugoa = 1
+                fukai = 1
+                Label1.Text = kotafugo
+                kotafugokai = True
+                TextBox6.Left = 595
+                TextBox7.Left = 595
+                Label2.Left = 595
+            End If
+        End If
+        ' The numpad - always sets the minus sign and does not touch kotafugokai.
+        If e.KeyCode = Keys.Subtract Then
+            uekai = 2
+            kotafugo = "-"
+            kotafugoa = -1
+            fukai = 2
+            Label1.Text = kotafugo
+            TextBox6.Left = 638
+            TextBox7.Left = 638
+            Label2.Left = 638
+        End If
+
+        ' Up from TextBox6 reaches TextBox7, and Down from TextBox7 comes back.
+        If e.KeyCode = Keys.Up Then
+
+            TextBox7.Focus()
+
+        End If
+
+
+        If e.KeyCode = Keys.Right Then
+            If uekaib = 3 Then TextBox3.Focus()
+            If uekaib = 2 Then TextBox8.Focus()
+        End If
+
+        If e.KeyCode = Keys.Delete Then
+            jyukon()
+        End If
+
+        If e.KeyCode = Keys.K Then
+            Button7.Hide()
+            Button4.Hide()
+            Button9.Show()
+            Button8.Show()
+            Button8.Text = "無root"
+            Button11.Show()
+            Label27.Hide()
+            Label29.Hide()
+            Button5.Text = "切替"
+
+            uekaic = 2
+            PictureBox6.BringToFront()
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+
+
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+            TextBox17.Focus()
+            gamenhan = False
+        End If
+
+    End Sub
+
+    Private Sub TextBox8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If han = False Then
+                Button1.Focus()
+            Else
+                han = False
+                kurikaito()
+            End If
+        End If
+
+        If e.KeyCode = Keys.Divide Then
+            gamen = False
+            bunseikirikae()
+        End If
+
+        If e.KeyCode = Keys.Multiply Then
+            TextBox9.Focus()
+        End If
+
+
+        If e.KeyCode = Keys.Add Then
+            uekaib = 2
+
+            ' This is the same toggle as in TextBox6 and TextBox7, for the second answer, using
+            ' kotafugokaib and the 802/845 positions.
+            If kotafugokaib = True Then
+                kotafugo2 = "+"
+                kotafugob = 1
+                fukaib = 3
+                Label20.Text = kotafugo2
+                kotafugokaib = False
+                TextBox8.Left = 845
+                TextBox9.Left = 845
+                Label21.Left = 845
+            Else
+                kotafugo2 = ""
+                kotafugob = 1
+                fukaib = 1
+                Label20.Text = kotafugo2
+                kotafugokaib = True
+                TextBox8.Left = 802
+                TextBox9.Left = 802
+                Label21.Left = 802
+            End If
+        End If
+        If e.KeyCode = Keys.Subtract Then
+            uekaib = 2
+            kotafugo2 = "-"
+            kotafugob = -1
+            fukaib = 2
+            Label20.Text = kotafugo2
+            TextBox8.Left = 845
+            TextBox9.Left = 845
+            Label21.Left = 845
+        End If
+
+        If e.KeyCode = Keys.Up Then
+            TextBox9.Focus()
+        End If
+
+        If e.KeyCode = Keys.Delete Then
+            jyukon()
+        End If
+
+        If e.KeyCode = Keys.Left Then
+            If uekai = 3 Then TextBox5.Focus()
+            If uekai = 2 Then TextBox6.Focus()
+        End If
+
+        If e.KeyCode = Keys.K Then
+            Button7.Hide()
+            Button4.Hide()
+            Button9.Show()
+            Button8.Show()
+            Button8.Text = "無root"
+            Button11.Show()
+            Label27.Hide()
+            Label29.Hide()
+            Button5.Text = "切替"
+
+            uekaic = 2
+            PictureBox6.BringToFront()
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+
+
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+            TextBox17.Focus()
+            gamenhan = False
+        End If
+
+    End Sub
+
+    Private Sub TextBox7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If han = False Then
+                Button1.Focus()
+            Else
+                han = False
+                kurikaito()
+            End If
+        End If
+
+        If e.KeyCode = Keys.Divide Then
+            gamen = True
+            bunseikirikae()
+        End If
+
+
+        If e.KeyCode = Keys.Multiply Then
+            TextBox6.Focus()
+        End If
+
+
+        If e.KeyCode = Keys.Add Then
+            uekai = 2
+            If kotafugokai = True Then
+                kotafugo = "+"
+                kotafugoa = 1
+                fukai = 3
+                Label1.Text = kotafugo
+                kotafugokai = False
+                TextBox6.Left = 638
+                TextBox7.Left = 638
+                Label2.Left = 638
+            Else
+                kotafugo = ""
+                kotafugoa = 1
+                fukai = 1
+                Label1.Text = kotafugo
+                kotafugokai = True
+                TextBox6.Left = 595
+                TextBox7.Left = 595
+                Label2.Left = 595
+            End If
+        End If
+        If e.KeyCode = Keys.Subtract Then
+            uekai = 2
+            kotafugo = "-"
+            kotafugoa = -1
+            fukai = 2
+            Label1.Text = kotafugo
+            TextBox6.Left = 638
+            TextBox7.Left = 638
+            Label2.Left = 638
+        End If
+
+        If e.KeyCode = Keys.Down Then
+            TextBox6.Focus()
+        End If
+
+        If e.KeyCode = Keys.Delete Then
+            jyukon()
+        End If
+
+        If e.KeyCode = Keys.Right Then
+            If uekaib = 3 Then TextBox3.Focus()
+            If uekaib = 2 Then TextBox8.Focus()
+        End If
+
+        If e.KeyCode = Keys.K Then
+            Button7.Hide()
+            Button4.Hide()
+
+            Button9.Show()
+            Button8.Show()
+            Button8.Text = "無root"
+
+            Button11.Show()
+            Label27.Hide()
+            Label29.Hide()
+            Button5.Text = "切替"
+
+            uekaic = 2
+            PictureBox6.BringToFront()
+
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+
+            TextBox17.Focus()
+            gamenhan = False
+        End If
+
+
+    End Sub
+
+    Private Sub TextBox9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox9.KeyDown
+        If e.KeyCode = Keys.Enter Then
+            If han = False Then
+                Button1.Focus()
+            Else
+                han = False
+                kurikaito()
+            End If
+        End If
+
+
+        If e.KeyCode = Keys.Divide Then
+            gamen = False
+            bunseikirikae()
+        End If
+
+        If e.KeyCode = Keys.Multiply Then
+            TextBox8.Focus()
+        End If
+
+        If e.KeyCode = Keys.Add Then
+
+            uekaib = 2
+
+            If kotafugokaib = True Then
+                kotafugo2 = "+"
+                kotafugob = 1
+                fukaib = 3
+                Label20.Text = kotafugo2
+                kotafugokaib = False
+                TextBox8.Left = 845
+                TextBox9.Left = 845
+                Label21.Left = 845
+            Else
+                kotafugo2 = ""
+                kotafugob = 1
+                fukaib = 1
+                Label20.Text = kotafugo2
+                kotafugokaib = True
+                TextBox8.Left = 802
+                TextBox9.Left = 802
+                Label21.Left = 802
+            End If
+        End If
+        If e.KeyCode = Keys.Subtract Then
+            uekaib = 2
+            kotafugo2 = "-"
+            kotafugob = -1
+            fukaib = 2
+            Label20.Text = kotafugo2
+            TextBox8.Left = 845
+            TextBox9.Left = 845
+            Label21.Left = 845
+        End If
+        If e.KeyCode = Keys.Down Then
+            TextBox8.Focus()
+        End If
+
+        If e.KeyCode = Keys.Delete Then
+            jyukon()
+        End If
+
+        If e.KeyCode = Keys.Left Then
+            If uekai = 3 Then TextBox5.Focus()
+            If uekai = 2 Then TextBox6.Focus()
+        End If
+
+        If e.KeyCode = Keys.K Then
+            Button4.Hide()
+            Button7.Hide()
+
+            Button9.Show()
+            Button8.Show()
+            Button8.Text = "無root"
+
+            Button11.Show()
+            Label27.Hide()
+            Label29.Hide()
+            Button5.Text = "切替"
+
+            uekaic = 2
+            PictureBox6.BringToFront()
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+
+
+            TextBox19.Width = 224
+            TextBox17.Width = 365
+            TextBox19.Left = 733
+            Label28.Width = 365
+
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+            TextBox17.Focus()
+            gamenhan = False
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' This cycles the sign of the answer that gamen selects: 1 is none, 2 is "-", 3 is "+", then
+    ''' back to 1. kotafugoa and kotafugob keep the matching multiplier of 1 or -1. A shown sign
+    ''' moves the boxes 43 px right (595→638, 802→845) to make room for it.
+    ''' </summary>
+    Public Sub kotafugoatai()
+
+        If gamen = True Then
+            fukai = fukai + 1
+
+            If fukai > 3 Then fukai = 1
+            If fukai = 1 Then
+                kotafugo = ""
+                kotafugoa = 1
+                TextBox6.Left = 595
+                TextBox7.Left = 595
+                Label2.Left = 595
+            End If
+            If fukai = 2 Then
+                kotafugo = "-"
+                kotafugoa = -1
+                TextBox6.Left = 638
+                TextBox7.Left = 638
+                Label2.Left = 638
+            End If
+            If fukai = 3 Then
+                kotafugo = "+"
+                kotafugoa = 1
+                TextBox6.Left = 638
+                TextBox7.Left = 638
+                Label2.Left = 638
+            End If
+            TextBox6.Focus()
+            Label1.Text = kotafugo
+        End If
+
+
+        If gamen = False Then
+            fukaib = fukaib + 1
+
+            If fukaib > 3 Then fukaib = 1
+            If fukaib = 1 Then
+                kotafugo2 = ""
+                kotafugob = 1
+                TextBox8.Left = 802
+                TextBox9.Left = 802
+                Label21.Left = 802
+            End If
+            If fukaib = 2 Then
+                kotafugo2 = "-"
+                kotafugob = -1
+                TextBox8.Left = 845
+                TextBox9.Left = 845
+                Label21.Left = 845
+            End If
+            If fukaib = 3 Then
+                kotafugo2 = "+"
+                kotafugob = 1
+                TextBox8.Left = 845
+                TextBox9.Left = 845
+                Label21.Left = 845
+            End If
+            TextBox8.Focus()
+            Label20.Text = kotafugo2
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Clicking the button takes focus from the text box first. Its LostFocus handler therefore
+    ''' sets gamen before this runs, and the toggle acts on whichever answer the learner was typing
+    ''' in.
+    ''' </summary>
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+
+        If gamenhan = True Then
+            bunseikirikae()
+        Else
+
+            Button4.Hide()
+            Button7.Hide()
+            bunseikirikae2()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The root-entry controls go to the back first so the plain boxes raised below are not
+    ''' covered. uekai and uekaib alternate between 2 (fraction boxes) and 3 (single-number box).
+    ''' Button5's caption then names the other format.
+    ''' </summary>
+    Public Sub bunseikirikae()
+
+
+        PictureBox6.SendToBack()
+        TextBox15.SendToBack()
+        TextBox16.SendToBack()
+        TextBox17.SendToBack()
+        TextBox18.SendToBack()
+        TextBox19.SendToBack()
+        Label28.SendToBack()
+
+        If gamen = True Then
+
+            uekai = uekai + 1
+            If uekai > 3 Then uekai = 2
+
+            If uekai = 2 Then
+                PictureBox2.BringToFront()
+                Label1.BringToFront()
+                Label2.BringToFront()
+                TextBox6.BringToFront()
+                TextBox7.BringToFront()
+                Button4.Show()
+
+                Button5.Text = "整数"
+                TextBox6.Focus()
+            End If
+            If uekai = 3 Then
+                PictureBox2.BringToFront()
+                TextBox5.BringToFront()
+
+                Button4.Hide()
+
+                Button5.Text = "分数"
+                TextBox5.Focus()
+
+            End If
+
+        End If
+
+        If gamen = False Then
+
+
+            uekaib = uekaib + 1
+            If uekaib > 3 Then uekaib = 2
+
+            If uekaib = 2 Then
+                PictureBox4.BringToFront()
+                Label20.BringToFront()
+                Label21.BringToFront()
+                TextBox8.BringToFront()
+                TextBox9.BringToFront()
+
+                Button4.Show()
+
+                Button5.Text = "整数"
+                TextBox8.Focus()
+            End If
+            If uekaib = 3 Then
+                PictureBox4.BringToFront()
+                TextBox3.BringToFront()
+
+                Button4.Hide()
+
+                Button5.Text = "分数"
+                TextBox3.Focus()
+
+            End If
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' The filter checks single typed characters only. '-' and '.' are accepted anywhere and any
+    ''' number of times, and pasted text is not checked, so the content is not guaranteed to be a
+    ''' number.
+    ''' </summary>
+    Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back AndAlso _
+            e.KeyChar <> "-"c AndAlso _
+            e.KeyChar <> "."c Then
+            e.Handled = True
+        End If
+
+
+    End Sub
+
+    Private Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
+
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back AndAlso _
+            e.KeyChar <> "-"c AndAlso _
+            e.KeyChar <> "."c Then
+            e.Handled = True
+        End If
+
+
+    End Sub
+
+    ''' <summary>
+    ''' These are the project's default form instances. Referring to one that does not exist yet
+    ''' creates it before Close runs.
+    ''' </summary>
+    Private Sub Form31_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+
+        Form32.Close()
+        Form33.Close()
+        Form34.Close()
+        Form35.Close()
+        Form36.Close()
+        Form37.Close()
+        Form16.Close()
+        Form18.Close()
+
+    End Sub
+
+    ''' <summary>
+    ''' The LostFocus handlers keep gamen and Button5's colour tied to the last box left. TextBox5,
+    ''' 6 and 7 mark the first answer (True, Aquamarine). TextBox3, 8 and 9 mark the second answer
+    ''' (False, PaleGreen).
+    ''' </summary>
+    Private Sub TextBox5_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.LostFocus
+
+        gamen = True
+        Button5.BackColor = Color.Aquamarine
+
+    End Sub
+
+    Private Sub TextBox6_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.LostFocus
+        gamen = True
+        Button5.BackColor = Color.Aquamarine
+
+    End Sub
+
+    Private Sub TextBox7_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.LostFocus
+        gamen = True
+        Button5.BackColor = Color.Aquamarine
+
+    End Sub
+
+    Private Sub TextBox3_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox3.LostFocus
+        gamen = False
+        Button5.BackColor = Color.PaleGreen
+
+    End Sub
+
+    Private Sub TextBox9_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox9.LostFocus
+        gamen = False
+        Button5.BackColor = Color.PaleGreen
+
+    End Sub
+
+    Private Sub TextBox8_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox8.LostFocus
+        gamen = False
+        Button5.BackColor = Color.PaleGreen
+
+    End Sub
+    ''' <summary>
+    ''' This mirrors bunseikirikae for the root layout. uekaic=2 shows TextBox17/18/19 with Button9,
+    ''' and uekaic=3 shows TextBox15/16 with Button12. All five root boxes are cleared on each
+    ''' switch.
+    ''' </summary>
+    Public Sub bunseikirikae2()
+
+        TextBox5.SendToBack()
+        TextBox3.SendToBack()
+        TextBox6.SendToBack()
+        TextBox7.SendToBack()
+        TextBox8.SendToBack()
+        TextBox9.SendToBack()
+        Label2.SendToBack()
+        Label21.SendToBack()
+
+        uekaic = uekaic + 1
+        If uekaic > 3 Then uekaic = 2
+
+        If uekaic = 2 Then
+
+            PictureBox6.BringToFront()
+
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+            Label28.BringToFront()
+            TextBox17.BringToFront()
+            TextBox19.BringToFront()
+            TextBox18.BringToFront()
+
+            Button9.Show()
+            Button12.Hide()
+
+            TextBox17.Focus()
+            Button5.Text = "切替"
+        End If
+        If uekaic = 3 Then
+            TextBox15.Text = ""
+            TextBox17.Text = ""
+            TextBox18.Text = ""
+            TextBox16.Text = ""
+            TextBox19.Text = ""
+            Button9.Hide()
+            Button12.Show()
+            PictureBox6.BringToFront()
+            TextBox16.BringToFront()
+            TextBox15.BringToFront()
+            Button5.Text = "分数"
+            TextBox15.Focus()
+
+        End If
+    End Sub
+    ''' <summary>
+    ''' Text set in code does not raise KeyPress, so the "±" inserted by Button12, Button9 and
+    ''' Button10 stays even though this filter would reject it when typed.
+    ''' </summary>
+    Private Sub TextBox15_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox15.KeyPress
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back AndAlso _
+            e.KeyChar <> "-"c AndAlso _
+            e.KeyChar <> "+"c Then
+            e.Handled = True
+        End If
+
+    End Sub
+
+    Private Sub TextBox16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox16.KeyPress
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back AndAlso _
+            e.KeyChar <> "-"c AndAlso _
+            e.KeyChar <> "+"c Then
+            e.Handled = True
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' TextBox17 accepts no sign characters, only digits and Backspace.
+    ''' </summary>
+    Private Sub TextBox17_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox17.KeyPress
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back Then
+            e.Handled = True
+        End If
+
+
+    End Sub
+
+    Private Sub TextBox18_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox18.KeyPress
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back AndAlso _
+            e.KeyChar <> "-"c AndAlso _
+            e.KeyChar <> "+"c Then
+            e.Handled = True
+        End If
+
+
+    End Sub
+
+    Private Sub TextBox19_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox19.KeyPress
+        If (e.KeyChar < "0"c OrElse "9"c < e.KeyChar) AndAlso _
+            e.KeyChar <> ControlChars.Back AndAlso _
+            e.KeyChar <> "-"c AndAlso _
+            e.KeyChar <> "+"c Then
+            e.Handled = True
+        End If
+
+
+    End Sub
 
 End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Only closed by the practice forms; it has no content of its own.
+''' </summary>
+Public Class Form35
+
+End Class
