@@ -382,8 +382,27 @@ Public Class Form61
                         kota1 = fa2
                         kota2 = fa1
                     End If
-                    kota3 = 1
-                    kota4 = 1
+                    ' Since X = ba1·x + ba2, the roots are fa1/ba1 and fa2/ba1. Each is reduced on its
+                    ' own, so kota1/kota3 and kota2/kota4 are in lowest terms; for example, fa1 = 4
+                    ' and ba1 = 6 give 2/3.
+                    kota3 = ba1
+                    kota4 = ba1
+                    yaku = 1
+                    For i As Integer = 1 To 9
+                        If kota1 Mod i = 0 And kota3 Mod i = 0 Then
+                            yaku = i
+                        End If
+                    Next
+                    kota1 = kota1 / yaku
+                    kota3 = kota3 / yaku
+                    yaku = 1
+                    For i As Integer = 1 To 9
+                        If kota2 Mod i = 0 And kota4 Mod i = 0 Then
+                            yaku = i
+                        End If
+                    Next
+                    kota2 = kota2 / yaku
+                    kota4 = kota4 / yaku
                     fcgg.DrawImage(bunvas, 20, 8, 450, 160)
 
                 Case 3
@@ -475,6 +494,8 @@ Public Class Form61
                         kota1 = fa2
                         kota2 = fa1
                     End If
+                    kota3 = 1
+                    kota4 = 1
                     sdis1 = 80
                     ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                     ' Equal brackets are drawn as a square.
@@ -663,17 +684,28 @@ Public Class Form61
 
     Sub kurikaito()
         Dim tx6 As Single
-        ' The integer boxes are parsed whatever uekai and uekaib say. Grading goes on only when
-        ' TextBox5 holds a number, and TextBox3 as well in two-root mode.
-        If Single.TryParse(TextBox5.Text, tx6) = False Then
+        Dim tx5 As Single
+        Dim tx3 As Single
+        ' Each side is parsed from the boxes of its entry mode, as in Form31: the integer box when
+        ' uekai or uekaib is 3, numerator and denominator when it is 2. tx5 and tx3 get the left
+        ' and right values, a fraction as sign × numerator ÷ denominator. Grading goes on only
+        ' when the left entry is a number, and the right one as well in two-root mode.
+        If uekai = 3 AndAlso Single.TryParse(TextBox5.Text, tx5) = False Then
+            MessageBox.Show("左の入力値が正しくありません")
+        ElseIf uekai = 2 AndAlso (Single.TryParse(TextBox7.Text, tx5) = False OrElse Single.TryParse(TextBox6.Text, tx6) = False) Then
             MessageBox.Show("左の入力値が正しくありません")
         Else
+            If uekai = 2 Then tx5 = tx5 * kotafugoa / tx6
             If p5 Then
-                If Single.TryParse(TextBox3.Text, tx6) = False Then
+                If uekaib = 3 AndAlso Single.TryParse(TextBox3.Text, tx3) = False Then
+                    MessageBox.Show("右の入力値が正しくありません")
+                    Exit Sub
+                ElseIf uekaib = 2 AndAlso (Single.TryParse(TextBox9.Text, tx3) = False OrElse Single.TryParse(TextBox8.Text, tx6) = False) Then
                     MessageBox.Show("右の入力値が正しくありません")
                     Exit Sub
                 Else
                 End If
+                If uekaib = 2 Then tx3 = tx3 * kotafugob / tx6
             End If
             ' The buttons are swapped before the empty-box checks below, and each of those exits
             ' swaps them back so the check button stays available.
@@ -691,7 +723,7 @@ Public Class Form61
                     Exit Sub
                 End If
             Else
-                If TextBox3.Text = "" Or TextBox5.Text = "" Then
+                If uekaib = 3 And TextBox3.Text = "" Or uekai = 3 And TextBox5.Text = "" Then
                     Button1.Hide()
                     Button2.Show()
                     Exit Sub
@@ -703,15 +735,19 @@ Public Class Form61
                 ' In single-root mode the one entry is copied to the right box. It is then graded
                 ' against both kota1 and kota2, so it scores only when both roots equal it.
                 TextBox3.Text = TextBox5.Text
+                tx3 = tx5
             End If
-            ' The roots may be typed in either order. kota1 holds the larger root from generation,
-            ' so when the left entry is the smaller one the two expected values are swapped to
-            ' match the boxes. Example: roots 3 and -2 entered as -2 then 3 give kota1 = -2 and
-            ' kota2 = 3.
-            If Single.Parse(TextBox5.Text) < Single.Parse(TextBox3.Text) Then
+            ' The roots may be typed in either order. kota1/kota3 holds the larger root from
+            ' generation, so when the left entry is the smaller one the pairs (kota1, kota3) and
+            ' (kota2, kota4) are swapped to match the boxes. Example: roots 3 and -2 entered as -2
+            ' then 3 give kota1 = -2 and kota2 = 3.
+            If tx5 < tx3 Then
                 Dim kari As Integer = kota1
                 kota1 = kota2
                 kota2 = kari
+                kari = kota3
+                kota3 = kota4
+                kota4 = kari
             Else
             End If
             If uekai = 2 Then

@@ -302,7 +302,7 @@ Public Class Form63
                     gf5 = (gd1 * -1).ToString
                 End If
                 If gd1 * -1 = 1 Then
-                    gf5 = ""
+                    gf5 = "+"
                 End If
                 If gd1 * -1 = -1 Then
                     gf5 = "-"
