@@ -302,7 +302,7 @@ Public Class Form63
                     gf5 = (gd1 * -1).ToString
                 End If
                 If gd1 * -1 = 1 Then
-                    gf5 = ""
+                    gf5 = "+"
                 End If
                 If gd1 * -1 = -1 Then
                     gf5 = "-"
@@ -326,9 +326,9 @@ Public Class Form63
                 ggb.DrawString(gf3 & ")(", fnt, Brushes.Black, iii + 50, 23)
                 文字数 = (gf3).Length * 30 + 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 50, 15)
-                ' The second bracket joins gf3 and gf5 as text. For example, "+2" and "-3" give
-                ' (x+2-3).
-                ggb.DrawString(gf3 & gf5 & ")=0", fnt, Brushes.Black, iii + 文字数 + 80, 23)
+                ' The second bracket joins gf3 and the moved coefficient -gd1 with its sign. For
+                ' example, "+2" and -3 give (x+2-3), and "+2" and 1 give (x+2+1).
+                ggb.DrawString(gf3 & (gd1 * -1).ToString("+0;-0;0") & ")=0", fnt, Brushes.Black, iii + 文字数 + 80, 23)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
