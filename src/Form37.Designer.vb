@@ -32,7 +32,7 @@ Partial Class Form37
         Me.Label1.Location = New System.Drawing.Point(12, 15)
         Me.Label1.Name = "Label1"
         Me.Label1.TabIndex = 10
-        Me.Label1.Text = "別の解き方" & vbLf & vbLf &
+        Me.Label1.Text = "別解き方確認" & vbLf & vbLf &
             "xの係数が偶数 (b＝2b′) のとき" & vbLf &
             "　x＝(－b′±√(b′²－ac))／a" & vbLf &
             "例　x²＋6x＋4＝0 では b′＝3" & vbLf &
@@ -50,7 +50,7 @@ Partial Class Form37
         Me.ClientSize = New System.Drawing.Size(330, 240)
         Me.Controls.Add(Me.Label1)
         Me.Name = "Form37"
-        Me.Text = "別の解き方"
+        Me.Text = "別解き方確認"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
