@@ -26,13 +26,6 @@ Public Class Applied3Tests
         Throw New Exception("no such problem")
     End Function
 
-    ''' <summary>
-    ''' Raises a key's KeyDown on a box, as pressing the key there does.
-    ''' </summary>
-    Private Shared Sub Press(box As Control, key As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(key)})
-    End Sub
-
     <Fact>
     Public Sub StartButtonOpensUnitAndInputGuide()
         Ui.Run(Sub()

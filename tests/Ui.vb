@@ -36,6 +36,12 @@ Public Module Ui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
     ''' <summary>
+    ''' Raises a key's KeyDown on a box, as pressing the key there does.
+    ''' </summary>
+    Public Sub Press(box As Control, key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(key)})
+    End Sub
+    ''' <summary>
     ''' True when a pixel of the given colour lies in the rectangle of the image.
     ''' </summary>
     Public Function Holds(img As Image, area As Rectangle, c As Color) As Boolean
