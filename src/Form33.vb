@@ -70,6 +70,8 @@ Public Class Form33
         Dim dest_area As New Rectangle(0, 0, soruce_area.Width, soruce_area.Height)
 
         Scall = 10
+        ' The canvas is wiped first, so no row of an earlier drawing is left below the new ones.
+        gg.FillRectangle(Brushes.White, 0, 0, 1000, 400)
         ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
         ggb.DrawString(fbun, fnt, Brushes.Black, Scall, 25)
         aaa = fbun.Length * 30
