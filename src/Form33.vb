@@ -425,9 +425,9 @@ Public Class Form33
             ' draw ±, - and + after it.
             If a = "0" Then
                 If fu = 3 Then
-                    ' A coefficient of "1" is not printed. A radicand of "0" drops the root
-                    ' entirely and leaves only the coefficient.
-                    If c = "1" Then
+                    ' A coefficient of "1" is not printed before a root. A radicand of "0" drops
+                    ' the root entirely and leaves only the coefficient, 1 included.
+                    If c = "1" And b <> "0" Then
                         gb.DrawString("√", fnt, Brushes.Black, 0, 25)
                         gb.DrawString(b, fnt, Brushes.Black, 0 + 35, 25)
                         gb.DrawLine(rutopen, 0 + 35, 0 + 30, 0 + 20 + 35 + i3, 0 + 30)
@@ -452,8 +452,8 @@ Public Class Form33
                     End If
                     If c = "1" Then
                         If b = "0" Then
-                            gb.DrawString("1", fnt, Brushes.Black, 0, 25)
-                            ma3 = 35
+                            gb.DrawString("1", fnt, Brushes.Black, 0 + 35, 25)
+                            ma3 = 35 + 30
                         Else
                             gb.DrawString("√", fnt, Brushes.Black, 0 + 35, 25)
                             gb.DrawString(b, fnt, Brushes.Black, 0 + 35 + 35, 25)
@@ -462,8 +462,8 @@ Public Class Form33
                         End If
                     Else
                         If b = "0" Then
-                            gb.DrawString(c, fnt, Brushes.Black, 0, 25)
-                            ma3 = i4 + 5
+                            gb.DrawString(c, fnt, Brushes.Black, 0 + 35, 25)
+                            ma3 = i4 + 35 + 5
                         Else
                             gb.DrawString(c & "√", fnt, Brushes.Black, 0 + 35, 25)
                             gb.DrawString(b, fnt, Brushes.Black, 0 + 35 + i4 + 35, 25)
