@@ -25,11 +25,12 @@ Public Class Form33
     Dim rnd As New Random()
 
     Private Sub Form33_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Form31.PictureBox1 must already hold an image. Its picture is copied and scaled into an
-        ' 80 px high strip for PictureBox2.
+        ' Form31.PictureBox1 must already hold an image. Its picture is copied and scaled into the
+        ' 350x80 strip for PictureBox2.
         Dim im = New Bitmap(Form31.PictureBox1.Image)
         g13.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-        g13.DrawImage(im, 0, 0, 400, 80)
+        g13.DrawImage(im, 0, 0, 350, 80)
+        im.Dispose()
         PictureBox2.Image = img13
     End Sub
 
@@ -70,6 +71,8 @@ Public Class Form33
         Dim dest_area As New Rectangle(0, 0, soruce_area.Width, soruce_area.Height)
 
         Scall = 10
+        ' The canvas is wiped first, so no row of an earlier drawing is left below the new ones.
+        gg.FillRectangle(Brushes.White, 0, 0, 1000, 400)
         ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
         ggb.DrawString(fbun, fnt, Brushes.Black, Scall, 25)
         aaa = fbun.Length * 30
@@ -423,9 +426,9 @@ Public Class Form33
             ' draw ±, - and + after it.
             If a = "0" Then
                 If fu = 3 Then
-                    ' A coefficient of "1" is not printed. A radicand of "0" drops the root
-                    ' entirely and leaves only the coefficient.
-                    If c = "1" Then
+                    ' A coefficient of "1" is not printed before a root. A radicand of "0" drops
+                    ' the root entirely and leaves only the coefficient, 1 included.
+                    If c = "1" And b <> "0" Then
                         gb.DrawString("√", fnt, Brushes.Black, 0, 25)
                         gb.DrawString(b, fnt, Brushes.Black, 0 + 35, 25)
                         gb.DrawLine(rutopen, 0 + 35, 0 + 30, 0 + 20 + 35 + i3, 0 + 30)
@@ -450,8 +453,8 @@ Public Class Form33
                     End If
                     If c = "1" Then
                         If b = "0" Then
-                            gb.DrawString("1", fnt, Brushes.Black, 0, 25)
-                            ma3 = 35
+                            gb.DrawString("1", fnt, Brushes.Black, 0 + 35, 25)
+                            ma3 = 35 + 30
                         Else
                             gb.DrawString("√", fnt, Brushes.Black, 0 + 35, 25)
                             gb.DrawString(b, fnt, Brushes.Black, 0 + 35 + 35, 25)
@@ -460,8 +463,8 @@ Public Class Form33
                         End If
                     Else
                         If b = "0" Then
-                            gb.DrawString(c, fnt, Brushes.Black, 0, 25)
-                            ma3 = i4 + 5
+                            gb.DrawString(c, fnt, Brushes.Black, 0 + 35, 25)
+                            ma3 = i4 + 35 + 5
                         Else
                             gb.DrawString(c & "√", fnt, Brushes.Black, 0 + 35, 25)
                             gb.DrawString(b, fnt, Brushes.Black, 0 + 35 + i4 + 35, 25)
