@@ -126,10 +126,12 @@ Partial Public Class Form71
 
                         End If
                     End If
-                    ' The right form is switched to plain to match the left field it now copies.
-                    ' The Select below still uses kantan as set above.
+                    ' The right form is switched to plain to match the left field it now copies,
+                    ' and kantan with it, so the Select below compares the copy, not the empty
+                    ' right fraction.
                     If p5 = False Then
                         uekaib = 3
+                        kantan = 0
                         TextBox3.Text = TextBox5.Text
                     End If
                 Case 2
@@ -140,6 +142,7 @@ Partial Public Class Form71
                             Exit Sub
 
                         End If
+                    Else
                         If TextBox9.Text = "" Or TextBox8.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -159,6 +162,7 @@ Partial Public Class Form71
                             Exit Sub
 
                         End If
+                    Else
                         If TextBox3.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -166,9 +170,11 @@ Partial Public Class Form71
 
                         End If
                     End If
-                    ' The right form is switched to fraction to match the copied left field.
+                    ' The right form and kantan are switched to fraction to match the copied left
+                    ' field.
                     If p5 = False Then
                         uekaib = 2
+                        kantan = 2
                         TextBox9.Text = TextBox7.Text
                         TextBox8.Text = TextBox6.Text
                     End If

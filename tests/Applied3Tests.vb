@@ -100,4 +100,33 @@ Public Class Applied3Tests
                    Next
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' With one solution (Delete) the right boxes are hidden and empty; the left answer is graded
+    ''' whether each side is a plain number or a fraction.
+    ''' </summary>
+    <Fact>
+    Public Sub OneSolutionIsGradedInEachForm()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form71
+                   Dim n = 0
+                   For Each fractions In {({True, False}), ({True, True}), ({False, True})}
+                       If fractions(1) Then Press(f.TextBox3, Keys.Divide)
+                       If fractions(0) Then Press(f.TextBox5, Keys.Divide)
+                       Press(f.TextBox5, Keys.Delete)
+                       If fractions(0) Then
+                           f.TextBox7.Text = "1"
+                           f.TextBox6.Text = "2"
+                           Press(f.TextBox6, Keys.Enter)
+                       Else
+                           f.TextBox5.Text = "1"
+                           Press(f.TextBox5, Keys.Enter)
+                       End If
+                       n += 1
+                       Assert.Equal(n, CInt(f.Label8.Text) + CInt(f.Label13.Text))
+                       f.Button1.PerformClick()
+                   Next
+               End Sub)
+    End Sub
 End Class
