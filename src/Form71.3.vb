@@ -255,7 +255,7 @@ Partial Public Class Form71
                 ' denominator equals kota3, and the denominator is not 1. Example: kota1 = -3 and
                 ' kota3 = 2 accept 3 over 2 when kotafugoa is -1. 6 over 4 does not match, because
                 ' the parts are compared, not the value.
-                If kota1 = Integer.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
+                If kota1 = Single.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
                     kaito = True
                     Button1.Focus()
@@ -317,7 +317,7 @@ Partial Public Class Form71
                 End If
 
                 ' Same fraction rule as the left field, tested against kota2 and kota4.
-                If kota2 = Integer.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
+                If kota2 = Single.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
                     kaito2 = True
                     Button1.Focus()

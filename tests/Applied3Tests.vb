@@ -129,4 +129,25 @@ Public Class Applied3Tests
                    Next
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub DecimalNumeratorIsMarkedWrong()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form71
+                   Press(f.TextBox5, Keys.Divide)
+                   f.TextBox7.Text = "1.5"
+                   f.TextBox6.Text = "2"
+                   f.TextBox3.Text = "1"
+                   Press(f.TextBox6, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+                   f.Button1.PerformClick()
+                   Press(f.TextBox3, Keys.Divide)
+                   f.TextBox5.Text = "1"
+                   f.TextBox9.Text = "1.5"
+                   f.TextBox8.Text = "2"
+                   Press(f.TextBox8, Keys.Enter)
+                   Assert.Equal("2", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
