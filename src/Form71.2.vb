@@ -27,6 +27,8 @@ Partial Public Class Form71
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
+        hanc = False
         tokikata()
         ' tokikata has already drawn the "next problem" panel, but Form73 opens only once a
         ' problem image exists.

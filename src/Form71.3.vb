@@ -479,6 +479,10 @@ Partial Public Class Form71
 
             End If
         End If
+        ' The answer has been counted, so Enter no longer grades this problem. The exits above
+        ' leave both flags set, so the learner can fix the entry and press Enter again.
+        han = False
+        hanc = False
         Dim sdis, bunsi, KYORI, KYORI2, KYORI3, KYORI4, KYORI5, p, p2, r, s As Integer
         Dim ruto As String
         Dim bunsin$

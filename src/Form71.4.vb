@@ -148,14 +148,13 @@ Partial Public Class Form71
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
 
-        ' While han is False, Enter only moves focus to Button1, whose own Enter handler calls
-        ' kurikaito, so checking takes two presses. When han is set, one press checks and clears
-        ' han again.
+        ' While han is False (the problem is graded or given up), Enter only moves focus to
+        ' Button1. When han is set, one press checks, and kurikaito clears han once it has
+        ' counted the answer.
         If e.KeyCode = Keys.Enter Then
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -228,7 +227,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -290,7 +288,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -399,7 +396,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -503,7 +499,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -609,7 +604,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -925,7 +919,7 @@ Partial Public Class Form71
     End Sub
 
     Private Sub Button1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
 
         End If
@@ -1192,12 +1186,11 @@ Partial Public Class Form71
     Private Sub TextBox15_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox15.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Enter with hanc False only moves focus to Button1 and skips the rest of the handler.
-            ' With hanc True the flag is cleared before kurikaito runs.
+            ' With hanc True kurikaito runs, and clears the flag once it has counted the answer.
             If hanc = False Then
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -1315,7 +1308,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 ' After kurikaito the second-term field and its overline return to fixed
                 ' positions.
@@ -1394,7 +1386,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -1462,7 +1453,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
 
@@ -1580,7 +1570,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 TextBox19.Left = 518
                 Label36.Left = 630

@@ -150,4 +150,27 @@ Public Class Applied3Tests
                    Assert.Equal("2", f.Label13.Text)
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Once 答え合わせ has graded the problem, or 解き方 has given it up, Enter in a box counts
+    ''' nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub EnterAfterGradingOrGivingUpCountsNothing()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form71
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   f.Button2.PerformClick()
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+                   f.Button1.PerformClick()
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
