@@ -263,13 +263,15 @@ Partial Public Class Form71
         End If
         ' With da1 = 1 the roots are integers. Example: fa1 = -4, ba1 = 9 gives (x+4)² = 81 with
         ' roots 5 and -13. Only the fields of the branch taken are updated, and the others keep
-        ' the previous problem's values.
+        ' the previous problem's values; moncase records which branch was taken.
         If da1 = 1 Then
+            moncase = 1
             kota1 = CInt(fa1 + ba1)
             kota2 = CInt(fa1 - ba1)
             kota3 = 1
             kota4 = 1
         Else
+            moncase = 0
             kota1st = fa1.ToString() & "±" & b1 & "√" & da1.ToString()
             ' A negative fa1 already carries its "-", so only a positive one needs "+" written
             ' before it.
@@ -317,7 +319,7 @@ Partial Public Class Form71
         hang.DrawImage(bunvas, 20, 8, 490, 160)
 
         PictureBox1.Image = hanner
-        ' moncase, not da1, decides which answer set is put into the boxes.
+        ' moncase, set with the roots above, decides which answer set is put into the boxes.
         If moncase = 0 Then
             TextBox1.Text = kota1st
             TextBox2.Text = kota2st

@@ -101,6 +101,15 @@ Public Class Applied3Tests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub HiddenAnswerBoxesHoldTheShownProblemsRoots()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Ask(Function(p) p.da1 = 1)
+                   Assert.Equal(f.kota1.ToString, f.TextBox1.Text)
+               End Sub)
+    End Sub
+
     ''' <summary>
     ''' With one solution (Delete) the right boxes are hidden and empty; the left answer is graded
     ''' whether each side is a plain number or a fraction.
