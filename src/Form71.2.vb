@@ -110,16 +110,16 @@ Partial Public Class Form71
         kurikaito()
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' monsu picks the record cell and advances only when the explanation was opened and
+        ' kaitohan is still False. Otherwise the next problem is drawn over the same cell.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
         ' The record sheet holds three columns of eight, so a 25th problem would have no cell.
         If monsu > 24 Then
             Form74.Show()
             Form74.BringToFront()
             Exit Sub
-        End If
-        ' monsu picks the record cell and advances only when the explanation was opened and
-        ' kaitohan is still False. Otherwise the next problem is drawn over the same cell.
-        If kaitohan = False And kaisetu = True Then
-            monsu = monsu + 1
         End If
         kaitohan = False
         kaisetu = False
