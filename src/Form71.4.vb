@@ -185,8 +185,7 @@ Partial Public Class Form71
 
         ' This is the same switch to the root-entry layout as Button8's first branch. The five K
         ' handlers and Button8 repeat the sizes and positions, so a change must be made in all
-        ' six. rootkai is left unchanged here, so the next Button8 click still branches on its
-        ' earlier value.
+        ' six. rootkai is cleared as there, so the next Button8 click returns to the plain boxes.
         If e.KeyCode = Keys.K Then
             Button7.Hide()
             Button4.Hide()
@@ -218,6 +217,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -279,6 +279,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -387,6 +388,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -490,6 +492,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -594,6 +597,7 @@ Partial Public Class Form71
 
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
 
@@ -698,6 +702,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -1255,6 +1260,7 @@ Partial Public Class Form71
             Button11.Hide()
 
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1357,6 +1363,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1422,6 +1429,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1543,6 +1551,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1619,6 +1628,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
