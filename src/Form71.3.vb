@@ -298,11 +298,11 @@ Partial Public Class Form71
                         Else
                             g.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
                             kaito = False
+                            If CheckBox1.Checked = True Then
+                                Form73.Show()
+                                Form73.Focus()
+                            End If
                         End If
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form73.Show()
-                        Form73.Focus()
                     End If
                 End If
             End If
@@ -359,11 +359,11 @@ Partial Public Class Form71
                         Else
                             g.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
                             kaito2 = False
+                            If CheckBox1.Checked = True Then
+                                Form73.Show()
+                                Form73.Focus()
+                            End If
                         End If
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form73.Show()
-                        Form73.Focus()
                     End If
                 End If
             End If

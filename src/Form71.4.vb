@@ -952,9 +952,9 @@ Partial Public Class Form71
         bunabuf = Math.Abs(buna).ToString
         Dim bunbbuf As String
         bunbbuf = Math.Abs(bunb).ToString
-        ' The sign comes from the product, so -3/-4 draws as positive. Only a strictly positive
-        ' product counts as positive; a zero product takes the negative branch.
-        If buna * bunb > 0 Then
+        ' The sign comes from the product, so -3/-4 draws as positive. A zero product counts as
+        ' positive, so zero is never drawn with a minus.
+        If buna * bunb >= 0 Then
             fugo = 1
         Else
             fugo = -1
