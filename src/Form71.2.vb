@@ -374,6 +374,11 @@ Partial Public Class Form71
         End If
         kaitohan = False
         kaisetu = False
+        highbittbgg.Dispose()
+        Hfnt.Dispose()
+        highbittan.Dispose()
+        hang.Dispose()
+        p.Dispose()
     End Sub
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
         Form2.Show()
@@ -496,12 +501,15 @@ Partial Public Class Form71
         If Form72.PictureBox1.Image IsNot Nothing Then
             Dim kiroku As New Bitmap(Form72.PictureBox1.Image)
             gb.DrawImage(kiroku, 0, 0, Form72.PictureBox1.Width, Form72.PictureBox1.Height)
+            kiroku.Dispose()
 
         End If
         ' Cells are placed 240 by 60 apart but drawn 200 by 55, which leaves a gap between
         ' entries.
         gb.DrawImage(hanjou, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
+        gb.Dispose()
+        hanjou.Dispose()
 
     End Sub
     Sub reportmondai()
@@ -525,10 +533,13 @@ Partial Public Class Form71
         If Form72.PictureBox1.Image IsNot Nothing Then
             Dim kiroku As New Bitmap(Form72.PictureBox1.Image)
             gb.DrawImage(kiroku, 0, 0, Form72.PictureBox1.Width, Form72.PictureBox1.Height)
+            kiroku.Dispose()
 
         End If
         gb.DrawImage(hanjou, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
+        gb.Dispose()
+        hanjou.Dispose()
         ' Unlike monde, this advances monsu so the next record goes to the following cell.
         monsu += 1
     End Sub

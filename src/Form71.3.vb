@@ -979,6 +979,10 @@ Partial Public Class Form71
         kaitohan = True
 
         Call reportmondai()
+        g.Dispose()
+        pn.Dispose()
+        fnt0.Dispose()
+        Font1.Dispose()
 
     End Sub
 End Class
