@@ -27,6 +27,8 @@ Partial Public Class Form71
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
+        hanc = False
         tokikata()
         ' tokikata has already drawn the "next problem" panel, but Form73 opens only once a
         ' problem image exists.
@@ -108,16 +110,16 @@ Partial Public Class Form71
         kurikaito()
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' monsu picks the record cell and advances only when the explanation was opened and
+        ' kaitohan is still False. Otherwise the next problem is drawn over the same cell.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
         ' The record sheet holds three columns of eight, so a 25th problem would have no cell.
         If monsu > 24 Then
             Form74.Show()
             Form74.BringToFront()
             Exit Sub
-        End If
-        ' monsu picks the record cell and advances only when the explanation was opened and
-        ' kaitohan is still False. Otherwise the next problem is drawn over the same cell.
-        If kaitohan = False And kaisetu = True Then
-            monsu = monsu + 1
         End If
         kaitohan = False
         kaisetu = False
@@ -261,13 +263,15 @@ Partial Public Class Form71
         End If
         ' With da1 = 1 the roots are integers. Example: fa1 = -4, ba1 = 9 gives (x+4)² = 81 with
         ' roots 5 and -13. Only the fields of the branch taken are updated, and the others keep
-        ' the previous problem's values.
+        ' the previous problem's values; moncase records which branch was taken.
         If da1 = 1 Then
+            moncase = 1
             kota1 = CInt(fa1 + ba1)
             kota2 = CInt(fa1 - ba1)
             kota3 = 1
             kota4 = 1
         Else
+            moncase = 0
             kota1st = fa1.ToString() & "±" & b1 & "√" & da1.ToString()
             ' A negative fa1 already carries its "-", so only a positive one needs "+" written
             ' before it.
@@ -315,7 +319,7 @@ Partial Public Class Form71
         hang.DrawImage(bunvas, 20, 8, 490, 160)
 
         PictureBox1.Image = hanner
-        ' moncase, not da1, decides which answer set is put into the boxes.
+        ' moncase, set with the roots above, decides which answer set is put into the boxes.
         If moncase = 0 Then
             TextBox1.Text = kota1st
             TextBox2.Text = kota2st
@@ -370,6 +374,11 @@ Partial Public Class Form71
         End If
         kaitohan = False
         kaisetu = False
+        highbittbgg.Dispose()
+        Hfnt.Dispose()
+        highbittan.Dispose()
+        hang.Dispose()
+        p.Dispose()
     End Sub
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
         Form2.Show()
@@ -492,12 +501,15 @@ Partial Public Class Form71
         If Form72.PictureBox1.Image IsNot Nothing Then
             Dim kiroku As New Bitmap(Form72.PictureBox1.Image)
             gb.DrawImage(kiroku, 0, 0, Form72.PictureBox1.Width, Form72.PictureBox1.Height)
+            kiroku.Dispose()
 
         End If
         ' Cells are placed 240 by 60 apart but drawn 200 by 55, which leaves a gap between
         ' entries.
         gb.DrawImage(hanjou, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
+        gb.Dispose()
+        hanjou.Dispose()
 
     End Sub
     Sub reportmondai()
@@ -521,10 +533,13 @@ Partial Public Class Form71
         If Form72.PictureBox1.Image IsNot Nothing Then
             Dim kiroku As New Bitmap(Form72.PictureBox1.Image)
             gb.DrawImage(kiroku, 0, 0, Form72.PictureBox1.Width, Form72.PictureBox1.Height)
+            kiroku.Dispose()
 
         End If
         gb.DrawImage(hanjou, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
+        gb.Dispose()
+        hanjou.Dispose()
         ' Unlike monde, this advances monsu so the next record goes to the following cell.
         monsu += 1
     End Sub

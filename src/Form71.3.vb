@@ -126,10 +126,12 @@ Partial Public Class Form71
 
                         End If
                     End If
-                    ' The right form is switched to plain to match the left field it now copies.
-                    ' The Select below still uses kantan as set above.
+                    ' The right form is switched to plain to match the left field it now copies,
+                    ' and kantan with it, so the Select below compares the copy, not the empty
+                    ' right fraction.
                     If p5 = False Then
                         uekaib = 3
+                        kantan = 0
                         TextBox3.Text = TextBox5.Text
                     End If
                 Case 2
@@ -140,6 +142,7 @@ Partial Public Class Form71
                             Exit Sub
 
                         End If
+                    Else
                         If TextBox9.Text = "" Or TextBox8.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -159,6 +162,7 @@ Partial Public Class Form71
                             Exit Sub
 
                         End If
+                    Else
                         If TextBox3.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -166,9 +170,11 @@ Partial Public Class Form71
 
                         End If
                     End If
-                    ' The right form is switched to fraction to match the copied left field.
+                    ' The right form and kantan are switched to fraction to match the copied left
+                    ' field.
                     If p5 = False Then
                         uekaib = 2
+                        kantan = 2
                         TextBox9.Text = TextBox7.Text
                         TextBox8.Text = TextBox6.Text
                     End If
@@ -249,7 +255,7 @@ Partial Public Class Form71
                 ' denominator equals kota3, and the denominator is not 1. Example: kota1 = -3 and
                 ' kota3 = 2 accept 3 over 2 when kotafugoa is -1. 6 over 4 does not match, because
                 ' the parts are compared, not the value.
-                If kota1 = Integer.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
+                If kota1 = Single.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
                     kaito = True
                     Button1.Focus()
@@ -292,11 +298,11 @@ Partial Public Class Form71
                         Else
                             g.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
                             kaito = False
+                            If CheckBox1.Checked = True Then
+                                Form73.Show()
+                                Form73.Focus()
+                            End If
                         End If
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form73.Show()
-                        Form73.Focus()
                     End If
                 End If
             End If
@@ -311,7 +317,7 @@ Partial Public Class Form71
                 End If
 
                 ' Same fraction rule as the left field, tested against kota2 and kota4.
-                If kota2 = Integer.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
+                If kota2 = Single.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
                     kaito2 = True
                     Button1.Focus()
@@ -353,11 +359,11 @@ Partial Public Class Form71
                         Else
                             g.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
                             kaito2 = False
+                            If CheckBox1.Checked = True Then
+                                Form73.Show()
+                                Form73.Focus()
+                            End If
                         End If
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form73.Show()
-                        Form73.Focus()
                     End If
                 End If
             End If
@@ -473,6 +479,10 @@ Partial Public Class Form71
 
             End If
         End If
+        ' The answer has been counted, so Enter no longer grades this problem. The exits above
+        ' leave both flags set, so the learner can fix the entry and press Enter again.
+        han = False
+        hanc = False
         Dim sdis, bunsi, KYORI, KYORI2, KYORI3, KYORI4, KYORI5, p, p2, r, s As Integer
         Dim ruto As String
         Dim bunsin$
@@ -969,6 +979,10 @@ Partial Public Class Form71
         kaitohan = True
 
         Call reportmondai()
+        g.Dispose()
+        pn.Dispose()
+        fnt0.Dispose()
+        Font1.Dispose()
 
     End Sub
 End Class

@@ -148,14 +148,13 @@ Partial Public Class Form71
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
 
-        ' While han is False, Enter only moves focus to Button1, whose own Enter handler calls
-        ' kurikaito, so checking takes two presses. When han is set, one press checks and clears
-        ' han again.
+        ' While han is False (the problem is graded or given up), Enter only moves focus to
+        ' Button1. When han is set, one press checks, and kurikaito clears han once it has
+        ' counted the answer.
         If e.KeyCode = Keys.Enter Then
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -186,8 +185,7 @@ Partial Public Class Form71
 
         ' This is the same switch to the root-entry layout as Button8's first branch. The five K
         ' handlers and Button8 repeat the sizes and positions, so a change must be made in all
-        ' six. rootkai is left unchanged here, so the next Button8 click still branches on its
-        ' earlier value.
+        ' six. rootkai is cleared as there, so the next Button8 click returns to the plain boxes.
         If e.KeyCode = Keys.K Then
             Button7.Hide()
             Button4.Hide()
@@ -219,6 +217,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -228,7 +227,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -281,6 +279,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -290,7 +289,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -390,6 +388,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -399,7 +398,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -494,6 +492,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -503,7 +502,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -599,6 +597,7 @@ Partial Public Class Form71
 
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
 
@@ -609,7 +608,6 @@ Partial Public Class Form71
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -704,6 +702,7 @@ Partial Public Class Form71
             TextBox18.BringToFront()
             TextBox17.Focus()
             gamenhan = False
+            rootkai = False
         End If
 
     End Sub
@@ -925,7 +924,7 @@ Partial Public Class Form71
     End Sub
 
     Private Sub Button1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
 
         End If
@@ -953,9 +952,9 @@ Partial Public Class Form71
         bunabuf = Math.Abs(buna).ToString
         Dim bunbbuf As String
         bunbbuf = Math.Abs(bunb).ToString
-        ' The sign comes from the product, so -3/-4 draws as positive. Only a strictly positive
-        ' product counts as positive; a zero product takes the negative branch.
-        If buna * bunb > 0 Then
+        ' The sign comes from the product, so -3/-4 draws as positive. A zero product counts as
+        ' positive, so zero is never drawn with a minus.
+        If buna * bunb >= 0 Then
             fugo = 1
         Else
             fugo = -1
@@ -1192,12 +1191,11 @@ Partial Public Class Form71
     Private Sub TextBox15_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox15.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Enter with hanc False only moves focus to Button1 and skips the rest of the handler.
-            ' With hanc True the flag is cleared before kurikaito runs.
+            ' With hanc True kurikaito runs, and clears the flag once it has counted the answer.
             If hanc = False Then
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -1262,6 +1260,7 @@ Partial Public Class Form71
             Button11.Hide()
 
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1315,7 +1314,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 ' After kurikaito the second-term field and its overline return to fixed
                 ' positions.
@@ -1365,6 +1363,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1394,7 +1393,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -1431,6 +1429,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1462,7 +1461,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
 
@@ -1553,6 +1551,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()
@@ -1580,7 +1579,6 @@ Partial Public Class Form71
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 TextBox19.Left = 518
                 Label36.Left = 630
@@ -1630,6 +1628,7 @@ Partial Public Class Form71
             Button10.Hide()
             Button11.Hide()
             Button8.Text = "root解"
+            rootkai = True
             Button7.Show()
             Label27.Show()
             Label29.Show()

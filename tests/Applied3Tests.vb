@@ -100,4 +100,86 @@ Public Class Applied3Tests
                    Next
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub HiddenAnswerBoxesHoldTheShownProblemsRoots()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Ask(Function(p) p.da1 = 1)
+                   Assert.Equal(f.kota1.ToString, f.TextBox1.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' With one solution (Delete) the right boxes are hidden and empty; the left answer is graded
+    ''' whether each side is a plain number or a fraction.
+    ''' </summary>
+    <Fact>
+    Public Sub OneSolutionIsGradedInEachForm()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form71
+                   Dim n = 0
+                   For Each fractions In {({True, False}), ({True, True}), ({False, True})}
+                       If fractions(1) Then Press(f.TextBox3, Keys.Divide)
+                       If fractions(0) Then Press(f.TextBox5, Keys.Divide)
+                       Press(f.TextBox5, Keys.Delete)
+                       If fractions(0) Then
+                           f.TextBox7.Text = "1"
+                           f.TextBox6.Text = "2"
+                           Press(f.TextBox6, Keys.Enter)
+                       Else
+                           f.TextBox5.Text = "1"
+                           Press(f.TextBox5, Keys.Enter)
+                       End If
+                       n += 1
+                       Assert.Equal(n, CInt(f.Label8.Text) + CInt(f.Label13.Text))
+                       f.Button1.PerformClick()
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DecimalNumeratorIsMarkedWrong()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form71
+                   Press(f.TextBox5, Keys.Divide)
+                   f.TextBox7.Text = "1.5"
+                   f.TextBox6.Text = "2"
+                   f.TextBox3.Text = "1"
+                   Press(f.TextBox6, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+                   f.Button1.PerformClick()
+                   Press(f.TextBox3, Keys.Divide)
+                   f.TextBox5.Text = "1"
+                   f.TextBox9.Text = "1.5"
+                   f.TextBox8.Text = "2"
+                   Press(f.TextBox8, Keys.Enter)
+                   Assert.Equal("2", f.Label13.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Once 答え合わせ has graded the problem, or 解き方 has given it up, Enter in a box counts
+    ''' nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub EnterAfterGradingOrGivingUpCountsNothing()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form71
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   f.Button2.PerformClick()
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+                   f.Button1.PerformClick()
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
