@@ -522,13 +522,14 @@ Public Class Form21
 
 
         Dim numA As Single
-        ' Both integer boxes are parsed before anything else. The right box is skipped in one-root
-        ' mode (p5 False), because it is hidden and cleared there.
-        If Single.TryParse(TextBox5.Text, numA) = False Then
+        ' The integer box of each side in integer mode is parsed before anything else. A side in
+        ' fraction mode leaves its hidden integer box empty, and the right box is skipped in
+        ' one-root mode (p5 False), because it is hidden and cleared there.
+        If uekai = 3 And Single.TryParse(TextBox5.Text, numA) = False Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         End If
-        If p5 = True Then
+        If p5 = True And uekaib = 3 Then
             If Single.TryParse(TextBox3.Text, numA) = False Then
                 MessageBox.Show("右の入力値が正しくありません")
                 Exit Sub
@@ -546,12 +547,12 @@ Public Class Form21
 
 
         If p5 = False Then
-            If TextBox5.Text = "" Then
+            If TextBox5.Text = "" And uekai = 3 Then
                 Button1.Hide()
                 Button2.Show() : Exit Sub
             End If
         Else
-            If TextBox3.Text = "" Or TextBox5.Text = "" Then
+            If (TextBox3.Text = "" And uekaib = 3) Or (TextBox5.Text = "" And uekai = 3) Then
                 Button1.Hide()
                 Button2.Show() : Exit Sub
             End If
@@ -562,8 +563,9 @@ Public Class Form21
         ' kota1 starts as the larger root. If the left entry is smaller than the right, the two
         ' roots are swapped, so each box is compared with the root the learner seems to mean. For
         ' example, with roots 3 and -2, typing -2 on the left and 3 on the right makes kota1 = -2.
-        ' The swap stays in the fields after this call.
-        If Single.Parse(TextBox5.Text) < Single.Parse(TextBox3.Text) Then
+        ' The swap stays in the fields after this call. With a side in fraction mode its integer
+        ' box is empty, so the roots keep their order.
+        If uekai = 3 And uekaib = 3 AndAlso Single.Parse(TextBox5.Text) < Single.Parse(TextBox3.Text) Then
             Dim ktud As Integer
             ktud = kota1
             kota1 = kota2

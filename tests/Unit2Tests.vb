@@ -14,6 +14,34 @@ Public Class Unit2Tests
         Forms.Form21.Button2.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Runs act, closing any message box it opens so the test goes on.
+    ''' </summary>
+    Private Shared Sub Dismissing(act As Action)
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each m In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                   m.Close()
+                               Next
+                           End Sub
+        t.Start()
+        act()
+        t.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FractionOnLeftIsGradedWithItsIntegerBoxEmpty()
+        Ui.Run(Sub()
+                   OpenAndAsk()
+                   Dim f = Forms.Form21
+                   f.Button5.PerformClick()
+                   f.TextBox7.Text = "1"
+                   f.TextBox6.Text = "2"
+                   Dismissing(Sub() Answer("", f.kota2.ToString))
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub AnswersMoveScoreAndRecordSheetTakesProblem()
         Ui.Run(Sub()
