@@ -51,12 +51,14 @@ Public Class Form21
         End If
     End Sub
     ''' <summary>
-    ''' Viewing the solution ends the problem. kaisetu makes the next Button1 press use up a record
-    ''' slot even if no answer was given. Without a problem image, Form23 is not opened.
+    ''' Viewing the solution ends the problem, so neither Button2 nor Enter grades it any more.
+    ''' kaisetu makes the next Button1 press use up a record slot even if no answer was given.
+    ''' Without a problem image, Form23 is not opened.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
         tokikata()
         If PictureBox1.Image Is Nothing Then Exit Sub
         Form23.Show()
@@ -802,19 +804,20 @@ Public Class Form21
         PictureBox1.Image = bmd
         PictureBox1.BringToFront()
         ' kaitohan is set before reportmondai so that the next Button1 press does not advance
-        ' monsu a second time for this problem.
+        ' monsu a second time for this problem. The entry has passed every check that returns for
+        ' a retry, so han is cleared here and Enter no longer grades this problem.
         kaitohan = True
+        han = False
         reportmondai()
     End Sub
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han is True only until the first Enter after a new problem. The first Enter checks
-            ' the answer, and a later Enter moves focus to Button1.
+            ' han is True from a new problem until its answer is graded or its solution opened.
+            ' Until then Enter checks the answer, and after it Enter moves focus to Button1.
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -841,7 +844,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -862,7 +864,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -921,7 +922,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -976,7 +976,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1031,7 +1030,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1232,7 +1230,7 @@ Public Class Form21
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then kurikaito()
+        If e.KeyCode = Keys.Enter And han = True Then kurikaito()
     End Sub
 
     ''' <summary>

@@ -43,6 +43,20 @@ Public Class Unit2Tests
     End Sub
 
     <Fact>
+    Public Sub EnterAfterOpeningTheSolutionGradesNothing()
+        Ui.Run(Sub()
+                   OpenAndAsk()
+                   Dim f = Forms.Form21
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = f.kota1.ToString
+                   f.TextBox3.Text = f.kota2.ToString
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("0", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AnswersMoveScoreAndRecordSheetTakesProblem()
         Ui.Run(Sub()
                    OpenAndAsk()
