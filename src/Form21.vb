@@ -131,6 +131,12 @@ Public Class Form21
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' A problem whose solution was opened without being answered still takes a record slot,
+        ' so monsu moves on here, before the limit below is checked. After an answer,
+        ' reportmondai has already moved it.
+        If kaitohan = False And kaisetu = True Then monsu = monsu + 1
+        kaitohan = False
+        kaisetu = False
         ' The record sheet holds 24 slots (see monde), so after 24 problems no new problem is made
         ' and Form24 is shown instead.
         If monsu > 24 Then
@@ -138,11 +144,6 @@ Public Class Form21
             Form24.Show()
             Form24.BringToFront()
         Else
-            ' A problem whose solution was opened without being answered still takes a record
-            ' slot, so monsu moves on here. After an answer, reportmondai has already moved it.
-            If kaitohan = False And kaisetu = True Then monsu = monsu + 1
-            kaitohan = False
-            kaisetu = False
             p5 = True
             han = True
             Button2.Show()
