@@ -334,6 +334,11 @@ Public Class Form21
                     gcp.DrawImage(bunvas, 20, 8, 490, 160)
             End Select
             PictureBox1.Image = dcp
+            gbb.Dispose()
+            fnbb.Dispose()
+            ctx.Dispose()
+            gcp.Dispose()
+            line.Dispose()
             ' These hidden boxes keep the roots as text: TextBox1 holds the larger root, TextBox2
             ' the smaller, and TextBox4 the denominator.
             TextBox1.Text = kota1.ToString
@@ -804,6 +809,10 @@ Public Class Form21
 
         PictureBox1.Image = bmd
         PictureBox1.BringToFront()
+        gmd.Dispose()
+        line.Dispose()
+        fnt2.Dispose()
+        fnmoji.Dispose()
         ' kaitohan is set before reportmondai so that the next Button1 press does not advance
         ' monsu a second time for this problem. The entry has passed every check that returns for
         ' a retry, so han is cleared here and Enter no longer grades this problem.

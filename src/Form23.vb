@@ -48,6 +48,7 @@ Public Class Form23
 
         g13.InterpolationMode = InterpolationMode.HighQualityBicubic
         g13.DrawImage(takakeibun, 0, 0, 400, 80)
+        takakeibun.Dispose()
         PictureBox2.Image = img13
 
     End Sub
