@@ -338,7 +338,7 @@ Public Class Form23
             ' A zero numerator over any other denominator is shown as 0, not as a fraction.
             If buna = 0 Then
                 gb.DrawString("0", fnt, Brushes.Black, bunen, 23)
-                ph = 30
+                ph = bunen + 30
             Else
                 ' The shorter number is centred over the longer one. For 3/12 the offset is
                 ' (2-1)*30/2 = 15 px.
