@@ -51,12 +51,14 @@ Public Class Form21
         End If
     End Sub
     ''' <summary>
-    ''' Viewing the solution ends the problem. kaisetu makes the next Button1 press use up a record
-    ''' slot even if no answer was given. Without a problem image, Form23 is not opened.
+    ''' Viewing the solution ends the problem, so neither Button2 nor Enter grades it any more.
+    ''' kaisetu makes the next Button1 press use up a record slot even if no answer was given.
+    ''' Without a problem image, Form23 is not opened.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
         tokikata()
         If PictureBox1.Image Is Nothing Then Exit Sub
         Form23.Show()
@@ -129,6 +131,12 @@ Public Class Form21
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' A problem whose solution was opened without being answered still takes a record slot,
+        ' so monsu moves on here, before the limit below is checked. After an answer,
+        ' reportmondai has already moved it.
+        If kaitohan = False And kaisetu = True Then monsu = monsu + 1
+        kaitohan = False
+        kaisetu = False
         ' The record sheet holds 24 slots (see monde), so after 24 problems no new problem is made
         ' and Form24 is shown instead.
         If monsu > 24 Then
@@ -136,11 +144,6 @@ Public Class Form21
             Form24.Show()
             Form24.BringToFront()
         Else
-            ' A problem whose solution was opened without being answered still takes a record
-            ' slot, so monsu moves on here. After an answer, reportmondai has already moved it.
-            If kaitohan = False And kaisetu = True Then monsu = monsu + 1
-            kaitohan = False
-            kaisetu = False
             p5 = True
             han = True
             Button2.Show()
@@ -331,6 +334,11 @@ Public Class Form21
                     gcp.DrawImage(bunvas, 20, 8, 490, 160)
             End Select
             PictureBox1.Image = dcp
+            gbb.Dispose()
+            fnbb.Dispose()
+            ctx.Dispose()
+            gcp.Dispose()
+            line.Dispose()
             ' These hidden boxes keep the roots as text: TextBox1 holds the larger root, TextBox2
             ' the smaller, and TextBox4 the denominator.
             TextBox1.Text = kota1.ToString
@@ -522,13 +530,14 @@ Public Class Form21
 
 
         Dim numA As Single
-        ' Both integer boxes are parsed before anything else. The right box is skipped in one-root
-        ' mode (p5 False), because it is hidden and cleared there.
-        If Single.TryParse(TextBox5.Text, numA) = False Then
+        ' The integer box of each side in integer mode is parsed before anything else. A side in
+        ' fraction mode leaves its hidden integer box empty, and the right box is skipped in
+        ' one-root mode (p5 False), because it is hidden and cleared there.
+        If uekai = 3 And Single.TryParse(TextBox5.Text, numA) = False Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         End If
-        If p5 = True Then
+        If p5 = True And uekaib = 3 Then
             If Single.TryParse(TextBox3.Text, numA) = False Then
                 MessageBox.Show("右の入力値が正しくありません")
                 Exit Sub
@@ -546,12 +555,12 @@ Public Class Form21
 
 
         If p5 = False Then
-            If TextBox5.Text = "" Then
+            If TextBox5.Text = "" And uekai = 3 Then
                 Button1.Hide()
                 Button2.Show() : Exit Sub
             End If
         Else
-            If TextBox3.Text = "" Or TextBox5.Text = "" Then
+            If (TextBox3.Text = "" And uekaib = 3) Or (TextBox5.Text = "" And uekai = 3) Then
                 Button1.Hide()
                 Button2.Show() : Exit Sub
             End If
@@ -562,8 +571,9 @@ Public Class Form21
         ' kota1 starts as the larger root. If the left entry is smaller than the right, the two
         ' roots are swapped, so each box is compared with the root the learner seems to mean. For
         ' example, with roots 3 and -2, typing -2 on the left and 3 on the right makes kota1 = -2.
-        ' The swap stays in the fields after this call.
-        If Single.Parse(TextBox5.Text) < Single.Parse(TextBox3.Text) Then
+        ' The swap stays in the fields after this call. With a side in fraction mode its integer
+        ' box is empty, so the roots keep their order.
+        If uekai = 3 And uekaib = 3 AndAlso Single.Parse(TextBox5.Text) < Single.Parse(TextBox3.Text) Then
             Dim ktud As Integer
             ktud = kota1
             kota1 = kota2
@@ -799,20 +809,25 @@ Public Class Form21
 
         PictureBox1.Image = bmd
         PictureBox1.BringToFront()
+        gmd.Dispose()
+        line.Dispose()
+        fnt2.Dispose()
+        fnmoji.Dispose()
         ' kaitohan is set before reportmondai so that the next Button1 press does not advance
-        ' monsu a second time for this problem.
+        ' monsu a second time for this problem. The entry has passed every check that returns for
+        ' a retry, so han is cleared here and Enter no longer grades this problem.
         kaitohan = True
+        han = False
         reportmondai()
     End Sub
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han is True only until the first Enter after a new problem. The first Enter checks
-            ' the answer, and a later Enter moves focus to Button1.
+            ' han is True from a new problem until its answer is graded or its solution opened.
+            ' Until then Enter checks the answer, and after it Enter moves focus to Button1.
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -839,7 +854,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -860,7 +874,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -919,7 +932,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -974,7 +986,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1029,7 +1040,6 @@ Public Class Form21
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1230,7 +1240,7 @@ Public Class Form21
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then kurikaito()
+        If e.KeyCode = Keys.Enter And han = True Then kurikaito()
     End Sub
 
     ''' <summary>
