@@ -573,14 +573,16 @@ Public Class Form11
 
     Sub kurikaito()
         Dim fdiseki As Single
-        If (Single.TryParse(TextBox5.Text, fdiseki) = False) Then
+        ' An integer box is checked only while its side takes a whole number; in fraction entry
+        ' (uekai or uekaib 2) it is hidden and left empty.
+        If uekai = 3 And (Single.TryParse(TextBox5.Text, fdiseki) = False) Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         Else
             ' Only the left box is checked when p5 is False, because the right box is cleared and
             ' hidden behind PictureBox5.
             If p5 = True Then
-                If (Single.TryParse(TextBox3.Text, fdiseki) = False) Then
+                If uekaib = 3 And (Single.TryParse(TextBox3.Text, fdiseki) = False) Then
                     MessageBox.Show("右の入力値が正しくありません")
                     Exit Sub
                 End If
@@ -601,13 +603,13 @@ Public Class Form11
         If p5 = False Then
             ' A blank entry undoes the button swap above so the answer can be finished and graded
             ' again.
-            If TextBox5.Text = "" Then
+            If uekai = 3 And TextBox5.Text = "" Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
             End If
         Else
-            If TextBox3.Text = "" Or TextBox5.Text = "" Then
+            If (uekaib = 3 And TextBox3.Text = "") Or (uekai = 3 And TextBox5.Text = "") Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
@@ -617,17 +619,22 @@ Public Class Form11
         '大小りん
 
         If p5 = False Then
-            ' In single-root mode the right entry becomes a copy of the left, so both sides check
-            ' the same value. Only a double root, where kota1 equals kota2, can then score. This
-            ' copy has to come before the parse below, which reads TextBox3.
+            ' In single-root mode the right entry becomes a copy of the left, in the left's form
+            ' (whole number or fraction), so both sides check the same value. Only a double root,
+            ' where kota1 equals kota2, can then score. This copy has to come before the parse
+            ' below, which reads TextBox3.
             TextBox3.Text = TextBox5.Text
+            uekaib = uekai : kotafugob = kotafugoa : fukaib = fukai
+            TextBox9.Text = TextBox7.Text : TextBox8.Text = TextBox6.Text
         End If
 
         ' Entries are compared by value and the roots are swapped when the left entry is smaller,
         ' so kota1 always meets the larger entry. Because kota1 starts as the larger root, the
         ' student may type the roots in either order. Example: roots 5 and -2 typed as -2 and 5
-        ' swap kota1 to -2, so the left entry matches.
-        If Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
+        ' swap kota1 to -2, so the left entry matches. With a side in fraction entry the roots stay
+        ' as they are: a fraction never scores here, and the check after the marking still paints a
+        ' whole-number side that matches either root.
+        If uekai = 2 Or uekaib = 2 OrElse Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
         Else
             Dim kotahour As Integer
             kotahour = kota1

@@ -14,6 +14,22 @@ Public Class Unit1Tests
         Forms.Form11.Button2.PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Runs a step while a timer closes any message box it raises, so a refused entry shows as a
+    ''' failed check rather than a wait.
+    ''' </summary>
+    Private Shared Sub Dismissing(stepRun As Action)
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each d As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   d.Close()
+                               Next
+                           End Sub
+        t.Start()
+        stepRun()
+        t.Dispose()
+    End Sub
+
     <Fact>
     Public Sub StartButtonOpensUnitWithItsCaption()
         Ui.Run(Sub()
@@ -117,6 +133,20 @@ Public Class Unit1Tests
                    Assert.True(Holds(s.PictureBox1.Image, New Rectangle(0, 0, 500, 200), Color.Black))
                    s.Button2.PerformClick()
                    Assert.True(Forms.Form4.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FractionIsGradedWithItsIntegerBoxEmpty()
+        Ui.Run(Sub()
+                   OpenAndAsk()
+                   Dim f = Forms.Form11
+                   f.Button5.PerformClick()
+                   f.TextBox7.Text = "1"
+                   f.TextBox6.Text = "2"
+                   f.TextBox3.Text = f.kota2.ToString
+                   Dismissing(Sub() Press(f.TextBox7, Keys.Enter))
+                   Assert.Equal("1", f.Label13.Text)
                End Sub)
     End Sub
 End Class
