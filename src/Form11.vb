@@ -112,14 +112,15 @@ Public Class Form11
     End Sub
 
     ''' <summary>
-    ''' Opening the explanation hides Button2 so this problem can no longer be graded. It also sets
-    ''' kaisetu so the next problem advances monsu. Before any problem exists, PictureBox1 has no
-    ''' image and nothing opens.
+    ''' Opening the explanation hides Button2 and clears han so this problem can no longer be
+    ''' graded. It also sets kaisetu so the next problem advances monsu. Before any problem exists,
+    ''' PictureBox1 has no image and nothing opens.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         'tokikataが手入力するボタン
         Button1.Show()
         Button2.Hide()
+        han = False
 
         tokikata()
         If PictureBox1.Image Is Nothing Then Exit Sub
@@ -901,21 +902,21 @@ Public Class Form11
 
         PictureBox1.Image = canvasb
         PictureBox1.BringToFront()
-        ' Marks the problem graded so Button1 does not advance monsu again; reportmondai below
-        ' advances it.
+        ' Marks the problem graded so Button1 does not advance monsu again and Enter does not grade
+        ' it again; reportmondai below advances monsu.
         kaitohan = True 'なおした
+        han = False
         reportmondai()
     End Sub
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han is set True only when a new problem is made and is cleared here, so Enter grades
-            ' once per problem. A second Enter just moves focus to Button1.
+            ' han is set True only when a new problem is made and is cleared once it is graded or
+            ' given up, so Enter grades once per problem. A later Enter just moves focus to Button1.
             If han = False Then
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -953,7 +954,6 @@ Public Class Form11
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -986,7 +986,6 @@ Public Class Form11
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -1056,7 +1055,6 @@ Public Class Form11
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -1126,7 +1124,6 @@ Public Class Form11
                 Exit Sub
             End If
 
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -1196,7 +1193,6 @@ Public Class Form11
                 Exit Sub
             End If
 
-            han = False
             kurikaito()
         End If
 
@@ -1414,7 +1410,7 @@ Public Class Form11
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
         End If
     End Sub

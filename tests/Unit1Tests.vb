@@ -149,4 +149,18 @@ Public Class Unit1Tests
                    Assert.Equal("1", f.Label13.Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub EnterAfterOpeningSolutionDoesNotScore()
+        Ui.Run(Sub()
+                   OpenAndAsk()
+                   Dim f = Forms.Form11
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = f.kota1.ToString
+                   f.TextBox3.Text = f.kota2.ToString
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("0", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
