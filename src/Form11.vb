@@ -195,6 +195,14 @@ Public Class Form11
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' A problem whose explanation was opened without grading never reached reportmondai, so
+        ' monsu is advanced here instead, before the limit below is checked. Without this, the next
+        ' problem would overwrite that problem's record cell. kaisetu is cleared with it, so after
+        ' Form14 restarts the sheet the next click does not advance monsu again.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
+        kaisetu = False
         ' The record sheet holds 24 cells (3 columns of 8). Past that, Form14 is shown and no new
         ' problem is made.
         If monsu > 24 Then
@@ -202,14 +210,7 @@ Public Class Form11
             Form14.BringToFront()
             Exit Sub
         End If
-        ' A problem whose explanation was opened without grading never reached reportmondai, so
-        ' monsu is advanced here instead. Without this, the next problem would overwrite that
-        ' problem's record cell.
-        If kaitohan = False And kaisetu = True Then
-            monsu = monsu + 1
-        End If
         kaitohan = False
-        kaisetu = False
         p5 = True
         'つづけて
         han = True
