@@ -46,6 +46,7 @@ Public Class Form13
         ' Scaled to 400 wide into a 350-wide bitmap, so the right part of the problem image falls
         ' outside img13.
         g13.DrawImage(bitmap, 0, 0, 400, 80)                                    '描写
+        bitmap.Dispose()
         PictureBox2.Image = img13
     End Sub
 
@@ -293,7 +294,7 @@ Public Class Form13
             ' A zero numerator prints 0 with no bar.
             If buna = 0 Then
                 gb.DrawString("0", fnt, Brushes.Black, gonzon, 23)
-                bunsen = 30
+                bunsen = gonzon + 30
             Else
                 ' Centres the shorter part by half the digit-count difference × 30, so 12/5 shifts
                 ' the 5 right by 15. The result is always a multiple of 15, so the Double from /
