@@ -436,7 +436,8 @@ Public Class Form11
         End If
         kaitohan = False
         kaisetu = False
-
+        msp.Dispose() : gb.Dispose() : awen.Dispose() : fnmoji2.Dispose()
+        monkon.Dispose() : monkonb.Dispose()
     End Sub
 
     Private Sub TextBox6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox6.KeyPress
@@ -908,6 +909,7 @@ Public Class Form11
         kaitohan = True 'なおした
         han = False
         reportmondai()
+        gb.Dispose() : awenn.Dispose() : fnmoji4.Dispose() : fnmoji5.Dispose()
     End Sub
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
