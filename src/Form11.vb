@@ -112,14 +112,15 @@ Public Class Form11
     End Sub
 
     ''' <summary>
-    ''' Opening the explanation hides Button2 so this problem can no longer be graded. It also sets
-    ''' kaisetu so the next problem advances monsu. Before any problem exists, PictureBox1 has no
-    ''' image and nothing opens.
+    ''' Opening the explanation hides Button2 and clears han so this problem can no longer be
+    ''' graded. It also sets kaisetu so the next problem advances monsu. Before any problem exists,
+    ''' PictureBox1 has no image and nothing opens.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         'tokikataが手入力するボタン
         Button1.Show()
         Button2.Hide()
+        han = False
 
         tokikata()
         If PictureBox1.Image Is Nothing Then Exit Sub
@@ -194,6 +195,14 @@ Public Class Form11
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' A problem whose explanation was opened without grading never reached reportmondai, so
+        ' monsu is advanced here instead, before the limit below is checked. Without this, the next
+        ' problem would overwrite that problem's record cell. kaisetu is cleared with it, so after
+        ' Form14 restarts the sheet the next click does not advance monsu again.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
+        kaisetu = False
         ' The record sheet holds 24 cells (3 columns of 8). Past that, Form14 is shown and no new
         ' problem is made.
         If monsu > 24 Then
@@ -201,14 +210,7 @@ Public Class Form11
             Form14.BringToFront()
             Exit Sub
         End If
-        ' A problem whose explanation was opened without grading never reached reportmondai, so
-        ' monsu is advanced here instead. Without this, the next problem would overwrite that
-        ' problem's record cell.
-        If kaitohan = False And kaisetu = True Then
-            monsu = monsu + 1
-        End If
         kaitohan = False
-        kaisetu = False
         p5 = True
         'つづけて
         han = True
@@ -434,7 +436,8 @@ Public Class Form11
         End If
         kaitohan = False
         kaisetu = False
-
+        msp.Dispose() : gb.Dispose() : awen.Dispose() : fnmoji2.Dispose()
+        monkon.Dispose() : monkonb.Dispose()
     End Sub
 
     Private Sub TextBox6_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox6.KeyPress
@@ -573,14 +576,16 @@ Public Class Form11
 
     Sub kurikaito()
         Dim fdiseki As Single
-        If (Single.TryParse(TextBox5.Text, fdiseki) = False) Then
+        ' An integer box is checked only while its side takes a whole number; in fraction entry
+        ' (uekai or uekaib 2) it is hidden and left empty.
+        If uekai = 3 And (Single.TryParse(TextBox5.Text, fdiseki) = False) Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         Else
             ' Only the left box is checked when p5 is False, because the right box is cleared and
             ' hidden behind PictureBox5.
             If p5 = True Then
-                If (Single.TryParse(TextBox3.Text, fdiseki) = False) Then
+                If uekaib = 3 And (Single.TryParse(TextBox3.Text, fdiseki) = False) Then
                     MessageBox.Show("右の入力値が正しくありません")
                     Exit Sub
                 End If
@@ -601,13 +606,13 @@ Public Class Form11
         If p5 = False Then
             ' A blank entry undoes the button swap above so the answer can be finished and graded
             ' again.
-            If TextBox5.Text = "" Then
+            If uekai = 3 And TextBox5.Text = "" Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
             End If
         Else
-            If TextBox3.Text = "" Or TextBox5.Text = "" Then
+            If (uekaib = 3 And TextBox3.Text = "") Or (uekai = 3 And TextBox5.Text = "") Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
@@ -617,17 +622,22 @@ Public Class Form11
         '大小りん
 
         If p5 = False Then
-            ' In single-root mode the right entry becomes a copy of the left, so both sides check
-            ' the same value. Only a double root, where kota1 equals kota2, can then score. This
-            ' copy has to come before the parse below, which reads TextBox3.
+            ' In single-root mode the right entry becomes a copy of the left, in the left's form
+            ' (whole number or fraction), so both sides check the same value. Only a double root,
+            ' where kota1 equals kota2, can then score. This copy has to come before the parse
+            ' below, which reads TextBox3.
             TextBox3.Text = TextBox5.Text
+            uekaib = uekai : kotafugob = kotafugoa : fukaib = fukai
+            TextBox9.Text = TextBox7.Text : TextBox8.Text = TextBox6.Text
         End If
 
         ' Entries are compared by value and the roots are swapped when the left entry is smaller,
         ' so kota1 always meets the larger entry. Because kota1 starts as the larger root, the
         ' student may type the roots in either order. Example: roots 5 and -2 typed as -2 and 5
-        ' swap kota1 to -2, so the left entry matches.
-        If Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
+        ' swap kota1 to -2, so the left entry matches. With a side in fraction entry the roots stay
+        ' as they are: a fraction never scores here, and the check after the marking still paints a
+        ' whole-number side that matches either root.
+        If uekai = 2 Or uekaib = 2 OrElse Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
         Else
             Dim kotahour As Integer
             kotahour = kota1
@@ -894,21 +904,22 @@ Public Class Form11
 
         PictureBox1.Image = canvasb
         PictureBox1.BringToFront()
-        ' Marks the problem graded so Button1 does not advance monsu again; reportmondai below
-        ' advances it.
+        ' Marks the problem graded so Button1 does not advance monsu again and Enter does not grade
+        ' it again; reportmondai below advances monsu.
         kaitohan = True 'なおした
+        han = False
         reportmondai()
+        gb.Dispose() : awenn.Dispose() : fnmoji4.Dispose() : fnmoji5.Dispose()
     End Sub
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han is set True only when a new problem is made and is cleared here, so Enter grades
-            ' once per problem. A second Enter just moves focus to Button1.
+            ' han is set True only when a new problem is made and is cleared once it is graded or
+            ' given up, so Enter grades once per problem. A later Enter just moves focus to Button1.
             If han = False Then
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -946,7 +957,6 @@ Public Class Form11
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -979,7 +989,6 @@ Public Class Form11
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -1049,7 +1058,6 @@ Public Class Form11
                 Button1.Focus()
                 Exit Sub
             End If
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -1119,7 +1127,6 @@ Public Class Form11
                 Exit Sub
             End If
 
-            han = False
             kurikaito()
         End If
         If e.KeyCode = Keys.Divide Then
@@ -1189,7 +1196,6 @@ Public Class Form11
                 Exit Sub
             End If
 
-            han = False
             kurikaito()
         End If
 
@@ -1407,7 +1413,7 @@ Public Class Form11
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
         End If
     End Sub
