@@ -58,6 +58,7 @@ Public Class Form51
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
         tokikata()
         ' Form53 opens only once a problem image exists. kaisetu records the viewing so that
         ' Button1 can advance monsu for an unanswered problem.
@@ -1053,6 +1054,9 @@ Public Class Form51
                 End If
             End If
         End If
+        ' The entry has passed every check that lets the learner fix it, so this problem can no
+        ' longer be graded by Enter.
+        han = False
         '片方間違い
         If han1 = False And han2 = False Then
             ' When both sides are wrong, each entry is also tested against the other root, and its
@@ -1203,13 +1207,12 @@ Public Class Form51
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han is set when a problem is shown and cleared by the first Enter, so a second Enter
-            ' moves to Button1 instead of checking the same problem again.
+            ' han is set when a problem is shown and cleared once it is graded or given up in the
+            ' solution view, so a later Enter moves to Button1 instead of checking it again.
             If han = False Then
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1246,7 +1249,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1276,7 +1278,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1343,7 +1344,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1408,7 +1408,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1473,7 +1472,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1696,7 +1694,7 @@ Public Class Form51
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
         End If
     End Sub

@@ -35,6 +35,31 @@ Public Class Applied1Tests
     End Sub
 
     ''' <summary>
+    ''' Enter in an answer box grades nothing once the problem was graded with 答え合わせ or given
+    ''' up in the worked solution.
+    ''' </summary>
+    <Fact>
+    Public Sub EnterAfterGradingOrSolutionGradesNothing()
+        Ui.Run(Sub()
+                   OpenAndAsk()
+                   Dim f = Forms.Form51
+                   Answer(f.kota1.ToString, f.kota2.ToString)
+                   Dim slot = f.monsu
+                   Ui.Press(f.TextBox5, Keys.Enter)
+                   Assert.Equal("1", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+                   Assert.Equal(slot, f.monsu)
+                   f.Button1.PerformClick()
+                   f.TextBox5.Text = f.kota1.ToString
+                   f.TextBox3.Text = f.kota2.ToString
+                   f.Button6.PerformClick()
+                   Ui.Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Each new kind is explained; others are answered to reach the next problem. The unit is
     ''' reopened from the menu before its sheet of 24 fills, so the sheet-full prompt never shows.
     ''' </summary>
