@@ -133,20 +133,21 @@ Public Class Form51
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' monsu is the log slot. reportmondai advances it after an answer. A problem only opened
+        ' in the solution view (kaisetu True, kaitohan False) is advanced here instead, before the
+        ' limit below is checked, so its logged image keeps its slot. kaisetu is cleared with it,
+        ' so after Form54 restarts the log the next click does not advance monsu again.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
+        kaisetu = False
         ' The log holds 24 problems (three columns of eight), so after that Form54 is shown
         ' instead of a new problem.
         If monsu > 24 Then
             Form54.Show()
             Form54.BringToFront()
         Else
-            ' monsu is the log slot. reportmondai advances it after an answer. A problem only
-            ' opened in the solution view (kaisetu True, kaitohan False) is advanced here instead,
-            ' so its logged image keeps its slot.
-            If kaitohan = False And kaisetu = True Then
-                monsu = monsu + 1
-            End If
             kaitohan = False
-            kaisetu = False
             p5 = True
             han = True
             Button2.Show()
