@@ -907,13 +907,14 @@ Public Class Form51
     Sub kurikaito()
         Dim iv As Single
         Dim han1, han2 As Boolean
-        ' TextBox5 must parse in every mode, because its value also decides the root order below.
-        ' With one root, TextBox3 is not checked here and is filled from TextBox5 further down.
-        If Single.TryParse(TextBox5.Text, iv) = False Then
+        ' An integer box is checked only while its side takes a whole number; in fraction entry
+        ' (uekai or uekaib 2) it is hidden and left empty. With one root, TextBox3 is not checked
+        ' here and is filled from the left side further down.
+        If uekai = 3 And Single.TryParse(TextBox5.Text, iv) = False Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         End If
-        If p5 = True Then
+        If p5 = True And uekaib = 3 Then
             If Single.TryParse(TextBox3.Text, iv) = False Then
                 MessageBox.Show("右の入力値が正しくありません")
                 Exit Sub
@@ -931,28 +932,33 @@ Public Class Form51
         Dim fnt2 As New Font("ＭＳ Ｐゴシック", 20)
         Dim fnt1 As New Font("Times New Roman", 40, FontStyle.Bold Or FontStyle.Italic)
         If p5 = False Then
-            If TextBox5.Text = "" Then
+            If uekai = 3 And TextBox5.Text = "" Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
             End If
         Else
-            If TextBox3.Text = "" Or TextBox5.Text = "" Then
+            If (uekaib = 3 And TextBox3.Text = "") Or (uekai = 3 And TextBox5.Text = "") Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
             End If
         End If
-        ' With a single root, the left entry is copied to the right so both sides are checked. The
-        ' one-root problems set kota1 equal to kota2, so one entry satisfies both.
+        ' With a single root, the left entry is copied to the right in the left's form (whole
+        ' number or fraction) so both sides are checked. The one-root problems set kota1 equal to
+        ' kota2, so one entry satisfies both.
         If p5 = False Then
             TextBox3.Text = TextBox5.Text
+            uekaib = uekai : kotafugob = kotafugoa : fukaib = fukai
+            TextBox9.Text = TextBox7.Text : TextBox8.Text = TextBox6.Text
         End If
         ' If the left entry is smaller than the right, kota1 and kota2 are swapped, so the larger
         ' root is expected on whichever side holds the larger entry. The roots may therefore be
         ' typed in either order. Example: roots 3 and -2 entered as -2 and 3 swap to kota1 = -2,
-        ' kota2 = 3, and both sides match.
-        If Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
+        ' kota2 = 3, and both sides match. With a side in fraction entry the roots stay as they
+        ' are: a fraction never scores here, and the check after the marking still paints a
+        ' whole-number side that matches either root.
+        If uekai = 2 Or uekaib = 2 OrElse Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
         Else
             Dim w As Integer = kota1
             kota1 = kota2
