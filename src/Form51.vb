@@ -708,6 +708,11 @@ Public Class Form51
                     End If
                     g1.DrawImage(bunvas, 20, 8, 490, 160)
             End Select
+            h.Dispose()
+            fnt2.Dispose()
+            cv.Dispose()
+            g1.Dispose()
+            bunpen.Dispose()
             PictureBox1.Image = mg1
             ' The hidden TextBox1, TextBox2 and TextBox4 get the expected values as text;
             ' kurikaito checks against the fields, not these boxes.
@@ -873,8 +878,11 @@ Public Class Form51
         If Not Form52.PictureBox1.Image Is Nothing Then
             Dim f As New Bitmap(Form52.PictureBox1.Image)
             g1.DrawImage(f, 0, 0, Form52.PictureBox1.Width, Form52.PictureBox1.Height)
+            f.Dispose()
         End If
         g1.DrawImage(cv, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        g1.Dispose()
+        cv.Dispose()
         Form52.PictureBox1.Image = canvasall '描いたものをPictureBox1に表示する
     End Sub
 
@@ -898,8 +906,11 @@ Public Class Form51
         If Not Form52.PictureBox1.Image Is Nothing Then
             Dim f As New Bitmap(Form52.PictureBox1.Image)
             g1.DrawImage(f, 0, 0, Form52.PictureBox1.Width, Form52.PictureBox1.Height)
+            f.Dispose()
         End If
         g1.DrawImage(cv, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        g1.Dispose()
+        cv.Dispose()
         Form52.PictureBox1.Image = canvasall '描いたものをPictureBox1に表示する
         monsu = monsu + 1
     End Sub
@@ -1204,6 +1215,10 @@ Public Class Form51
             g1.FillRectangle(Brushes.LightCyan, 720, 35, 150, 50)
             g1.DrawString(" (解は1つ)", fnt2, Brushes.Black, 720, 48)
         End If
+        g1.Dispose()
+        bunpen.Dispose()
+        fnt2.Dispose()
+        fnt1.Dispose()
         PictureBox1.Image = cv
         PictureBox1.BringToFront()
         ' kaitohan marks the problem as answered so Button1 does not advance monsu again;
