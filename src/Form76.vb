@@ -1,5 +1,5 @@
 Public Class Form76
-    Public Declare Function timeGetTime Lib "winmm.dll" () As Long
+    Public Declare Function timeGetTime Lib "winmm.dll" () As UInteger
 
     Public canvas As New Bitmap(700, 600)
     Public gg As Graphics = Graphics.FromImage(canvas)

@@ -3,10 +3,10 @@
    winmm.dll. */
 #include <time.h>
 
-/* Milliseconds from a monotonic clock. */
-long timeGetTime(void)
+/* Milliseconds from a monotonic clock, as a 32-bit DWORD that wraps like the Windows one. */
+unsigned int timeGetTime(void)
 {
     struct timespec t;
     clock_gettime(CLOCK_MONOTONIC, &t);
-    return t.tv_sec * 1000L + t.tv_nsec / 1000000L;
+    return (unsigned int)(t.tv_sec * 1000L + t.tv_nsec / 1000000L);
 }
