@@ -195,6 +195,8 @@ Public Class Form76
             s2 = "-" + (Math.Abs(b2) / 20).ToString
         End If
         If b2 = 0 Then s2 = "0"
+        ' With no x term, z1 is still 0 from the first line; "0" takes 30 px.
+        If b2 = 0 Then z1 = 30
         ggb.DrawString(s2, fnt, Brushes.Black, 110, 8)
         ggb.DrawString("のとき", fnt3, Brushes.Black, z1 + 120, 20)
         gg.DrawImage(bunvas, 10, 100, 450, 300)
