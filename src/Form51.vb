@@ -58,6 +58,7 @@ Public Class Form51
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
         tokikata()
         ' Form53 opens only once a problem image exists. kaisetu records the viewing so that
         ' Button1 can advance monsu for an unanswered problem.
@@ -132,20 +133,21 @@ Public Class Form51
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' monsu is the log slot. reportmondai advances it after an answer. A problem only opened
+        ' in the solution view (kaisetu True, kaitohan False) is advanced here instead, before the
+        ' limit below is checked, so its logged image keeps its slot. kaisetu is cleared with it,
+        ' so after Form54 restarts the log the next click does not advance monsu again.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
+        kaisetu = False
         ' The log holds 24 problems (three columns of eight), so after that Form54 is shown
         ' instead of a new problem.
         If monsu > 24 Then
             Form54.Show()
             Form54.BringToFront()
         Else
-            ' monsu is the log slot. reportmondai advances it after an answer. A problem only
-            ' opened in the solution view (kaisetu True, kaitohan False) is advanced here instead,
-            ' so its logged image keeps its slot.
-            If kaitohan = False And kaisetu = True Then
-                monsu = monsu + 1
-            End If
             kaitohan = False
-            kaisetu = False
             p5 = True
             han = True
             Button2.Show()
@@ -706,6 +708,11 @@ Public Class Form51
                     End If
                     g1.DrawImage(bunvas, 20, 8, 490, 160)
             End Select
+            h.Dispose()
+            fnt2.Dispose()
+            cv.Dispose()
+            g1.Dispose()
+            bunpen.Dispose()
             PictureBox1.Image = mg1
             ' The hidden TextBox1, TextBox2 and TextBox4 get the expected values as text;
             ' kurikaito checks against the fields, not these boxes.
@@ -871,8 +878,11 @@ Public Class Form51
         If Not Form52.PictureBox1.Image Is Nothing Then
             Dim f As New Bitmap(Form52.PictureBox1.Image)
             g1.DrawImage(f, 0, 0, Form52.PictureBox1.Width, Form52.PictureBox1.Height)
+            f.Dispose()
         End If
         g1.DrawImage(cv, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        g1.Dispose()
+        cv.Dispose()
         Form52.PictureBox1.Image = canvasall '描いたものをPictureBox1に表示する
     End Sub
 
@@ -896,8 +906,11 @@ Public Class Form51
         If Not Form52.PictureBox1.Image Is Nothing Then
             Dim f As New Bitmap(Form52.PictureBox1.Image)
             g1.DrawImage(f, 0, 0, Form52.PictureBox1.Width, Form52.PictureBox1.Height)
+            f.Dispose()
         End If
         g1.DrawImage(cv, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        g1.Dispose()
+        cv.Dispose()
         Form52.PictureBox1.Image = canvasall '描いたものをPictureBox1に表示する
         monsu = monsu + 1
     End Sub
@@ -905,13 +918,14 @@ Public Class Form51
     Sub kurikaito()
         Dim iv As Single
         Dim han1, han2 As Boolean
-        ' TextBox5 must parse in every mode, because its value also decides the root order below.
-        ' With one root, TextBox3 is not checked here and is filled from TextBox5 further down.
-        If Single.TryParse(TextBox5.Text, iv) = False Then
+        ' An integer box is checked only while its side takes a whole number; in fraction entry
+        ' (uekai or uekaib 2) it is hidden and left empty. With one root, TextBox3 is not checked
+        ' here and is filled from the left side further down.
+        If uekai = 3 And Single.TryParse(TextBox5.Text, iv) = False Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         End If
-        If p5 = True Then
+        If p5 = True And uekaib = 3 Then
             If Single.TryParse(TextBox3.Text, iv) = False Then
                 MessageBox.Show("右の入力値が正しくありません")
                 Exit Sub
@@ -929,28 +943,33 @@ Public Class Form51
         Dim fnt2 As New Font("ＭＳ Ｐゴシック", 20)
         Dim fnt1 As New Font("Times New Roman", 40, FontStyle.Bold Or FontStyle.Italic)
         If p5 = False Then
-            If TextBox5.Text = "" Then
+            If uekai = 3 And TextBox5.Text = "" Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
             End If
         Else
-            If TextBox3.Text = "" Or TextBox5.Text = "" Then
+            If (uekaib = 3 And TextBox3.Text = "") Or (uekai = 3 And TextBox5.Text = "") Then
                 Button1.Hide()
                 Button2.Show()
                 Exit Sub
             End If
         End If
-        ' With a single root, the left entry is copied to the right so both sides are checked. The
-        ' one-root problems set kota1 equal to kota2, so one entry satisfies both.
+        ' With a single root, the left entry is copied to the right in the left's form (whole
+        ' number or fraction) so both sides are checked. The one-root problems set kota1 equal to
+        ' kota2, so one entry satisfies both.
         If p5 = False Then
             TextBox3.Text = TextBox5.Text
+            uekaib = uekai : kotafugob = kotafugoa : fukaib = fukai
+            TextBox9.Text = TextBox7.Text : TextBox8.Text = TextBox6.Text
         End If
         ' If the left entry is smaller than the right, kota1 and kota2 are swapped, so the larger
         ' root is expected on whichever side holds the larger entry. The roots may therefore be
         ' typed in either order. Example: roots 3 and -2 entered as -2 and 3 swap to kota1 = -2,
-        ' kota2 = 3, and both sides match.
-        If Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
+        ' kota2 = 3, and both sides match. With a side in fraction entry the roots stay as they
+        ' are: a fraction never scores here, and the check after the marking still paints a
+        ' whole-number side that matches either root.
+        If uekai = 2 Or uekaib = 2 OrElse Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
         Else
             Dim w As Integer = kota1
             kota1 = kota2
@@ -1053,6 +1072,9 @@ Public Class Form51
                 End If
             End If
         End If
+        ' The entry has passed every check that lets the learner fix it, so this problem can no
+        ' longer be graded by Enter.
+        han = False
         '片方間違い
         If han1 = False And han2 = False Then
             ' When both sides are wrong, each entry is also tested against the other root, and its
@@ -1193,6 +1215,10 @@ Public Class Form51
             g1.FillRectangle(Brushes.LightCyan, 720, 35, 150, 50)
             g1.DrawString(" (解は1つ)", fnt2, Brushes.Black, 720, 48)
         End If
+        g1.Dispose()
+        bunpen.Dispose()
+        fnt2.Dispose()
+        fnt1.Dispose()
         PictureBox1.Image = cv
         PictureBox1.BringToFront()
         ' kaitohan marks the problem as answered so Button1 does not advance monsu again;
@@ -1203,13 +1229,12 @@ Public Class Form51
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han is set when a problem is shown and cleared by the first Enter, so a second Enter
-            ' moves to Button1 instead of checking the same problem again.
+            ' han is set when a problem is shown and cleared once it is graded or given up in the
+            ' solution view, so a later Enter moves to Button1 instead of checking it again.
             If han = False Then
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1246,7 +1271,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1276,7 +1300,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1343,7 +1366,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1408,7 +1430,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1473,7 +1494,6 @@ Public Class Form51
                 Button1.Focus()
                 Exit Sub
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1696,7 +1716,7 @@ Public Class Form51
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
         End If
     End Sub
