@@ -185,8 +185,8 @@ Partial Public Class Form31
             Dim ya1 As Integer
 
             ' Next(0, 6) picks the problem kind: 0 to 2 (half the time) give a general
-            ' discriminant, 3 to 4 (a third) a perfect square, and 5 (a sixth) a zero
-            ' discriminant.
+            ' discriminant (fa2 > 1, so the roots hold a root sign), 3 to 4 (a third) a perfect
+            ' square, and 5 (a sixth) a zero discriminant.
             Select Case rnd.Next(0, 6)
                 Case 0 To 2
                     moncase = 0
@@ -229,7 +229,7 @@ Partial Public Class Form31
                             End If
                         Next
                         fa2 = da2 / yaku / yaku
-                    Loop Until da2 >= 0 And da2 < 1000
+                    Loop Until da2 >= 0 And da2 < 1000 And fa2 > 1
                 Case 3 To 4
 
                     moncase = 1

@@ -154,4 +154,20 @@ Public Class Unit3Tests
                    Next
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub GeneralProblemsAskForRootAnswers()
+        Ui.Run(Sub()
+                   Open()
+                   Dim general = 0
+                   Ask(Function(p)
+                           If p.moncase = 0 Then
+                               Assert.True(p.da2s > 1)
+                               Assert.EndsWith("√" & p.da2s, p.kota1st)
+                               general += 1
+                           End If
+                           Return general = 60
+                       End Function)
+               End Sub)
+    End Sub
 End Class
