@@ -110,7 +110,9 @@ Partial Public Class Form31
                     If p5 = False Then
                         ' uekaib is not local. With one solution the right side is switched to the
                         ' single-value form for grading, and it stays switched after this call.
+                        ' gentencnt follows it, so the order test below reads the copied box.
                         uekaib = 3
+                        gentencnt = 0
                         TextBox3.Text = TextBox5.Text
                     End If
                 Case 2
@@ -120,6 +122,7 @@ Partial Public Class Form31
                             Button2.Show()
                             Exit Sub
                         End If
+                    Else
                         If TextBox9.Text = "" Or TextBox8.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -127,8 +130,10 @@ Partial Public Class Form31
                         End If
                     End If
                     If p5 = False Then
+                        ' The right fraction is a copy of the left one, its sign included.
                         TextBox9.Text = TextBox7.Text
                         TextBox8.Text = TextBox6.Text
+                        kotafugob = kotafugoa
                     End If
                 Case 3
                     If p5 = False Then
@@ -137,6 +142,7 @@ Partial Public Class Form31
                             Button2.Show()
                             Exit Sub
                         End If
+                    Else
                         If TextBox3.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -145,10 +151,12 @@ Partial Public Class Form31
                     End If
                     If p5 = False Then
                         ' uekaib is switched to the fraction form and stays that way after this
-                        ' call.
+                        ' call; gentencnt follows it, and the left fraction is copied with its sign.
                         uekaib = 2
+                        gentencnt = 2
                         TextBox9.Text = TextBox7.Text
                         TextBox8.Text = TextBox6.Text
+                        kotafugob = kotafugoa
                     End If
             End Select
 

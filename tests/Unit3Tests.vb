@@ -170,4 +170,44 @@ Public Class Unit3Tests
                        End Function)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub OneSolutionIsTakenFromTheLeftSideInEveryForm()
+        Ui.Run(Sub()
+                   Open()
+                   ' Left whole number, right side in fraction form.
+                   Dim f = Ask(Function(p) p.moncase = 2 And p.kota3 = 1)
+                   Dim right = CInt(f.Label8.Text)
+                   Press(f.TextBox3, Keys.Divide)
+                   f.Button7.PerformClick()
+                   f.TextBox5.Text = f.kota1.ToString
+                   Press(f.TextBox5, Keys.Enter)
+                   Assert.Equal(right + 1, CInt(f.Label8.Text))
+
+                   ' Both sides in fraction form, a negative root.
+                   f.Button1.PerformClick()
+                   f = Ask(Function(p) p.moncase = 2 And p.kota3 <> 1 And p.kota1 < 0)
+                   right = CInt(f.Label8.Text)
+                   f.Button5.PerformClick()
+                   f.Button4.PerformClick()
+                   Press(f.TextBox3, Keys.Divide)
+                   f.Button7.PerformClick()
+                   f.TextBox7.Text = Math.Abs(f.kota1).ToString
+                   f.TextBox6.Text = f.kota3.ToString
+                   Press(f.TextBox6, Keys.Enter)
+                   Assert.Equal(right + 1, CInt(f.Label8.Text))
+
+                   ' Left fraction, right whole number.
+                   f.Button1.PerformClick()
+                   f = Ask(Function(p) p.moncase = 2 And p.kota3 <> 1)
+                   right = CInt(f.Label8.Text)
+                   f.Button5.PerformClick()
+                   If f.kota1 < 0 Then Press(f.TextBox6, Keys.Subtract)
+                   f.Button7.PerformClick()
+                   f.TextBox7.Text = Math.Abs(f.kota1).ToString
+                   f.TextBox6.Text = f.kota3.ToString
+                   f.Button2.PerformClick()
+                   Assert.Equal(right + 1, CInt(f.Label8.Text))
+               End Sub)
+    End Sub
 End Class
