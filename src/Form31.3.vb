@@ -239,9 +239,9 @@ Partial Public Class Form31
 
                 ' The denominator text is compared as a number, so "04" matches kota3 = 4. A
                 ' denominator of 1 is never accepted, so a whole-number root has to be typed in
-                ' the single-value form. Int32.Parse accepts only integer text, so the numerator
-                ' must be a whole number.
-                If kota1 = Int32.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
+                ' the single-value form. A numerator with a fraction part never equals the whole
+                ' number kota1, so it is marked wrong.
+                If kota1 = Single.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
                     ketrue = True
                     Button1.Focus()
@@ -296,7 +296,7 @@ Partial Public Class Form31
                     Exit Sub
                 End If
                 ' Same rules as the left fraction, checked against kota2 and kota4.
-                If kota2 = Int32.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
+                If kota2 = Single.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
                     kebtrue = True
                     Button1.Focus()

@@ -210,4 +210,19 @@ Public Class Unit3Tests
                    Assert.Equal(right + 1, CInt(f.Label8.Text))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub DecimalNumeratorIsMarkedWrong()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form31
+                   f.Button5.PerformClick()
+                   f.TextBox7.Text = "1.5"
+                   f.TextBox6.Text = "2"
+                   f.TextBox3.Text = "1000"
+                   f.Button2.PerformClick()
+                   Assert.Equal("0", f.Label8.Text)
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
