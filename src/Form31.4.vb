@@ -86,14 +86,14 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            ' Clearing a filled TextBox16 or TextBox19 below raises its TextChanged, which moves
-            ' focus again.
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            ' Clearing a filled TextBox16 or TextBox19 raises its TextChanged, which moves focus
+            ' to TextBox15 or TextBox18, so TextBox5 takes the focus after the clearing.
+            TextBox5.Focus()
         End If
 
 
@@ -186,12 +186,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
 
         End If
@@ -252,12 +252,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
         End If
 
@@ -375,12 +375,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
         End If
 
@@ -451,12 +451,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
         End If
     End Sub
@@ -625,9 +625,9 @@ Partial Public Class Form31
             Label35.Height = 4
             Label35.Top = 100
             Label35.Left = 592 + ((TextBox18.Text.IndexOf("√") + 1) * 29 + 12 + pdis + ppho)
-            ' This subtracts from the current width rather than setting it, so each loss of focus
-            ' with a radical present applies pdis + ppho again.
-            TextBox19.Width = TextBox19.Width - pdis - ppho
+            ' The width is taken from the 224 that Button1_Click and the layout switches set, so
+            ' each loss of focus gives the same width.
+            TextBox19.Width = 224 - pdis - ppho
             TextBox19.Left = TextBox18.Text.Length * 29 + 592 + 40 + pdis + ppho
             ' With a radical the width adds 40 and sdis2 and subtracts the sign offsets. For "√5",
             ' no offsets, sdis2 = -5: 58 + 229 + 40 - 5 = 322.
@@ -705,12 +705,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
 
             Button7.Show()
             rootkai = True

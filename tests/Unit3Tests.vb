@@ -225,4 +225,28 @@ Public Class Unit3Tests
                    Assert.Equal("1", f.Label13.Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub RootBoxesKeepTheirWidthAndResetReturnsToTheLeftBox()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form31
+                   Press(f.TextBox5, Keys.K)
+                   Press(f.TextBox18, Keys.L)
+                   f.TextBox18.Text &= "3"
+                   Press(f.TextBox18, Keys.R)
+                   f.TextBox18.Text &= "5"
+                   Dim leave = GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   Dim width = f.TextBox19.Width
+                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   Assert.Equal(width, f.TextBox19.Width)
+
+                   Press(f.TextBox18, Keys.Add)
+                   f.TextBox19.Text &= "1"
+                   Press(f.TextBox19, Keys.K)
+                   Assert.Same(f.TextBox5, f.ActiveControl)
+               End Sub)
+    End Sub
 End Class
