@@ -23,6 +23,9 @@ Partial Public Class Form31
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        ' The problem is given up, so Enter in an answer box no longer grades it either.
+        han = False
+        hanc = False
         tokikata()
         ' Form33 is opened only once a problem has been drawn into PictureBox1. kaisetu records
         ' that the explanation was opened.

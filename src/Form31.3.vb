@@ -431,6 +431,10 @@ Partial Public Class Form31
                 End If
             End If
         End If
+        ' The entry has passed every check that sends it back, and it is graded, so Enter no
+        ' longer grades this problem.
+        han = False
+        hanc = False
 
         Dim p1, p2, p3, n1, c1, c2, p6, p7, p8, gap, maxline As Integer
         Dim t1, t2 As String

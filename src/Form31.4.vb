@@ -4,12 +4,11 @@ Partial Public Class Form31
     Private Sub TextBox15_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox15.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Enter with hanc False only moves focus to Button1 and skips the rest of the handler.
-            ' With hanc True the flag is cleared before kurikaito runs.
+            ' With hanc True kurikaito grades, and clears the flag once the entry is graded.
             If hanc = False Then
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -127,7 +126,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 ' After kurikaito the second-term field and its overline return to fixed
                 ' positions.
@@ -206,7 +204,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -274,7 +271,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
 
@@ -392,7 +388,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 TextBox19.Left = 518
                 Label36.Left = 630
@@ -786,14 +781,13 @@ Partial Public Class Form31
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
 
-        ' While han is False, Enter only moves focus to Button1, whose own Enter handler calls
-        ' kurikaito, so checking takes two presses. When han is set, one press checks and clears
-        ' han again.
+        ' While han is False (the problem is graded or given up), Enter only moves focus to
+        ' Button1. When han is set, one press checks; kurikaito clears han once the entry is
+        ' graded, so an entry it turns back can be fixed and checked with Enter again.
         If e.KeyCode = Keys.Enter Then
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -866,7 +860,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -928,7 +921,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1037,7 +1029,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1141,7 +1132,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1247,7 +1237,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If

@@ -249,4 +249,24 @@ Public Class Unit3Tests
                    Assert.Same(f.TextBox5, f.ActiveControl)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub GradedOrGivenUpProblemIsNotGradedAgainByEnter()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form31
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   f.Button2.PerformClick()
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+
+                   f.Button1.PerformClick()
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
