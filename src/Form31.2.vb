@@ -110,6 +110,14 @@ Partial Public Class Form31
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
+        ' The log counter moves on only when the previous problem's explanation was opened
+        ' while kaitohan was False. It moves before the limit below is checked.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
+
+        kaitohan = False
+        kaisetu = False
         ' At most 24 problems fit in the log grid. Beyond that, Form34 is shown instead of a new
         ' problem.
         If monsu > 24 Then
@@ -117,14 +125,6 @@ Partial Public Class Form31
             Form34.BringToFront()
         Else
 
-            ' The log counter moves on only when the previous problem's explanation was opened
-            ' while kaitohan was False.
-            If kaitohan = False And kaisetu = True Then
-                monsu = monsu + 1
-            End If
-
-            kaitohan = False
-            kaisetu = False
             p5 = True
 
             han = True
