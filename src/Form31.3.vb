@@ -281,10 +281,10 @@ Partial Public Class Form31
                     Else
                         g.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
                         ketrue = False
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form33.Show()
-                        Form33.Focus()
+                        If CheckBox1.Checked = True Then
+                            Form33.Show()
+                            Form33.Focus()
+                        End If
                     End If
                 End If
             End If
@@ -331,10 +331,10 @@ Partial Public Class Form31
                     Else
                         g.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
                         kebtrue = False
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form33.Show()
-                        Form33.Focus()
+                        If CheckBox1.Checked = True Then
+                            Form33.Show()
+                            Form33.Focus()
+                        End If
                     End If
                 End If
             End If
@@ -534,7 +534,7 @@ Partial Public Class Form31
             If uekaib = 2 And fukaib = 3 Then
                 p2 = TextBox9.TextLength
                 p3 = TextBox8.TextLength
-                g.DrawString("+", fnt, Brushes.Black, 500, 115)
+                g.DrawString("+", fnt, Brushes.Black, 780, 30)
                 g.DrawLine(pen, 825, 56, 835 + 27 * Math.Max(p2, p3), 56)
 
                 If p2 > p3 Then

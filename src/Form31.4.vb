@@ -38,12 +38,12 @@ Partial Public Class Form31
             TextBox15.Text = TextBox15.Text + "√"
             TextBox15.Select(TextBox15.Text.Length, 0)
             ' Overline width and left edge assume 29 px per character. For "√" with pdis = ppho =
-            ' 0: width = 200 - 29 + 12 = 183, left = 592 + 29 + 12 = 633. A leading "±" (ppho =
-            ' 25) adds 25 to both.
-            Label35.Width = 200 - TextBox15.Text.Length * 29 + 12 - pdis + ppho
+            ' 0: width = 200 - 29 + 12 = 183, left = 592 + 29 + 12 = 633. The sign offsets move
+            ' the left edge right and take as much off the width, as for TextBox18.
+            Label35.Width = 200 - TextBox15.Text.Length * 29 + 12 - pdis - ppho
             Label35.Height = 4
             Label35.Top = 129
-            Label35.Left = 592 + TextBox15.Text.Length * 29 + 12 - pdis + ppho
+            Label35.Left = 592 + TextBox15.Text.Length * 29 + 12 + pdis + ppho
             Label35.BringToFront()
         End If
         ' K resets the screen. The same block is repeated in each KeyDown handler, differing only
