@@ -532,6 +532,12 @@ Partial Public Class Form31
 
             kaitohan = False
             kaisetu = False
+            gg.Dispose()
+            ff.Dispose()
+            fntm.Dispose()
+            pent.Dispose()
+            fb.Dispose()
+            gb.Dispose()
         End If
 
 
@@ -651,11 +657,14 @@ Partial Public Class Form31
         If Form32.PictureBox1.Image IsNot Nothing Then
             Dim gon As New Bitmap(Form32.PictureBox1.Image)
             gz.DrawImage(gon, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
+            gon.Dispose()
         End If
 
         ' Each cell is 240 by 60 pixels, and the thumbnail is drawn at 200 by 55 so a margin is
         ' left between cells.
         gz.DrawImage(fb, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gz.Dispose()
+        fb.Dispose()
 
         Form32.PictureBox1.Image = canvasall
     End Sub
@@ -676,9 +685,12 @@ Partial Public Class Form31
         If Form32.PictureBox1.Image IsNot Nothing Then
             Dim gon As New Bitmap(Form32.PictureBox1.Image)
             gz.DrawImage(gon, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
+            gon.Dispose()
         End If
 
         gz.DrawImage(fb, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gz.Dispose()
+        fb.Dispose()
 
         Form32.PictureBox1.Image = canvasall
 

@@ -928,6 +928,10 @@ Partial Public Class Form31
         ' runs only after an answer was marked.
         kaitohan = True
         reportmondai()
+        g.Dispose()
+        pen.Dispose()
+        fnt2.Dispose()
+        font.Dispose()
 
     End Sub
 End Class
