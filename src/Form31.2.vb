@@ -23,6 +23,9 @@ Partial Public Class Form31
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        ' The problem is given up, so Enter in an answer box no longer grades it either.
+        han = False
+        hanc = False
         tokikata()
         ' Form33 is opened only once a problem has been drawn into PictureBox1. kaisetu records
         ' that the explanation was opened.
@@ -107,6 +110,14 @@ Partial Public Class Form31
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
+        ' The log counter moves on only when the previous problem's explanation was opened
+        ' while kaitohan was False. It moves before the limit below is checked.
+        If kaitohan = False And kaisetu = True Then
+            monsu = monsu + 1
+        End If
+
+        kaitohan = False
+        kaisetu = False
         ' At most 24 problems fit in the log grid. Beyond that, Form34 is shown instead of a new
         ' problem.
         If monsu > 24 Then
@@ -114,14 +125,6 @@ Partial Public Class Form31
             Form34.BringToFront()
         Else
 
-            ' The log counter moves on only when the previous problem's explanation was opened
-            ' while kaitohan was False.
-            If kaitohan = False And kaisetu = True Then
-                monsu = monsu + 1
-            End If
-
-            kaitohan = False
-            kaisetu = False
             p5 = True
 
             han = True
@@ -185,8 +188,8 @@ Partial Public Class Form31
             Dim ya1 As Integer
 
             ' Next(0, 6) picks the problem kind: 0 to 2 (half the time) give a general
-            ' discriminant, 3 to 4 (a third) a perfect square, and 5 (a sixth) a zero
-            ' discriminant.
+            ' discriminant (fa2 > 1, so the roots hold a root sign), 3 to 4 (a third) a perfect
+            ' square, and 5 (a sixth) a zero discriminant.
             Select Case rnd.Next(0, 6)
                 Case 0 To 2
                     moncase = 0
@@ -229,7 +232,7 @@ Partial Public Class Form31
                             End If
                         Next
                         fa2 = da2 / yaku / yaku
-                    Loop Until da2 >= 0 And da2 < 1000
+                    Loop Until da2 >= 0 And da2 < 1000 And fa2 > 1
                 Case 3 To 4
 
                     moncase = 1
@@ -529,6 +532,12 @@ Partial Public Class Form31
 
             kaitohan = False
             kaisetu = False
+            gg.Dispose()
+            ff.Dispose()
+            fntm.Dispose()
+            pent.Dispose()
+            fb.Dispose()
+            gb.Dispose()
         End If
 
 
@@ -648,11 +657,14 @@ Partial Public Class Form31
         If Form32.PictureBox1.Image IsNot Nothing Then
             Dim gon As New Bitmap(Form32.PictureBox1.Image)
             gz.DrawImage(gon, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
+            gon.Dispose()
         End If
 
         ' Each cell is 240 by 60 pixels, and the thumbnail is drawn at 200 by 55 so a margin is
         ' left between cells.
         gz.DrawImage(fb, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gz.Dispose()
+        fb.Dispose()
 
         Form32.PictureBox1.Image = canvasall
     End Sub
@@ -673,9 +685,12 @@ Partial Public Class Form31
         If Form32.PictureBox1.Image IsNot Nothing Then
             Dim gon As New Bitmap(Form32.PictureBox1.Image)
             gz.DrawImage(gon, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
+            gon.Dispose()
         End If
 
         gz.DrawImage(fb, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gz.Dispose()
+        fb.Dispose()
 
         Form32.PictureBox1.Image = canvasall
 

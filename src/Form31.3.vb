@@ -110,7 +110,9 @@ Partial Public Class Form31
                     If p5 = False Then
                         ' uekaib is not local. With one solution the right side is switched to the
                         ' single-value form for grading, and it stays switched after this call.
+                        ' gentencnt follows it, so the order test below reads the copied box.
                         uekaib = 3
+                        gentencnt = 0
                         TextBox3.Text = TextBox5.Text
                     End If
                 Case 2
@@ -120,6 +122,7 @@ Partial Public Class Form31
                             Button2.Show()
                             Exit Sub
                         End If
+                    Else
                         If TextBox9.Text = "" Or TextBox8.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -127,8 +130,10 @@ Partial Public Class Form31
                         End If
                     End If
                     If p5 = False Then
+                        ' The right fraction is a copy of the left one, its sign included.
                         TextBox9.Text = TextBox7.Text
                         TextBox8.Text = TextBox6.Text
+                        kotafugob = kotafugoa
                     End If
                 Case 3
                     If p5 = False Then
@@ -137,6 +142,7 @@ Partial Public Class Form31
                             Button2.Show()
                             Exit Sub
                         End If
+                    Else
                         If TextBox3.Text = "" Or TextBox7.Text = "" Or TextBox6.Text = "" Then
                             Button1.Hide()
                             Button2.Show()
@@ -145,10 +151,12 @@ Partial Public Class Form31
                     End If
                     If p5 = False Then
                         ' uekaib is switched to the fraction form and stays that way after this
-                        ' call.
+                        ' call; gentencnt follows it, and the left fraction is copied with its sign.
                         uekaib = 2
+                        gentencnt = 2
                         TextBox9.Text = TextBox7.Text
                         TextBox8.Text = TextBox6.Text
+                        kotafugob = kotafugoa
                     End If
             End Select
 
@@ -231,9 +239,9 @@ Partial Public Class Form31
 
                 ' The denominator text is compared as a number, so "04" matches kota3 = 4. A
                 ' denominator of 1 is never accepted, so a whole-number root has to be typed in
-                ' the single-value form. Int32.Parse accepts only integer text, so the numerator
-                ' must be a whole number.
-                If kota1 = Int32.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
+                ' the single-value form. A numerator with a fraction part never equals the whole
+                ' number kota1, so it is marked wrong.
+                If kota1 = Single.Parse(TextBox7.Text) * kotafugoa And kota3 = TextBox6.Text And TextBox6.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
                     ketrue = True
                     Button1.Focus()
@@ -273,10 +281,10 @@ Partial Public Class Form31
                     Else
                         g.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
                         ketrue = False
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form33.Show()
-                        Form33.Focus()
+                        If CheckBox1.Checked = True Then
+                            Form33.Show()
+                            Form33.Focus()
+                        End If
                     End If
                 End If
             End If
@@ -288,7 +296,7 @@ Partial Public Class Form31
                     Exit Sub
                 End If
                 ' Same rules as the left fraction, checked against kota2 and kota4.
-                If kota2 = Int32.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
+                If kota2 = Single.Parse(TextBox9.Text) * kotafugob And kota4 = TextBox8.Text And TextBox8.Text <> 1 Then
                     g.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
                     kebtrue = True
                     Button1.Focus()
@@ -323,10 +331,10 @@ Partial Public Class Form31
                     Else
                         g.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
                         kebtrue = False
-                    End If
-                    If CheckBox1.Checked = True Then
-                        Form33.Show()
-                        Form33.Focus()
+                        If CheckBox1.Checked = True Then
+                            Form33.Show()
+                            Form33.Focus()
+                        End If
                     End If
                 End If
             End If
@@ -423,6 +431,10 @@ Partial Public Class Form31
                 End If
             End If
         End If
+        ' The entry has passed every check that sends it back, and it is graded, so Enter no
+        ' longer grades this problem.
+        han = False
+        hanc = False
 
         Dim p1, p2, p3, n1, c1, c2, p6, p7, p8, gap, maxline As Integer
         Dim t1, t2 As String
@@ -522,7 +534,7 @@ Partial Public Class Form31
             If uekaib = 2 And fukaib = 3 Then
                 p2 = TextBox9.TextLength
                 p3 = TextBox8.TextLength
-                g.DrawString("+", fnt, Brushes.Black, 500, 115)
+                g.DrawString("+", fnt, Brushes.Black, 780, 30)
                 g.DrawLine(pen, 825, 56, 835 + 27 * Math.Max(p2, p3), 56)
 
                 If p2 > p3 Then
@@ -916,6 +928,10 @@ Partial Public Class Form31
         ' runs only after an answer was marked.
         kaitohan = True
         reportmondai()
+        g.Dispose()
+        pen.Dispose()
+        fnt2.Dispose()
+        font.Dispose()
 
     End Sub
 End Class

@@ -4,12 +4,11 @@ Partial Public Class Form31
     Private Sub TextBox15_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox15.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Enter with hanc False only moves focus to Button1 and skips the rest of the handler.
-            ' With hanc True the flag is cleared before kurikaito runs.
+            ' With hanc True kurikaito grades, and clears the flag once the entry is graded.
             If hanc = False Then
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -39,12 +38,12 @@ Partial Public Class Form31
             TextBox15.Text = TextBox15.Text + "√"
             TextBox15.Select(TextBox15.Text.Length, 0)
             ' Overline width and left edge assume 29 px per character. For "√" with pdis = ppho =
-            ' 0: width = 200 - 29 + 12 = 183, left = 592 + 29 + 12 = 633. A leading "±" (ppho =
-            ' 25) adds 25 to both.
-            Label35.Width = 200 - TextBox15.Text.Length * 29 + 12 - pdis + ppho
+            ' 0: width = 200 - 29 + 12 = 183, left = 592 + 29 + 12 = 633. The sign offsets move
+            ' the left edge right and take as much off the width, as for TextBox18.
+            Label35.Width = 200 - TextBox15.Text.Length * 29 + 12 - pdis - ppho
             Label35.Height = 4
             Label35.Top = 129
-            Label35.Left = 592 + TextBox15.Text.Length * 29 + 12 - pdis + ppho
+            Label35.Left = 592 + TextBox15.Text.Length * 29 + 12 + pdis + ppho
             Label35.BringToFront()
         End If
         ' K resets the screen. The same block is repeated in each KeyDown handler, differing only
@@ -86,14 +85,14 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            ' Clearing a filled TextBox16 or TextBox19 below raises its TextChanged, which moves
-            ' focus again.
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            ' Clearing a filled TextBox16 or TextBox19 raises its TextChanged, which moves focus
+            ' to TextBox15 or TextBox18, so TextBox5 takes the focus after the clearing.
+            TextBox5.Focus()
         End If
 
 
@@ -127,7 +126,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 ' After kurikaito the second-term field and its overline return to fixed
                 ' positions.
@@ -186,12 +184,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
 
         End If
@@ -206,7 +204,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
         End If
@@ -252,12 +249,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
         End If
 
@@ -274,7 +271,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
             End If
 
@@ -375,12 +371,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
         End If
 
@@ -392,7 +388,6 @@ Partial Public Class Form31
                 Button1.Focus()
                 Exit Sub
             Else
-                hanc = False
                 kurikaito()
                 TextBox19.Left = 518
                 Label36.Left = 630
@@ -451,12 +446,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
             Button7.Show()
         End If
     End Sub
@@ -625,9 +620,9 @@ Partial Public Class Form31
             Label35.Height = 4
             Label35.Top = 100
             Label35.Left = 592 + ((TextBox18.Text.IndexOf("√") + 1) * 29 + 12 + pdis + ppho)
-            ' This subtracts from the current width rather than setting it, so each loss of focus
-            ' with a radical present applies pdis + ppho again.
-            TextBox19.Width = TextBox19.Width - pdis - ppho
+            ' The width is taken from the 224 that Button1_Click and the layout switches set, so
+            ' each loss of focus gives the same width.
+            TextBox19.Width = 224 - pdis - ppho
             TextBox19.Left = TextBox18.Text.Length * 29 + 592 + 40 + pdis + ppho
             ' With a radical the width adds 40 and sdis2 and subtracts the sign offsets. For "√5",
             ' no offsets, sdis2 = -5: 58 + 229 + 40 - 5 = 322.
@@ -705,12 +700,12 @@ Partial Public Class Form31
             Label14.BringToFront()
             TextBox5.BringToFront()
             TextBox3.BringToFront()
-            TextBox5.Focus()
             TextBox15.Text = ""
             TextBox16.Text = ""
             TextBox17.Text = ""
             TextBox18.Text = ""
             TextBox19.Text = ""
+            TextBox5.Focus()
 
             Button7.Show()
             rootkai = True
@@ -786,14 +781,13 @@ Partial Public Class Form31
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
 
-        ' While han is False, Enter only moves focus to Button1, whose own Enter handler calls
-        ' kurikaito, so checking takes two presses. When han is set, one press checks and clears
-        ' han again.
+        ' While han is False (the problem is graded or given up), Enter only moves focus to
+        ' Button1. When han is set, one press checks; kurikaito clears han once the entry is
+        ' graded, so an entry it turns back can be fixed and checked with Enter again.
         If e.KeyCode = Keys.Enter Then
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -866,7 +860,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -928,7 +921,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1037,7 +1029,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1141,7 +1132,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1247,7 +1237,6 @@ Partial Public Class Form31
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If

@@ -154,4 +154,119 @@ Public Class Unit3Tests
                    Next
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub GeneralProblemsAskForRootAnswers()
+        Ui.Run(Sub()
+                   Open()
+                   Dim general = 0
+                   Ask(Function(p)
+                           If p.moncase = 0 Then
+                               Assert.True(p.da2s > 1)
+                               Assert.EndsWith("√" & p.da2s, p.kota1st)
+                               general += 1
+                           End If
+                           Return general = 60
+                       End Function)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OneSolutionIsTakenFromTheLeftSideInEveryForm()
+        Ui.Run(Sub()
+                   Open()
+                   ' Left whole number, right side in fraction form.
+                   Dim f = Ask(Function(p) p.moncase = 2 And p.kota3 = 1)
+                   Dim right = CInt(f.Label8.Text)
+                   Press(f.TextBox3, Keys.Divide)
+                   f.Button7.PerformClick()
+                   f.TextBox5.Text = f.kota1.ToString
+                   Press(f.TextBox5, Keys.Enter)
+                   Assert.Equal(right + 1, CInt(f.Label8.Text))
+
+                   ' Both sides in fraction form, a negative root.
+                   f.Button1.PerformClick()
+                   f = Ask(Function(p) p.moncase = 2 And p.kota3 <> 1 And p.kota1 < 0)
+                   right = CInt(f.Label8.Text)
+                   f.Button5.PerformClick()
+                   f.Button4.PerformClick()
+                   Press(f.TextBox3, Keys.Divide)
+                   f.Button7.PerformClick()
+                   f.TextBox7.Text = Math.Abs(f.kota1).ToString
+                   f.TextBox6.Text = f.kota3.ToString
+                   Press(f.TextBox6, Keys.Enter)
+                   Assert.Equal(right + 1, CInt(f.Label8.Text))
+
+                   ' Left fraction, right whole number.
+                   f.Button1.PerformClick()
+                   f = Ask(Function(p) p.moncase = 2 And p.kota3 <> 1)
+                   right = CInt(f.Label8.Text)
+                   f.Button5.PerformClick()
+                   If f.kota1 < 0 Then Press(f.TextBox6, Keys.Subtract)
+                   f.Button7.PerformClick()
+                   f.TextBox7.Text = Math.Abs(f.kota1).ToString
+                   f.TextBox6.Text = f.kota3.ToString
+                   f.Button2.PerformClick()
+                   Assert.Equal(right + 1, CInt(f.Label8.Text))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DecimalNumeratorIsMarkedWrong()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form31
+                   f.Button5.PerformClick()
+                   f.TextBox7.Text = "1.5"
+                   f.TextBox6.Text = "2"
+                   f.TextBox3.Text = "1000"
+                   f.Button2.PerformClick()
+                   Assert.Equal("0", f.Label8.Text)
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RootBoxesKeepTheirWidthAndResetReturnsToTheLeftBox()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form31
+                   Press(f.TextBox5, Keys.K)
+                   Press(f.TextBox18, Keys.L)
+                   f.TextBox18.Text &= "3"
+                   Press(f.TextBox18, Keys.R)
+                   f.TextBox18.Text &= "5"
+                   Dim leave = GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   Dim width = f.TextBox19.Width
+                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   Assert.Equal(width, f.TextBox19.Width)
+
+                   Press(f.TextBox18, Keys.Add)
+                   f.TextBox19.Text &= "1"
+                   Press(f.TextBox19, Keys.K)
+                   Assert.Same(f.TextBox5, f.ActiveControl)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GradedOrGivenUpProblemIsNotGradedAgainByEnter()
+        Ui.Run(Sub()
+                   Open()
+                   Dim f = Forms.Form31
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   f.Button2.PerformClick()
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+
+                   f.Button1.PerformClick()
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = "1000"
+                   f.TextBox3.Text = "1000"
+                   Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
