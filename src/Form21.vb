@@ -565,9 +565,13 @@ Public Class Form21
                 Button2.Show() : Exit Sub
             End If
         End If
-        ' In one-root mode the left entry is copied to the right box, so both sides are checked
-        ' against the double root.
-        If p5 = False Then TextBox3.Text = TextBox5.Text
+        ' In one-root mode the left entry is copied to the right side in the left's form (whole
+        ' number or fraction), so both sides are checked against the double root.
+        If p5 = False Then
+            TextBox3.Text = TextBox5.Text
+            uekaib = uekai : kotafugob = kotafugoa : fukaib = fukai
+            TextBox9.Text = TextBox7.Text : TextBox8.Text = TextBox6.Text
+        End If
         ' kota1 starts as the larger root. If the left entry is smaller than the right, the two
         ' roots are swapped, so each box is compared with the root the learner seems to mean. For
         ' example, with roots 3 and -2, typing -2 on the left and 3 on the right makes kota1 = -2.

@@ -111,18 +111,19 @@ Partial Public Class Form71
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' monsu picks the record cell and advances only when the explanation was opened and
-        ' kaitohan is still False. Otherwise the next problem is drawn over the same cell.
+        ' kaitohan is still False. Otherwise the next problem is drawn over the same cell. Both
+        ' flags are cleared with it, so after Form74 restarts the sheet it does not advance again.
         If kaitohan = False And kaisetu = True Then
             monsu = monsu + 1
         End If
+        kaitohan = False
+        kaisetu = False
         ' The record sheet holds three columns of eight, so a 25th problem would have no cell.
         If monsu > 24 Then
             Form74.Show()
             Form74.BringToFront()
             Exit Sub
         End If
-        kaitohan = False
-        kaisetu = False
         p5 = True
         han = True
         hanc = True
