@@ -96,12 +96,13 @@ Public Class Form61
         End If
     End Sub
     ''' <summary>
-    ''' Opening the guide hides the check button, so the problem can no longer be graded. kaisetu
-    ''' then makes the next problem advance monsu and keep this problem's slot.
+    ''' Opening the guide hides the check button and clears han, so the problem can no longer be
+    ''' graded. kaisetu then makes the next problem advance monsu and keep this problem's slot.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
         tokikata()
         ' Nothing is opened before the first problem is drawn.
         If PictureBox1.Image Is Nothing Then Exit Sub
@@ -729,6 +730,9 @@ Public Class Form61
                     Exit Sub
                 End If
             End If
+            ' The entry has passed every check that lets the learner fix it and try again, so
+            ' from here on the problem is graded and Enter no longer grades it.
+            han = False
             Dim tje As Boolean
             Dim tjf As Boolean
             If p5 = False Then
@@ -1005,12 +1009,12 @@ Public Class Form61
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han stays True only until the first grading of a problem. After that, Enter moves
-            ' focus to the next-problem button instead of grading again.
+            ' han stays True until the problem is graded or its guide is opened (kurikaito and
+            ' Button6 clear it). After that, Enter moves focus to the next-problem button instead
+            ' of grading again.
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1038,7 +1042,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1063,7 +1066,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1128,7 +1130,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1188,7 +1189,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1248,7 +1248,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1453,7 +1452,7 @@ Public Class Form61
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
         End If
     End Sub

@@ -126,4 +126,27 @@ Public Class Applied2Tests
                    Assert.Equal("1", Forms.Form61.Label8.Text)
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' A problem graded by 答え合わせ, or given up through 解き方, is not graded again by Enter in
+    ''' an answer box.
+    ''' </summary>
+    <Fact>
+    Public Sub EnterGradesNoProblemTwice()
+        Ui.Run(Sub()
+                   AskUntil(Function(u) u.moncase <> 2)
+                   Dim f = Forms.Form61
+                   Answer(f.fa1.ToString, f.fa2.ToString)
+                   Ui.Press(f.TextBox5, Keys.Enter)
+                   Assert.Equal("1", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+                   f.Button1.PerformClick()
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = f.fa1.ToString
+                   f.TextBox3.Text = f.fa2.ToString
+                   Ui.Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+               End Sub)
+    End Sub
 End Class
