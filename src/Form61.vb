@@ -169,6 +169,8 @@ Public Class Form61
         End If
     End Sub
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        ' Nothing is graded before the first problem is drawn.
+        If PictureBox1.Image Is Nothing Then Exit Sub
         kurikaito()
     End Sub
 

@@ -149,4 +149,15 @@ Public Class Applied2Tests
                    Assert.Equal("0", f.Label13.Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button5.PerformClick()
+                   Answer("1", "2")
+                   Assert.Equal("0", Forms.Form61.Label8.Text)
+                   Assert.Equal("0", Forms.Form61.Label13.Text)
+               End Sub)
+    End Sub
 End Class
