@@ -720,7 +720,7 @@ Public Class Form61
             Dim fnt20 As New Font("ＭＳ Ｐゴシック", 20)
             Dim fnmoji As New Font("Times New Roman", 40, FontStyle.Bold Or FontStyle.Italic)
             If p5 = False Then
-                If TextBox5.Text = "" Then
+                If uekai = 3 And TextBox5.Text = "" Then
                     Button1.Hide()
                     Button2.Show()
                     Exit Sub
@@ -738,9 +738,14 @@ Public Class Form61
             Dim tje As Boolean
             Dim tjf As Boolean
             If p5 = False Then
-                ' In single-root mode the one entry is copied to the right box. It is then graded
-                ' against both kota1 and kota2, so it scores only when both roots equal it.
+                ' In single-root mode the one entry, integer or fraction, is copied to the right
+                ' side with its entry mode and sign. It is then graded against both kota1/kota3
+                ' and kota2/kota4, so it scores only when both roots equal it.
                 TextBox3.Text = TextBox5.Text
+                TextBox9.Text = TextBox7.Text
+                TextBox8.Text = TextBox6.Text
+                uekaib = uekai
+                kotafugob = kotafugoa
                 tx3 = tx5
             End If
             ' The roots may be typed in either order. kota1/kota3 holds the larger root from
@@ -994,8 +999,8 @@ Public Class Form61
                     mong.DrawString(TextBox8.Text, fnt, Brushes.Black, 822, 52)
                 End If
             End If
-            ' This covers the right-hand cell of the record with a one-root note, hiding the
-            ' copied TextBox3 value drawn there.
+            ' This covers the right-hand cell of the record with a one-root note, over the copied
+            ' answer drawn there (a copied fraction still shows above and below the note).
             If p5 = False Then
                 mong.FillRectangle(Brushes.LightCyan, 720, 35, 150, 50)
                 mong.DrawString(" (解は1つ)", fnt20, Brushes.Black, 720, 48)

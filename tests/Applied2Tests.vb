@@ -160,4 +160,20 @@ Public Class Applied2Tests
                    Assert.Equal("0", Forms.Form61.Label13.Text)
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' A double root that is a fraction is entered once, through 解1個 and 分数.
+    ''' </summary>
+    <Fact>
+    Public Sub OneFractionRootIsGraded()
+        Ui.Run(Sub()
+                   AskUntil(Function(u) u.moncase = 2 AndAlso u.fa1 = u.fa2 AndAlso u.fa1 Mod u.ba1 <> 0)
+                   Dim f = Forms.Form61
+                   Dim g = Gcd(f.fa1, f.ba1)
+                   f.Button7.PerformClick()
+                   Fraction(True, f.fa1 / g, f.ba1 / g)
+                   f.Button2.PerformClick()
+                   Assert.Equal("1", f.Label8.Text)
+               End Sub)
+    End Sub
 End Class
