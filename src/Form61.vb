@@ -176,19 +176,19 @@ Public Class Form61
 
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' monsu is the record slot. reportmondai advances it after grading, and this line
+        ' advances it when the last problem was not graded but its guide was opened. A problem
+        ' that was neither graded nor explained leaves monsu alone, so the next problem
+        ' overwrites its slot.
+        If kaitohan = False And kaisetu Then monsu += 1
+        kaitohan = False
+        kaisetu = False
         ' The record sheet has 24 slots, 3 columns of 8. Once they are used, Form64 is shown
         ' instead of a new problem.
         If monsu > 24 Then
             Form64.Show()
             Form64.BringToFront()
         Else
-            ' monsu is the record slot. reportmondai advances it after grading, and this line
-            ' advances it when the last problem was not graded but its guide was opened. A problem
-            ' that was neither graded nor explained leaves monsu alone, so the next problem
-            ' overwrites its slot.
-            If kaitohan = False And kaisetu Then monsu += 1
-            kaitohan = False
-            kaisetu = False
             p5 = True
             han = True
             Button2.Show()
