@@ -370,7 +370,7 @@ Public Class Form61
                     ggb.DrawString("2", fntsisu, Brushes.Black, 50 + sdis1 + sdis2, 23)
                     ' With no middle term, only the constant and "=0" follow the square.
                     If da1 = 0 Then
-                        ggb.DrawString(d2 & "=0", fnt, Brushes.Black, 70 + sdis1 * 2 + sdis2, 23)
+                        ggb.DrawString(d2 & "=0", fnt, Brushes.Black, 70 + sdis1 + sdis2, 23)
                     Else
                         ggb.DrawString(d1 & "(", fnt, Brushes.Black, 70 + sdis1 + sdis2, 23)
                         sdis3 = d1.Length * 30 + 10

@@ -102,6 +102,8 @@ Public Class Form63
         Dim kuku, aka, kuta, kuta2, watasi1, watasi2 As Integer
         Dim fa1, fa2, magai, gada, acc As String
 
+        ' The canvas is whitened first, so no row of an earlier solution is left beside this one.
+        gg.FillRectangle(Brushes.White, 0, 0, 1000, 400)
         Select Case moncase 'どの問題の解説をするかによって異なってくるのであらかじめ指定しておく。
             Case 0
                 '・因数分解の問題で実際に隠されている方の式を表示する
@@ -185,6 +187,8 @@ Public Class Form63
                     gada = (gf1 * gf2).ToString
 
                 End If
+                ' A zero product leaves no constant, as in case 5.
+                If gf1 * gf2 = 0 Then gada = ""
                 ' When the roots cancel, the x term is left out entirely.
                 If gf1 + gf2 = 0 Then
                     ggb.DrawString(gada & "=0", fnt, Brushes.Black, iii + 50, 25)
@@ -404,7 +408,7 @@ Public Class Form63
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 文字数 + 50, 23)
                 If gd1 = 0 Then
 
-                    ggb.DrawString(gf6 & "=0", fnt, Brushes.Black, iii * 2 + 文字数 + 70, 23)
+                    ggb.DrawString(gf6 & "=0", fnt, Brushes.Black, iii + 文字数 + 70, 23)
                 Else
                     ggb.DrawString(gf5 & "(", fnt, Brushes.Black, iii + 文字数 + 70, 23)
                     gata = (gf5).Length * 30 + 10
