@@ -564,6 +564,11 @@ Public Class Form61
             If kaitohan = False And kaisetu Then monsu += 1
             kaitohan = False
             kaisetu = False
+            fcg.Dispose()
+            fnm11.Dispose()
+            fcanvas11.Dispose()
+            fcgg.Dispose()
+            fpen.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -658,11 +663,14 @@ Public Class Form61
         If Form62.PictureBox1.Image IsNot Nothing Then
             Dim kasaneruga As New Bitmap(Form62.PictureBox1.Image)
             mong.DrawImage(kasaneruga, 0, 0, Form62.PictureBox1.Width, Form62.PictureBox1.Height)
+            kasaneruga.Dispose()
         End If
         ' The ungraded problem goes into its slot now. reportmondai later draws the graded image
         ' over the same slot.
         mong.DrawImage(monpic, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         Form62.PictureBox1.Image = canvasall
+        monpic.Dispose()
+        mong.Dispose()
     End Sub
     ''' <summary>
     ''' This uses the same placement as monde but with the graded image, then moves on to the next
@@ -679,9 +687,12 @@ Public Class Form61
         If Form62.PictureBox1.Image IsNot Nothing Then
             Dim kasaneruga As New Bitmap(Form62.PictureBox1.Image)
             mong.DrawImage(kasaneruga, 0, 0, Form62.PictureBox1.Width, Form62.PictureBox1.Height)
+            kasaneruga.Dispose()
         End If
         mong.DrawImage(monpic, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         Form62.PictureBox1.Image = canvasall
+        monpic.Dispose()
+        mong.Dispose()
         monsu += 1
     End Sub
 
@@ -1011,6 +1022,10 @@ Public Class Form61
             ' a second time. reportmondai advances it itself.
             kaitohan = True
             reportmondai()
+            mong.Dispose()
+            tpen.Dispose()
+            fnt20.Dispose()
+            fnmoji.Dispose()
         End If
     End Sub
 

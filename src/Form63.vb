@@ -68,6 +68,7 @@ Public Class Form63
         ' 217 px.
         g13.DrawImage(ff13, 0, 0, 400, 80)
         PictureBox2.Image = img13
+        ff13.Dispose()
     End Sub
 
     ''' <summary>
