@@ -176,4 +176,29 @@ Public Class Applied2Tests
                    Assert.Equal("1", f.Label8.Text)
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' (x+b)² = -(x+b) moves over as (x+b)² + (x+b) = 0, so row 2 of 解き方確認 shows the "+" bar
+    ''' just after the exponent.
+    ''' </summary>
+    <Fact>
+    Public Sub KindOneGuideKeepsPlusOfMovedOne()
+        Ui.Run(Sub()
+                   AskUntil(Function(u) u.moncase = 1 AndAlso u.da1 = -1)
+                   Dim f = Forms.Form61
+                   f.Button6.PerformClick()
+                   Forms.Form63.Button1.PerformClick()
+                   Dim b As New Bitmap(Forms.Form63.PictureBox1.Image)
+                   Dim x0 = (150 + f.b1.Length * 30 + 90) \ 2
+                   Dim longest = 0
+                   For y = 52 To 88
+                       Dim run = 0
+                       For x = x0 - 2 To x0 + 22
+                           run = If(b.GetPixel(x, y).R < 128, run + 1, 0)
+                           longest = Math.Max(longest, run)
+                       Next
+                   Next
+                   Assert.True(longest >= 12, "no sign bar in row 2: " & longest)
+               End Sub)
+    End Sub
 End Class
