@@ -96,12 +96,13 @@ Public Class Form61
         End If
     End Sub
     ''' <summary>
-    ''' Opening the guide hides the check button, so the problem can no longer be graded. kaisetu
-    ''' then makes the next problem advance monsu and keep this problem's slot.
+    ''' Opening the guide hides the check button and clears han, so the problem can no longer be
+    ''' graded. kaisetu then makes the next problem advance monsu and keep this problem's slot.
     ''' </summary>
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Button1.Show()
         Button2.Hide()
+        han = False
         tokikata()
         ' Nothing is opened before the first problem is drawn.
         If PictureBox1.Image Is Nothing Then Exit Sub
@@ -168,24 +169,26 @@ Public Class Form61
         End If
     End Sub
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        ' Nothing is graded before the first problem is drawn.
+        If PictureBox1.Image Is Nothing Then Exit Sub
         kurikaito()
     End Sub
 
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        ' monsu is the record slot. reportmondai advances it after grading, and this line
+        ' advances it when the last problem was not graded but its guide was opened. A problem
+        ' that was neither graded nor explained leaves monsu alone, so the next problem
+        ' overwrites its slot.
+        If kaitohan = False And kaisetu Then monsu += 1
+        kaitohan = False
+        kaisetu = False
         ' The record sheet has 24 slots, 3 columns of 8. Once they are used, Form64 is shown
         ' instead of a new problem.
         If monsu > 24 Then
             Form64.Show()
             Form64.BringToFront()
         Else
-            ' monsu is the record slot. reportmondai advances it after grading, and this line
-            ' advances it when the last problem was not graded but its guide was opened. A problem
-            ' that was neither graded nor explained leaves monsu alone, so the next problem
-            ' overwrites its slot.
-            If kaitohan = False And kaisetu Then monsu += 1
-            kaitohan = False
-            kaisetu = False
             p5 = True
             han = True
             Button2.Show()
@@ -367,7 +370,7 @@ Public Class Form61
                     ggb.DrawString("2", fntsisu, Brushes.Black, 50 + sdis1 + sdis2, 23)
                     ' With no middle term, only the constant and "=0" follow the square.
                     If da1 = 0 Then
-                        ggb.DrawString(d2 & "=0", fnt, Brushes.Black, 70 + sdis1 * 2 + sdis2, 23)
+                        ggb.DrawString(d2 & "=0", fnt, Brushes.Black, 70 + sdis1 + sdis2, 23)
                     Else
                         ggb.DrawString(d1 & "(", fnt, Brushes.Black, 70 + sdis1 + sdis2, 23)
                         sdis3 = d1.Length * 30 + 10
@@ -561,6 +564,11 @@ Public Class Form61
             If kaitohan = False And kaisetu Then monsu += 1
             kaitohan = False
             kaisetu = False
+            fcg.Dispose()
+            fnm11.Dispose()
+            fcanvas11.Dispose()
+            fcgg.Dispose()
+            fpen.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -655,11 +663,14 @@ Public Class Form61
         If Form62.PictureBox1.Image IsNot Nothing Then
             Dim kasaneruga As New Bitmap(Form62.PictureBox1.Image)
             mong.DrawImage(kasaneruga, 0, 0, Form62.PictureBox1.Width, Form62.PictureBox1.Height)
+            kasaneruga.Dispose()
         End If
         ' The ungraded problem goes into its slot now. reportmondai later draws the graded image
         ' over the same slot.
         mong.DrawImage(monpic, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         Form62.PictureBox1.Image = canvasall
+        monpic.Dispose()
+        mong.Dispose()
     End Sub
     ''' <summary>
     ''' This uses the same placement as monde but with the graded image, then moves on to the next
@@ -676,9 +687,12 @@ Public Class Form61
         If Form62.PictureBox1.Image IsNot Nothing Then
             Dim kasaneruga As New Bitmap(Form62.PictureBox1.Image)
             mong.DrawImage(kasaneruga, 0, 0, Form62.PictureBox1.Width, Form62.PictureBox1.Height)
+            kasaneruga.Dispose()
         End If
         mong.DrawImage(monpic, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         Form62.PictureBox1.Image = canvasall
+        monpic.Dispose()
+        mong.Dispose()
         monsu += 1
     End Sub
 
@@ -717,7 +731,7 @@ Public Class Form61
             Dim fnt20 As New Font("ＭＳ Ｐゴシック", 20)
             Dim fnmoji As New Font("Times New Roman", 40, FontStyle.Bold Or FontStyle.Italic)
             If p5 = False Then
-                If TextBox5.Text = "" Then
+                If uekai = 3 And TextBox5.Text = "" Then
                     Button1.Hide()
                     Button2.Show()
                     Exit Sub
@@ -729,12 +743,20 @@ Public Class Form61
                     Exit Sub
                 End If
             End If
+            ' The entry has passed every check that lets the learner fix it and try again, so
+            ' from here on the problem is graded and Enter no longer grades it.
+            han = False
             Dim tje As Boolean
             Dim tjf As Boolean
             If p5 = False Then
-                ' In single-root mode the one entry is copied to the right box. It is then graded
-                ' against both kota1 and kota2, so it scores only when both roots equal it.
+                ' In single-root mode the one entry, integer or fraction, is copied to the right
+                ' side with its entry mode and sign. It is then graded against both kota1/kota3
+                ' and kota2/kota4, so it scores only when both roots equal it.
                 TextBox3.Text = TextBox5.Text
+                TextBox9.Text = TextBox7.Text
+                TextBox8.Text = TextBox6.Text
+                uekaib = uekai
+                kotafugob = kotafugoa
                 tx3 = tx5
             End If
             ' The roots may be typed in either order. kota1/kota3 holds the larger root from
@@ -988,8 +1010,8 @@ Public Class Form61
                     mong.DrawString(TextBox8.Text, fnt, Brushes.Black, 822, 52)
                 End If
             End If
-            ' This covers the right-hand cell of the record with a one-root note, hiding the
-            ' copied TextBox3 value drawn there.
+            ' This covers the right-hand cell of the record with a one-root note, over the copied
+            ' answer drawn there (a copied fraction still shows above and below the note).
             If p5 = False Then
                 mong.FillRectangle(Brushes.LightCyan, 720, 35, 150, 50)
                 mong.DrawString(" (解は1つ)", fnt20, Brushes.Black, 720, 48)
@@ -1000,17 +1022,21 @@ Public Class Form61
             ' a second time. reportmondai advances it itself.
             kaitohan = True
             reportmondai()
+            mong.Dispose()
+            tpen.Dispose()
+            fnt20.Dispose()
+            fnmoji.Dispose()
         End If
     End Sub
 
     Private Sub TextBox3_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox3.KeyDown
         If e.KeyCode = Keys.Enter Then
-            ' han stays True only until the first grading of a problem. After that, Enter moves
-            ' focus to the next-problem button instead of grading again.
+            ' han stays True until the problem is graded or its guide is opened (kurikaito and
+            ' Button6 clear it). After that, Enter moves focus to the next-problem button instead
+            ' of grading again.
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1038,7 +1064,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1063,7 +1088,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1128,7 +1152,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1188,7 +1211,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1248,7 +1270,6 @@ Public Class Form61
             If han = False Then
                 Button1.Focus()
             Else
-                han = False
                 kurikaito()
             End If
         End If
@@ -1453,7 +1474,7 @@ Public Class Form61
     End Sub
 
     Private Sub Button1_KeyDown(sender As Object, e As KeyEventArgs) Handles Button1.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And han = True Then
             kurikaito()
         End If
     End Sub

@@ -126,4 +126,79 @@ Public Class Applied2Tests
                    Assert.Equal("1", Forms.Form61.Label8.Text)
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' A problem graded by 答え合わせ, or given up through 解き方, is not graded again by Enter in
+    ''' an answer box.
+    ''' </summary>
+    <Fact>
+    Public Sub EnterGradesNoProblemTwice()
+        Ui.Run(Sub()
+                   AskUntil(Function(u) u.moncase <> 2)
+                   Dim f = Forms.Form61
+                   Answer(f.fa1.ToString, f.fa2.ToString)
+                   Ui.Press(f.TextBox5, Keys.Enter)
+                   Assert.Equal("1", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+                   f.Button1.PerformClick()
+                   f.Button6.PerformClick()
+                   f.TextBox5.Text = f.fa1.ToString
+                   f.TextBox3.Text = f.fa2.ToString
+                   Ui.Press(f.TextBox3, Keys.Enter)
+                   Assert.Equal("1", f.Label8.Text)
+                   Assert.Equal("0", f.Label13.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button5.PerformClick()
+                   Answer("1", "2")
+                   Assert.Equal("0", Forms.Form61.Label8.Text)
+                   Assert.Equal("0", Forms.Form61.Label13.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A double root that is a fraction is entered once, through 解1個 and 分数.
+    ''' </summary>
+    <Fact>
+    Public Sub OneFractionRootIsGraded()
+        Ui.Run(Sub()
+                   AskUntil(Function(u) u.moncase = 2 AndAlso u.fa1 = u.fa2 AndAlso u.fa1 Mod u.ba1 <> 0)
+                   Dim f = Forms.Form61
+                   Dim g = Gcd(f.fa1, f.ba1)
+                   f.Button7.PerformClick()
+                   Fraction(True, f.fa1 / g, f.ba1 / g)
+                   f.Button2.PerformClick()
+                   Assert.Equal("1", f.Label8.Text)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' (x+b)² = -(x+b) moves over as (x+b)² + (x+b) = 0, so row 2 of 解き方確認 shows the "+" bar
+    ''' just after the exponent.
+    ''' </summary>
+    <Fact>
+    Public Sub KindOneGuideKeepsPlusOfMovedOne()
+        Ui.Run(Sub()
+                   AskUntil(Function(u) u.moncase = 1 AndAlso u.da1 = -1)
+                   Dim f = Forms.Form61
+                   f.Button6.PerformClick()
+                   Forms.Form63.Button1.PerformClick()
+                   Dim b As New Bitmap(Forms.Form63.PictureBox1.Image)
+                   Dim x0 = (150 + f.b1.Length * 30 + 90) \ 2
+                   Dim longest = 0
+                   For y = 52 To 88
+                       Dim run = 0
+                       For x = x0 - 2 To x0 + 22
+                           run = If(b.GetPixel(x, y).R < 128, run + 1, 0)
+                           longest = Math.Max(longest, run)
+                       Next
+                   Next
+                   Assert.True(longest >= 12, "no sign bar in row 2: " & longest)
+               End Sub)
+    End Sub
 End Class
