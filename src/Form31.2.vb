@@ -104,6 +104,8 @@ Partial Public Class Form31
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        ' Nothing is graded before the first problem is drawn.
+        If PictureBox1.Image Is Nothing Then Exit Sub
         kurikaito()
 
     End Sub

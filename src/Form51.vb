@@ -129,6 +129,8 @@ Public Class Form51
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        ' Nothing is graded before the first problem is drawn.
+        If PictureBox1.Image Is Nothing Then Exit Sub
         kurikaito()
     End Sub
 

@@ -129,4 +129,17 @@ Public Class Applied1Tests
                    Next
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button4.PerformClick()
+                   Forms.Form51.TextBox5.Text = "1"
+                   Forms.Form51.TextBox3.Text = "2"
+                   Forms.Form51.Button2.PerformClick()
+                   Assert.Equal("0", Forms.Form51.Label8.Text)
+                   Assert.Equal("0", Forms.Form51.Label13.Text)
+               End Sub)
+    End Sub
 End Class

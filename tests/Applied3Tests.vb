@@ -182,4 +182,17 @@ Public Class Applied3Tests
                    Assert.Equal("1", f.Label13.Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button6.PerformClick()
+                   Forms.Form71.TextBox5.Text = "1"
+                   Forms.Form71.TextBox3.Text = "2"
+                   Forms.Form71.Button2.PerformClick()
+                   Assert.Equal("0", Forms.Form71.Label8.Text)
+                   Assert.Equal("0", Forms.Form71.Label13.Text)
+               End Sub)
+    End Sub
 End Class

@@ -42,6 +42,21 @@ Public Module Ui
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(key)})
     End Sub
     ''' <summary>
+    ''' Runs a step while a timer closes any message box it raises, so a refused entry shows as a
+    ''' failed check rather than a wait.
+    ''' </summary>
+    Public Sub Dismissing(stepRun As Action)
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each d As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                   d.Close()
+                               Next
+                           End Sub
+        t.Start()
+        stepRun()
+        t.Dispose()
+    End Sub
+    ''' <summary>
     ''' True when a pixel of the given colour lies in the rectangle of the image.
     ''' </summary>
     Public Function Holds(img As Image, area As Rectangle, c As Color) As Boolean

@@ -14,22 +14,6 @@ Public Class Unit1Tests
         Forms.Form11.Button2.PerformClick()
     End Sub
 
-    ''' <summary>
-    ''' Runs a step while a timer closes any message box it raises, so a refused entry shows as a
-    ''' failed check rather than a wait.
-    ''' </summary>
-    Private Shared Sub Dismissing(stepRun As Action)
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each d As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                   d.Close()
-                               Next
-                           End Sub
-        t.Start()
-        stepRun()
-        t.Dispose()
-    End Sub
-
     <Fact>
     Public Sub StartButtonOpensUnitWithItsCaption()
         Ui.Run(Sub()
@@ -161,6 +145,19 @@ Public Class Unit1Tests
                    Press(f.TextBox3, Keys.Enter)
                    Assert.Equal("0", f.Label8.Text)
                    Assert.Equal("0", f.Label13.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button1.PerformClick()
+                   Forms.Form11.TextBox5.Text = "1"
+                   Forms.Form11.TextBox3.Text = "2"
+                   Forms.Form11.Button2.PerformClick()
+                   Assert.Equal("0", Forms.Form11.Label8.Text)
+                   Assert.Equal("0", Forms.Form11.Label13.Text)
                End Sub)
     End Sub
 End Class

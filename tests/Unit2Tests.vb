@@ -14,21 +14,6 @@ Public Class Unit2Tests
         Forms.Form21.Button2.PerformClick()
     End Sub
 
-    ''' <summary>
-    ''' Runs act, closing any message box it opens so the test goes on.
-    ''' </summary>
-    Private Shared Sub Dismissing(act As Action)
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each m In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-                                   m.Close()
-                               Next
-                           End Sub
-        t.Start()
-        act()
-        t.Dispose()
-    End Sub
-
     <Fact>
     Public Sub FractionOnLeftIsGradedWithItsIntegerBoxEmpty()
         Ui.Run(Sub()
@@ -108,6 +93,19 @@ Public Class Unit2Tests
                    For Each r As Form In {Forms.Form26, Forms.Form27, Forms.Form28, Forms.Form29, Forms.Form16, Forms.Form18, Forms.Form4}
                        Assert.True(r.Visible)
                    Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button2.PerformClick()
+                   Forms.Form21.TextBox5.Text = "1"
+                   Forms.Form21.TextBox3.Text = "2"
+                   Forms.Form21.Button2.PerformClick()
+                   Assert.Equal("0", Forms.Form21.Label8.Text)
+                   Assert.Equal("0", Forms.Form21.Label13.Text)
                End Sub)
     End Sub
 End Class

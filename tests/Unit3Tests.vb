@@ -269,4 +269,17 @@ Public Class Unit3Tests
                    Assert.Equal("1", f.Label13.Text)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub CheckBeforeFirstProblemIsIgnored()
+        Ui.Run(Sub()
+                   Forms.Form1.Show()
+                   Forms.Form1.Button3.PerformClick()
+                   Forms.Form31.TextBox5.Text = "1"
+                   Forms.Form31.TextBox3.Text = "2"
+                   Forms.Form31.Button2.PerformClick()
+                   Assert.Equal("0", Forms.Form31.Label8.Text)
+                   Assert.Equal("0", Forms.Form31.Label13.Text)
+               End Sub)
+    End Sub
 End Class
