@@ -25,11 +25,11 @@ Public Class Form33
     Dim rnd As New Random()
 
     Private Sub Form33_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Form31.PictureBox1 must already hold an image. Its picture is copied and scaled into the
-        ' 350x80 strip for PictureBox2.
+        ' Form31.PictureBox1 must already hold an image. Its picture is copied and scaled into an
+        ' 80 px high strip for PictureBox2.
         Dim im = New Bitmap(Form31.PictureBox1.Image)
         g13.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-        g13.DrawImage(im, 0, 0, 350, 80)
+        g13.DrawImage(im, 0, 0, 400, 80)
         im.Dispose()
         PictureBox2.Image = img13
     End Sub
