@@ -1,5 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Grades the entered answer, updates the score labels and redraws the answer as notation on a

@@ -1,5 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
 
     Private Sub TextBox15_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox15.KeyDown
         If e.KeyCode = Keys.Enter Then

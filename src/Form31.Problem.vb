@@ -1,5 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         jyukon()

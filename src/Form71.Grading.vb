@@ -1,5 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Checks the learner's answer, counts it right or wrong, and redraws it in maths notation.

@@ -1,5 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         ' rootkai True switches to the root-entry layout (TextBox17/18/19). Otherwise the plain

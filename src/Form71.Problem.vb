@@ -1,5 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         jyukon()
