@@ -169,19 +169,19 @@ Partial Public Class Form71
 
         uekai = 1
         uekaib = 1
-        Dim highbittanvas As New Bitmap(800, 100)
-        Dim highbittbgg As Graphics = Graphics.FromImage(highbittanvas)
-        highbittbgg.FillRectangle(Brushes.White, 0, 0, 800, 114)
-        Dim Hfnt As Font = New Font("Times New Roman", 40, FontStyle.Bold)
-        PictureBox1.Image = highbittanvas
-        Dim highbittan As New Bitmap(PictureBox1.Image)
+        Dim monkon As New Bitmap(800, 100)
+        Dim msp As Graphics = Graphics.FromImage(monkon)
+        msp.FillRectangle(Brushes.White, 0, 0, 800, 114)
+        Dim fnmoji2 As Font = New Font("Times New Roman", 40, FontStyle.Bold)
+        PictureBox1.Image = monkon
+        Dim monkonb As New Bitmap(PictureBox1.Image)
 
-        ' hanner takes PictureBox1's size. The white 800×100 canvas is stretched to 510×370 as its
+        ' canvasb takes PictureBox1's size. The white 800×100 canvas is stretched to 510×370 as its
         ' background.
-        Dim hanner As New Bitmap(PictureBox1.Width, PictureBox1.Height)
-        Dim hang As Graphics = Graphics.FromImage(hanner)
-        hang.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-        hang.DrawImage(highbittan, 0, 0, 510, 370)
+        Dim canvasb As New Bitmap(PictureBox1.Width, PictureBox1.Height)
+        Dim g1 As Graphics = Graphics.FromImage(canvasb)
+        g1.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+        g1.DrawImage(monkonb, 0, 0, 510, 370)
 
         Dim p As Pen = New Pen(Color.Black)
         p.Width = 5
@@ -318,9 +318,9 @@ Partial Public Class Form71
 
 
         ' Scales the class-level equation bitmap into the problem image shown in PictureBox1.
-        hang.DrawImage(bunvas, 20, 8, 490, 160)
+        g1.DrawImage(bunvas, 20, 8, 490, 160)
 
-        PictureBox1.Image = hanner
+        PictureBox1.Image = canvasb
         ' moncase, set with the roots above, decides which answer set is put into the boxes.
         If moncase = 0 Then
             TextBox1.Text = kota1st
@@ -376,10 +376,10 @@ Partial Public Class Form71
         End If
         kaitohan = False
         kaisetu = False
-        highbittbgg.Dispose()
-        Hfnt.Dispose()
-        highbittan.Dispose()
-        hang.Dispose()
+        msp.Dispose()
+        fnmoji2.Dispose()
+        monkonb.Dispose()
+        g1.Dispose()
         p.Dispose()
     End Sub
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
@@ -430,53 +430,51 @@ Partial Public Class Form71
 
     End Sub
     Sub kaitomae()
-        ' These locals shadow the class-level bunvas and ggb, so the panel drawing does not touch
-        ' the equation canvas used in Button1_Click.
-        Dim bunvas As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim ggb As Graphics = Graphics.FromImage(bunvas)
-        Dim fntb As Font = New Font("Arial", 20)
-        ggb.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124)
-        ggb.DrawString("答えを入れ", fntb, Brushes.SlateGray, 13, 25)
-        ggb.DrawString("解答クリック", fntb, Brushes.DimGray, 10, 65)
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As Font = New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124)
+        mspbb.DrawString("答えを入れ", fnmoji3, Brushes.SlateGray, 13, 25)
+        mspbb.DrawString("解答クリック", fnmoji3, Brushes.DimGray, 10, 65)
         ' The Graphics and font are released here. The bitmap must stay alive because PictureBox3
         ' keeps showing it.
-        ggb.Dispose()
-        fntb.Dispose()
-        PictureBox3.Image = bunvas
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub kaitogosei()
-        Dim bunvas As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim ggb As Graphics = Graphics.FromImage(bunvas)
-        Dim fntb As Font = New Font("Arial", 40, FontStyle.Bold)
-        ggb.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124)
-        ggb.DrawString("正解", fntb, Brushes.Violet, 16, 36)
-        ggb.Dispose()
-        fntb.Dispose()
-        PictureBox3.Image = bunvas
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As Font = New Font("Arial", 40, FontStyle.Bold)
+        mspbb.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124)
+        mspbb.DrawString("正解", fnmoji3, Brushes.Violet, 16, 36)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
 
     Sub kaitogomati()
 
-        Dim bunvas As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim ggb As Graphics = Graphics.FromImage(bunvas)
-        Dim fntb As Font = New Font("Arial", 30)
-        ggb.FillEllipse(Brushes.Yellow, 0, 0, 170, 124)
-        ggb.FillRectangle(Brushes.Yellow, 10, 10, 150, 104)
-        ggb.DrawString("間違い", fntb, Brushes.Gray, 16, 39)
-        ggb.Dispose()
-        fntb.Dispose()
-        PictureBox3.Image = bunvas
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As Font = New Font("Arial", 30)
+        mspbb.FillEllipse(Brushes.Yellow, 0, 0, 170, 124)
+        mspbb.FillRectangle(Brushes.Yellow, 10, 10, 150, 104)
+        mspbb.DrawString("間違い", fnmoji3, Brushes.Gray, 16, 39)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub tokikata()
-        Dim bunvas As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim ggb As Graphics = Graphics.FromImage(bunvas)
-        Dim fntb As Font = New Font("Arial", 20)
-        ggb.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124)
-        ggb.DrawString("次の問題を", fntb, Brushes.SlateGray, 13, 25)
-        ggb.DrawString("　クリック", fntb, Brushes.DimGray, 20, 65)
-        ggb.Dispose()
-        fntb.Dispose()
-        PictureBox3.Image = bunvas
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As Font = New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124)
+        mspbb.DrawString("次の問題を", fnmoji3, Brushes.SlateGray, 13, 25)
+        mspbb.DrawString("　クリック", fnmoji3, Brushes.DimGray, 20, 65)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
 
     Sub monde()
@@ -494,7 +492,7 @@ Partial Public Class Form71
         ' "/" is floating division here, so Ceiling turns 9/8 = 1.125 into column 2.
         monsux = CInt(Math.Ceiling(monsu / 8))
 
-        Dim hanjou As New Bitmap(PictureBox1.Image)
+        Dim canvasc As New Bitmap(PictureBox1.Image)
         Dim gb As Graphics = Graphics.FromImage(canvasall)
         gb.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
@@ -508,10 +506,10 @@ Partial Public Class Form71
         End If
         ' Cells are placed 240 by 60 apart but drawn 200 by 55, which leaves a gap between
         ' entries.
-        gb.DrawImage(hanjou, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
+        gb.DrawImage(canvasc, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
         gb.Dispose()
-        hanjou.Dispose()
+        canvasc.Dispose()
 
     End Sub
     Sub reportmondai()
@@ -528,7 +526,7 @@ Partial Public Class Form71
         End If
         monsux = CInt(Math.Ceiling(monsu / 8))
 
-        Dim hanjou As New Bitmap(PictureBox1.Image)
+        Dim canvasc As New Bitmap(PictureBox1.Image)
         Dim gb As Graphics = Graphics.FromImage(canvasall)
         gb.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
@@ -538,10 +536,10 @@ Partial Public Class Form71
             kiroku.Dispose()
 
         End If
-        gb.DrawImage(hanjou, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
+        gb.DrawImage(canvasc, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
         gb.Dispose()
-        hanjou.Dispose()
+        canvasc.Dispose()
         ' Unlike monde, this advances monsu so the next record goes to the following cell.
         monsu += 1
     End Sub
