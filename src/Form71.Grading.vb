@@ -6,30 +6,30 @@ Partial Public Class Form71
     ''' one field holds a ± or √ form, with an optional denominator.
     ''' </summary>
     Sub kurikaito()
-        Dim intParseResult As Single
+        Dim iv As Single
         ' This only tests that the text parses; the value is thrown away. The right field is
         ' tested only when p5 is True, because with one root it is filled from the left field
         ' later.
         If gamenhan = True Then
             If uekai = 3 Then
-                If Single.TryParse(TextBox5.Text, intParseResult) = False Then
+                If Single.TryParse(TextBox5.Text, iv) = False Then
                     MessageBox.Show("左の入力値が正しくありません")
                     Exit Sub
                 End If
             End If
             If uekai = 2 Then
-                If Single.TryParse(TextBox7.Text, intParseResult) = False Then
+                If Single.TryParse(TextBox7.Text, iv) = False Then
                     MessageBox.Show("左の入力値が正しくありません")
                     Exit Sub
                 End If
-                If Single.TryParse(TextBox6.Text, intParseResult) = False Then
+                If Single.TryParse(TextBox6.Text, iv) = False Then
                     MessageBox.Show("左の入力値が正しくありません")
                     Exit Sub
                 End If
             End If
             If uekaib = 3 Then
                 If p5 = True Then
-                    If Single.TryParse(TextBox3.Text, intParseResult) = False Then
+                    If Single.TryParse(TextBox3.Text, iv) = False Then
                         MessageBox.Show("右の入力値が正しくありません")
                         Exit Sub
                     End If
@@ -37,11 +37,11 @@ Partial Public Class Form71
             End If
             If uekaib = 2 Then
                 If p5 = True Then
-                    If Single.TryParse(TextBox9.Text, intParseResult) = False Then
+                    If Single.TryParse(TextBox9.Text, iv) = False Then
                         MessageBox.Show("右の入力値が正しくありません")
                         Exit Sub
                     End If
-                    If Single.TryParse(TextBox8.Text, intParseResult) = False Then
+                    If Single.TryParse(TextBox8.Text, iv) = False Then
                         MessageBox.Show("右の入力値が正しくありません")
                         Exit Sub
                     End If
@@ -55,8 +55,8 @@ Partial Public Class Form71
         Button1.Show()
         ' Drawing goes onto a copy of the current picture, which is shown only at the end. An
         ' early exit leaves the visible picture unchanged.
-        Dim image_paint As New Bitmap(PictureBox1.Image)
-        Dim g As Graphics = Graphics.FromImage(image_paint)
+        Dim canvasb As New Bitmap(PictureBox1.Image)
+        Dim g As Graphics = Graphics.FromImage(canvasb)
         Dim pn As New Pen(Color.Black, 5)
         Dim fnt0 As New Font( _
         "ＭＳ Ｐゴシック", 20)
@@ -482,7 +482,7 @@ Partial Public Class Form71
         ' leave both flags set, so the learner can fix the entry and press Enter again.
         han = False
         hanc = False
-        Dim sdis, bunsi, KYORI, KYORI2, KYORI3, KYORI4, KYORI5, p, p2, r, s As Integer
+        Dim sdis, bunsi, kyori, kyori2, kyori3, kyori4, kyori5, p, p2, r, s As Integer
         Dim ruto As String
         Dim bunsin$
         If gamenhan = True Then
@@ -598,9 +598,9 @@ Partial Public Class Form71
         Else
             g.DrawString("x", Font1, Brushes.Black, 515, 21)
             g.DrawString("=", fnt, Brushes.Black, 545, 30)
-            ' SDIS2 holds the extra x offset added after a drawn ± sign. It restarts at 0 for
+            ' sdis2 holds the extra x offset added after a drawn ± sign. It restarts at 0 for
             ' every redraw.
-            SDIS2 = 0
+            sdis2 = 0
             bunsin = ""
             If uekaic = 3 Then
                 ' p and p2 give the position of √ in the two boxes, and s and r give the position
@@ -616,34 +616,32 @@ Partial Public Class Form71
                     If s = 0 Then
                         g.DrawString("+", fnt, Brushes.Black, 575, 28)
                         g.DrawString("-", fnt, Brushes.Black, 575, 43)
-                        KYORI = 30
+                        kyori = 30
                         ruto = (TextBox15.Text.Substring(1))
                     Else
                         ruto = TextBox15.Text
-                        KYORI = 0
+                        kyori = 0
                     End If
-                    g.DrawString(ruto, fnt, Brushes.Black, 575 + KYORI, 30)
-                    ' SDIS and sdis are the same local variable, because Visual Basic names ignore
-                    ' case. SDIS2 is a different variable and is not declared in this method.
-                    SDIS = (TextBox15.Text.Length * 29) + 575
+                    g.DrawString(ruto, fnt, Brushes.Black, 575 + kyori, 30)
+                    sdis = (TextBox15.Text.Length * 29) + 575
 
                     If p2 = -1 Then        '分子に√がないとき
                         If r = 0 Then        '（＋－）マークのケース
-                            g.DrawString("+", fnt, Brushes.Black, SDIS, 28)
-                            g.DrawString("-", fnt, Brushes.Black, SDIS, 43)
-                            SDIS2 = 30
-                            g.DrawString((TextBox16.Text.Substring(1)), fnt, Brushes.Black, SDIS + SDIS2, 30)
+                            g.DrawString("+", fnt, Brushes.Black, sdis, 28)
+                            g.DrawString("-", fnt, Brushes.Black, sdis, 43)
+                            sdis2 = 30
+                            g.DrawString((TextBox16.Text.Substring(1)), fnt, Brushes.Black, sdis + sdis2, 30)
                         Else
-                            SDIS2 = 0
-                            g.DrawString(TextBox16.Text, fnt, Brushes.Black, SDIS + SDIS2, 30)
+                            sdis2 = 0
+                            g.DrawString(TextBox16.Text, fnt, Brushes.Black, sdis + sdis2, 30)
                         End If
 
                     Else
                         If r = 0 Then        '（＋－）マークのケース
-                            g.DrawString("+", fnt, Brushes.Black, SDIS, 28)
-                            g.DrawString("-", fnt, Brushes.Black, SDIS, 43)
+                            g.DrawString("+", fnt, Brushes.Black, sdis, 28)
+                            g.DrawString("-", fnt, Brushes.Black, sdis, 43)
                             If p2 >= 0 Then
-                                SDIS2 = 30
+                                sdis2 = 30
                                 ' This writes the text without its leading ± back into the box, so
                                 ' the learner's field changes on screen. The check above has
                                 ' already read the original text, so drawing must stay after the
@@ -654,60 +652,60 @@ Partial Public Class Form71
                                 ' √ gets an overline drawn with rutopen.
                                 ruto = TextBox16.Text.Substring(0, (p2 + 1))
                                 bunsin = TextBox16.Text.Substring(p2 + 1)
-                                KYORI2 = bunsin.Length * 27 - 10
-                                KYORI = ruto.Length * 27 + SDIS + SDIS2
-                                g.DrawString(ruto, fnt, Brushes.Black, SDIS + SDIS2, 30)
-                                g.DrawLine(rutopen, KYORI + SDIS2, 35, KYORI + KYORI2 + SDIS2, 35)
+                                kyori2 = bunsin.Length * 27 - 10
+                                kyori = ruto.Length * 27 + sdis + sdis2
+                                g.DrawString(ruto, fnt, Brushes.Black, sdis + sdis2, 30)
+                                g.DrawLine(rutopen, kyori + sdis2, 35, kyori + kyori2 + sdis2, 35)
                             Else
-                                SDIS2 = 0
+                                sdis2 = 0
                                 TextBox16.Text = TextBox16.Text.Substring(1)
                                 ruto = TextBox16.Text
-                                KYORI = ruto.Length * 27 + SDIS + SDIS2
-                                g.DrawString(ruto, fnt, Brushes.Black, SDIS + SDIS2, 30)
-                                g.DrawLine(rutopen, KYORI + SDIS2, 35, KYORI + SDIS2, 35)
+                                kyori = ruto.Length * 27 + sdis + sdis2
+                                g.DrawString(ruto, fnt, Brushes.Black, sdis + sdis2, 30)
+                                g.DrawLine(rutopen, kyori + sdis2, 35, kyori + sdis2, 35)
 
                             End If
                         Else
                             ruto = TextBox16.Text.Substring(0, (p2 + 1))
                             bunsin = TextBox16.Text.Substring(p2 + 1)
-                            KYORI2 = bunsin.Length * 27 + 10
-                            KYORI = ruto.Length * 27 + SDIS + SDIS2 + 10
-                            g.DrawString(ruto, fnt, Brushes.Black, SDIS + SDIS2, 30)
-                            g.DrawLine(rutopen, KYORI + SDIS2, 35, KYORI + KYORI2 + SDIS2, 35)
+                            kyori2 = bunsin.Length * 27 + 10
+                            kyori = ruto.Length * 27 + sdis + sdis2 + 10
+                            g.DrawString(ruto, fnt, Brushes.Black, sdis + sdis2, 30)
+                            g.DrawLine(rutopen, kyori + sdis2, 35, kyori + kyori2 + sdis2, 35)
                         End If
                         If ruto.Length > 2 Then
-                            g.DrawString(bunsin, fnt, Brushes.Black, SDIS + (ruto.Length * 29) + SDIS2, 30)
+                            g.DrawString(bunsin, fnt, Brushes.Black, sdis + (ruto.Length * 29) + sdis2, 30)
                         Else
-                            g.DrawString(bunsin, fnt, Brushes.Black, SDIS + (ruto.Length * 29) + SDIS2, 30)
+                            g.DrawString(bunsin, fnt, Brushes.Black, sdis + (ruto.Length * 29) + sdis2, 30)
                         End If
                     End If
                 Else         '分子に√マークがあるとき
                     If s = 0 Then        '分母に（＋－）マークがある時
                         g.DrawString("+", fnt, Brushes.Black, 575, 28)
                         g.DrawString("-", fnt, Brushes.Black, 575, 43)
-                        SDIS2 = 30
+                        sdis2 = 30
                         ' The leading ± is stripped from the box itself, and the √ position is
                         ' searched again in the shortened text. Later offsets depend on that new
                         ' index.
                         TextBox15.Text = TextBox15.Text.Substring(1)
                         p = TextBox15.Text.IndexOf("√")
-                        bunsi = (p * 30) + 575 + SDIS2
+                        bunsi = (p * 30) + 575 + sdis2
                         ruto = TextBox15.Text.Substring(0, (p + 1))
                         bunsin = TextBox15.Text.Substring(p + 1)
-                        KYORI = bunsin.Length * 29
-                        g.DrawString(ruto, fnt, Brushes.Black, 575 + SDIS2, 30)
-                        g.DrawLine(rutopen, bunsi + SDIS2 + 10, 35, bunsi + KYORI + SDIS2 + 10, 35)
-                        g.DrawString(bunsin, fnt, Brushes.Black, bunsi + SDIS2, 30)
-                        g.DrawString(TextBox16.Text, fnt, Brushes.Black, bunsi + SDIS2 + (bunsin.Length * 30), 30)
+                        kyori = bunsin.Length * 29
+                        g.DrawString(ruto, fnt, Brushes.Black, 575 + sdis2, 30)
+                        g.DrawLine(rutopen, bunsi + sdis2 + 10, 35, bunsi + kyori + sdis2 + 10, 35)
+                        g.DrawString(bunsin, fnt, Brushes.Black, bunsi + sdis2, 30)
+                        g.DrawString(TextBox16.Text, fnt, Brushes.Black, bunsi + sdis2 + (bunsin.Length * 30), 30)
                     Else
-                        bunsi = (p * 30) + 575 + SDIS2 + 30
+                        bunsi = (p * 30) + 575 + sdis2 + 30
                         ruto = TextBox15.Text.Substring(0, (p + 1))
                         bunsin = TextBox15.Text.Substring(p + 1)
-                        KYORI = bunsin.Length * 29
-                        g.DrawString(ruto, fnt, Brushes.Black, 575 + SDIS2, 30)
-                        g.DrawLine(rutopen, bunsi + SDIS2 + 10, 35, bunsi + KYORI + SDIS2 + 10, 35)
-                        g.DrawString(bunsin, fnt, Brushes.Black, bunsi + SDIS2, 30)
-                        g.DrawString(TextBox16.Text, fnt, Brushes.Black, bunsi + SDIS2 + (bunsin.Length * 30), 30)
+                        kyori = bunsin.Length * 29
+                        g.DrawString(ruto, fnt, Brushes.Black, 575 + sdis2, 30)
+                        g.DrawLine(rutopen, bunsi + sdis2 + 10, 35, bunsi + kyori + sdis2 + 10, 35)
+                        g.DrawString(bunsin, fnt, Brushes.Black, bunsi + sdis2, 30)
+                        g.DrawString(TextBox16.Text, fnt, Brushes.Black, bunsi + sdis2 + (bunsin.Length * 30), 30)
                     End If
                 End If
             End If
@@ -725,45 +723,45 @@ Partial Public Class Form71
                             ' character plus 10, and the shorter is centred. Example: "12" over
                             ' "5" gives a 70 px bar and a 15 px indent.
                             If TextBox19.Text = "" Then
-                                KYORI = 575
-                                g.DrawString("+", fnt, Brushes.Black, KYORI, 26)
-                                g.DrawString("-", fnt, Brushes.Black, KYORI, 42)
+                                kyori = 575
+                                g.DrawString("+", fnt, Brushes.Black, kyori, 26)
+                                g.DrawString("-", fnt, Brushes.Black, kyori, 42)
                                 ruto = TextBox18.Text.Substring(1)
                                 If ruto.Length >= TextBox17.Text.Length Then
-                                    g.DrawString(ruto, fnt, Brushes.Black, KYORI + 40, 5)
-                                    g.DrawLine(rutopen, KYORI + 40, 56, KYORI + 40 + ruto.Length * 30 + 10, 56)
+                                    g.DrawString(ruto, fnt, Brushes.Black, kyori + 40, 5)
+                                    g.DrawLine(rutopen, kyori + 40, 56, kyori + 40 + ruto.Length * 30 + 10, 56)
                                     ' sdis is an Integer, so the half-difference is converted on
                                     ' assignment. With 30 px per character the half is always a
                                     ' whole number here.
                                     sdis = (ruto.Length * 30 - TextBox17.Text.Length * 30) / 2
-                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, KYORI + 40 + sdis, 56)
+                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, kyori + 40 + sdis, 56)
                                 Else
-                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, KYORI + 40, 56)
-                                    g.DrawLine(rutopen, KYORI + 40, 56, KYORI + 40 + TextBox17.Text.Length * 30 + 10, 56)
+                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, kyori + 40, 56)
+                                    g.DrawLine(rutopen, kyori + 40, 56, kyori + 40 + TextBox17.Text.Length * 30 + 10, 56)
                                     sdis = (TextBox17.Text.Length * 30 - ruto.Length * 30) / 2
-                                    g.DrawString(ruto, fnt, Brushes.Black, KYORI + 40 + sdis, 5)
+                                    g.DrawString(ruto, fnt, Brushes.Black, kyori + 40 + sdis, 5)
 
                                 End If
                             Else
-                                KYORI = 575
-                                g.DrawString("+", fnt, Brushes.Black, KYORI, 1)
-                                g.DrawString("-", fnt, Brushes.Black, KYORI, 17)
+                                kyori = 575
+                                g.DrawString("+", fnt, Brushes.Black, kyori, 1)
+                                g.DrawString("-", fnt, Brushes.Black, kyori, 17)
                                 ruto = TextBox18.Text.Substring(1)
-                                g.DrawString(ruto, fnt, Brushes.Black, KYORI + 30, 5)
-                                SDIS2 = ruto.Length * 30
+                                g.DrawString(ruto, fnt, Brushes.Black, kyori + 30, 5)
+                                sdis2 = ruto.Length * 30
                                 If r = 0 Then
-                                    g.DrawString("+", fnt, Brushes.Black, KYORI + 30 + SDIS2, 1)
-                                    g.DrawString("-", fnt, Brushes.Black, KYORI + 30 + SDIS2, 17)
+                                    g.DrawString("+", fnt, Brushes.Black, kyori + 30 + sdis2, 1)
+                                    g.DrawString("-", fnt, Brushes.Black, kyori + 30 + sdis2, 17)
                                     ' The leading ± is removed from the box itself. The line and
                                     ' centring below use the shortened length.
                                     TextBox19.Text = TextBox19.Text.Substring(1)
-                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, KYORI + 30 + SDIS2 + 30, 5)
-                                    g.DrawLine(rutopen, 585, 56, 575 + 40 + SDIS2 + 30 + TextBox19.Text.Length * 30, 56)
+                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, kyori + 30 + sdis2 + 30, 5)
+                                    g.DrawLine(rutopen, 585, 56, 575 + 40 + sdis2 + 30 + TextBox19.Text.Length * 30, 56)
 
-                                    sdis = (40 + SDIS2 + 30 + TextBox19.Text.Length * 30 - TextBox17.Text.Length * 30) / 2
+                                    sdis = (40 + sdis2 + 30 + TextBox19.Text.Length * 30 - TextBox17.Text.Length * 30) / 2
                                     g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
                                 Else
-                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, KYORI + 30 + 30, 5)
+                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, kyori + 30 + 30, 5)
                                     g.DrawLine(rutopen, 585, 56, 585 + 60 + TextBox19.Text.Length * 30, 56)
                                     sdis = (60 + TextBox19.Text.Length * 30 - TextBox17.Text.Length * 30) / 2
                                     g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
@@ -771,59 +769,59 @@ Partial Public Class Form71
                             End If
                         Else
                             If TextBox19.Text = "" Then
-                                SDIS2 = 0
-                                KYORI = 575
+                                sdis2 = 0
+                                kyori = 575
                                 ruto = TextBox18.Text
                                 If TextBox18.Text.IndexOf("+") = 0 Then
-                                    g.DrawString("+", fnt, Brushes.Black, KYORI, 30)
+                                    g.DrawString("+", fnt, Brushes.Black, kyori, 30)
                                     ruto = TextBox18.Text.Substring(1)
-                                    SDIS2 = 30
+                                    sdis2 = 30
                                 End If
                                 If TextBox18.Text.IndexOf("-") = 0 Then
-                                    g.DrawString("-", fnt, Brushes.Black, KYORI, 30)
+                                    g.DrawString("-", fnt, Brushes.Black, kyori, 30)
                                     ruto = TextBox18.Text.Substring(1)
-                                    SDIS2 = 30
+                                    sdis2 = 30
                                 End If
                                 If ruto.Length >= TextBox17.Text.Length Then
-                                    g.DrawString(ruto, fnt, Brushes.Black, KYORI + 40, 5)
-                                    g.DrawLine(rutopen, KYORI + 40, 56, KYORI + 40 + ruto.Length * 30 + 10, 56)
+                                    g.DrawString(ruto, fnt, Brushes.Black, kyori + 40, 5)
+                                    g.DrawLine(rutopen, kyori + 40, 56, kyori + 40 + ruto.Length * 30 + 10, 56)
                                     sdis = (ruto.Length * 30 - TextBox17.Text.Length * 30) / 2
-                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, KYORI + 40 + sdis, 56)
+                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, kyori + 40 + sdis, 56)
                                 Else
-                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, KYORI + 40, 56)
-                                    g.DrawLine(rutopen, KYORI + 40, 56, KYORI + 40 + TextBox17.Text.Length * 30 + 10, 56)
+                                    g.DrawString(TextBox17.Text, fnt, Brushes.Black, kyori + 40, 56)
+                                    g.DrawLine(rutopen, kyori + 40, 56, kyori + 40 + TextBox17.Text.Length * 30 + 10, 56)
                                     sdis = (TextBox17.Text.Length * 30 - ruto.Length * 30) / 2
-                                    g.DrawString(ruto, fnt, Brushes.Black, KYORI + 40 + sdis, 5)
+                                    g.DrawString(ruto, fnt, Brushes.Black, kyori + 40 + sdis, 5)
 
                                 End If
                             Else
                                 ' Both boxes share the numerator line at 27 px per character.
-                                ' KYORI is where the second box begins.
-                                KYORI = 585 + TextBox18.Text.Length * 27
-                                KYORI2 = TextBox18.Text.Length * 27 + TextBox19.Text.Length * 27 + 30
+                                ' kyori is where the second box begins.
+                                kyori = 585 + TextBox18.Text.Length * 27
+                                kyori2 = TextBox18.Text.Length * 27 + TextBox19.Text.Length * 27 + 30
                                 ' With 27 px per character the half can end in .5. Assigning to
                                 ' the Integer sdis rounds halves to the nearest even number: 12.5
                                 ' becomes 12 and 13.5 becomes 14.
-                                sdis = (bunsi + KYORI2 + 585 - TextBox18.Text.Length * 27 - TextBox19.Text.Length * 27) / 2
+                                sdis = (bunsi + kyori2 + 585 - TextBox18.Text.Length * 27 - TextBox19.Text.Length * 27) / 2
                                 g.DrawString(TextBox18.Text, fnt, Brushes.Black, sdis, 5)
                                 If r = 0 Then
-                                    g.DrawString("+", fnt, Brushes.Black, KYORI, 1)
-                                    g.DrawString("-", fnt, Brushes.Black, KYORI, 17)
-                                    SDIS2 = 30
+                                    g.DrawString("+", fnt, Brushes.Black, kyori, 1)
+                                    g.DrawString("-", fnt, Brushes.Black, kyori, 17)
+                                    sdis2 = 30
                                     TextBox19.Text = TextBox19.Text.Substring(1)
-                                    KYORI3 = 20
-                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, KYORI + 30, 5)
-                                    g.DrawLine(rutopen, 585, 56, bunsi + KYORI2 + KYORI3, 56)
-                                    sdis = (bunsi + KYORI2 - 585 - TextBox17.Text.Length * 27 + KYORI3) / 2
+                                    kyori3 = 20
+                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, kyori + 30, 5)
+                                    g.DrawLine(rutopen, 585, 56, bunsi + kyori2 + kyori3, 56)
+                                    sdis = (bunsi + kyori2 - 585 - TextBox17.Text.Length * 27 + kyori3) / 2
                                     g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
 
                                 Else
                                     ruto = TextBox19.Text.Substring(0, (p2 + 1))
                                     bunsin = TextBox19.Text.Substring(p2 + 1)
-                                    KYORI3 = 20
-                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, KYORI, 5)
-                                    g.DrawLine(rutopen, 585, 56, bunsi + KYORI2 + KYORI3, 56)
-                                    sdis = (bunsi + KYORI2 - 585 - TextBox17.Text.Length * 27 + KYORI3) / 2
+                                    kyori3 = 20
+                                    g.DrawString(TextBox19.Text, fnt, Brushes.Black, kyori, 5)
+                                    g.DrawLine(rutopen, 585, 56, bunsi + kyori2 + kyori3, 56)
+                                    sdis = (bunsi + kyori2 - 585 - TextBox17.Text.Length * 27 + kyori3) / 2
                                     g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
 
                                 End If
@@ -842,61 +840,61 @@ Partial Public Class Form71
                         ' The second box starts right after the first at 29 px per character. When
                         ' the first box begins with ±, its glyph pair takes the place of that
                         ' character.
-                        KYORI = TextBox18.Text.Length * 29 + 585
+                        kyori = TextBox18.Text.Length * 29 + 585
                         If r = 0 Then
-                            g.DrawString("+", fnt, Brushes.Black, KYORI, 1)
-                            g.DrawString("-", fnt, Brushes.Black, KYORI, 17)
-                            SDIS2 = 30
+                            g.DrawString("+", fnt, Brushes.Black, kyori, 1)
+                            g.DrawString("-", fnt, Brushes.Black, kyori, 17)
+                            sdis2 = 30
                             ' Same stripping as above. p2 is searched again because every index
                             ' shifted left by one.
                             TextBox19.Text = TextBox19.Text.Substring(1)
                             p2 = TextBox19.Text.IndexOf("√")
                             ruto = TextBox19.Text.Substring(0, (p2 + 1))
                             bunsin = TextBox19.Text.Substring(p2 + 1)
-                            KYORI2 = bunsin.Length * 27 - 10
-                            KYORI4 = ruto.Length * 27 + KYORI + SDIS2
-                            KYORI3 = 30
-                            g.DrawString(ruto, fnt, Brushes.Black, KYORI + 30, 5)
+                            kyori2 = bunsin.Length * 27 - 10
+                            kyori4 = ruto.Length * 27 + kyori + sdis2
+                            kyori3 = 30
+                            g.DrawString(ruto, fnt, Brushes.Black, kyori + 30, 5)
                             If ruto.Length > 2 Then
-                                g.DrawString(bunsin, fnt, Brushes.Black, KYORI + 30 + (ruto.Length * 29), 5)
+                                g.DrawString(bunsin, fnt, Brushes.Black, kyori + 30 + (ruto.Length * 29), 5)
                             Else
-                                g.DrawString(bunsin, fnt, Brushes.Black, KYORI + 30 + (ruto.Length * 29), 5)
+                                g.DrawString(bunsin, fnt, Brushes.Black, kyori + 30 + (ruto.Length * 29), 5)
                             End If
-                            KYORI4 = ruto.Length * 27 + KYORI + 10
-                            KYORI2 = bunsin.Length * 27 + 5
-                            g.DrawLine(rutopen, KYORI4 + KYORI3, 10, KYORI4 + KYORI2 + KYORI3, 10)
-                            KYORI5 = TextBox18.Text.Length * 27 + TextBox19.Text.Length * 27 + 30
-                            g.DrawLine(rutopen, 585, 56, bunsi + KYORI5 + KYORI3 + 30, 56)
+                            kyori4 = ruto.Length * 27 + kyori + 10
+                            kyori2 = bunsin.Length * 27 + 5
+                            g.DrawLine(rutopen, kyori4 + kyori3, 10, kyori4 + kyori2 + kyori3, 10)
+                            kyori5 = TextBox18.Text.Length * 27 + TextBox19.Text.Length * 27 + 30
+                            g.DrawLine(rutopen, 585, 56, bunsi + kyori5 + kyori3 + 30, 56)
 
-                            sdis = (bunsi + KYORI5 - 585 - TextBox17.Text.Length * 27 + KYORI3 + 30) / 2
+                            sdis = (bunsi + kyori5 - 585 - TextBox17.Text.Length * 27 + kyori3 + 30) / 2
                             g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
                         Else
-                            SDIS2 = 0
+                            sdis2 = 0
                             ruto = TextBox19.Text.Substring(0, (p2 + 1))
                             bunsin = TextBox19.Text.Substring(p2 + 1)
-                            KYORI2 = bunsin.Length * 27 + 10
-                            KYORI4 = ruto.Length * 27 + KYORI + SDIS2 + 10
-                            KYORI3 = 0
-                            g.DrawString(ruto, fnt, Brushes.Black, KYORI, 5)
+                            kyori2 = bunsin.Length * 27 + 10
+                            kyori4 = ruto.Length * 27 + kyori + sdis2 + 10
+                            kyori3 = 0
+                            g.DrawString(ruto, fnt, Brushes.Black, kyori, 5)
                             If ruto.Length > 2 Then
-                                g.DrawString(bunsin, fnt, Brushes.Black, KYORI + (ruto.Length * 29), 5)
+                                g.DrawString(bunsin, fnt, Brushes.Black, kyori + (ruto.Length * 29), 5)
                             Else
-                                g.DrawString(bunsin, fnt, Brushes.Black, KYORI + (ruto.Length * 29), 5)
+                                g.DrawString(bunsin, fnt, Brushes.Black, kyori + (ruto.Length * 29), 5)
                             End If
-                            KYORI4 = ruto.Length * 27 + KYORI + 10
-                            KYORI2 = bunsin.Length * 27 + 5
-                            g.DrawLine(rutopen, KYORI4 + KYORI3, 10, KYORI4 + KYORI2 + KYORI3, 10)
-                            KYORI5 = TextBox18.Text.Length * 27 + TextBox19.Text.Length * 27 + 30
-                            g.DrawLine(rutopen, 585, 56, bunsi + KYORI5 + KYORI3 + 30, 56)
-                            sdis = (bunsi + KYORI5 - 585 - TextBox17.Text.Length * 27 + KYORI3 + 30) / 2
+                            kyori4 = ruto.Length * 27 + kyori + 10
+                            kyori2 = bunsin.Length * 27 + 5
+                            g.DrawLine(rutopen, kyori4 + kyori3, 10, kyori4 + kyori2 + kyori3, 10)
+                            kyori5 = TextBox18.Text.Length * 27 + TextBox19.Text.Length * 27 + 30
+                            g.DrawLine(rutopen, 585, 56, bunsi + kyori5 + kyori3 + 30, 56)
+                            sdis = (bunsi + kyori5 - 585 - TextBox17.Text.Length * 27 + kyori3 + 30) / 2
                             g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
                         End If
                     End If
                 Else    '分子に√マークがあるとき
                     If s = 0 Then        '分母に（＋－）マークがある時
-                        KYORI = 575
-                        g.DrawString("+", fnt, Brushes.Black, KYORI, 1)
-                        g.DrawString("-", fnt, Brushes.Black, KYORI, 17)
+                        kyori = 575
+                        g.DrawString("+", fnt, Brushes.Black, kyori, 1)
+                        g.DrawString("-", fnt, Brushes.Black, kyori, 17)
                         ruto = TextBox18.Text.Substring(1) '（＋－）つまり0番めをとった残り
                         ' Order matters here: bunsin must take the radicand before ruto is cut
                         ' down to the part ending in √.
@@ -904,67 +902,67 @@ Partial Public Class Form71
                         bunsin = ruto.Substring(p + 1)
                         ruto = ruto.Substring(0, (p + 1))
                         bunsi = ((p + 1) * 27) + 585 + 30
-                        KYORI2 = bunsin.Length * 27 + 15
-                        g.DrawString(ruto, fnt, Brushes.Black, KYORI + 35, 5)
-                        g.DrawLine(rutopen, bunsi + 5, 10, bunsi + KYORI2, 10)
+                        kyori2 = bunsin.Length * 27 + 15
+                        g.DrawString(ruto, fnt, Brushes.Black, kyori + 35, 5)
+                        g.DrawLine(rutopen, bunsi + 5, 10, bunsi + kyori2, 10)
                         g.DrawString(bunsin, fnt, Brushes.Black, bunsi, 5)
-                        g.DrawString(TextBox19.Text, fnt, Brushes.Black, bunsi + KYORI2 - 5, 5)
-                        SDIS2 = TextBox19.Text.Length * 27
-                        KYORI = 0
-                        g.DrawLine(rutopen, 585, 56, bunsi + KYORI2 + KYORI + 5 + SDIS2, 56)
-                        sdis = (bunsi + KYORI2 + 5 - 585 - TextBox17.Text.Length * 27 + KYORI + SDIS2) / 2
+                        g.DrawString(TextBox19.Text, fnt, Brushes.Black, bunsi + kyori2 - 5, 5)
+                        sdis2 = TextBox19.Text.Length * 27
+                        kyori = 0
+                        g.DrawLine(rutopen, 585, 56, bunsi + kyori2 + kyori + 5 + sdis2, 56)
+                        sdis = (bunsi + kyori2 + 5 - 585 - TextBox17.Text.Length * 27 + kyori + sdis2) / 2
                         g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
 
                     Else  '△分母に（＋－）マークあり『2/√8+√3』の時
                         If TextBox19.Text = "" Then '分母の（＋－）マークの後ろに分子がない場合
-                            KYORI3 = 0
-                            SDIS2 = 0
-                            KYORI = 575
+                            kyori3 = 0
+                            sdis2 = 0
+                            kyori = 575
                             ruto = TextBox18.Text
-                            ' A leading + or - is drawn on its own and removed from ruto. KYORI3 =
+                            ' A leading + or - is drawn on its own and removed from ruto. kyori3 =
                             ' -20 pulls the overline and the fraction bar back to match.
                             If TextBox18.Text.IndexOf("+") = 0 Then
-                                g.DrawString("+", fnt, Brushes.Black, KYORI, 30)
+                                g.DrawString("+", fnt, Brushes.Black, kyori, 30)
                                 ruto = TextBox18.Text.Substring(1)
-                                SDIS2 = 30
-                                KYORI3 = -20
+                                sdis2 = 30
+                                kyori3 = -20
                             End If
                             If TextBox18.Text.IndexOf("-") = 0 Then
-                                g.DrawString("-", fnt, Brushes.Black, KYORI, 30)
+                                g.DrawString("-", fnt, Brushes.Black, kyori, 30)
                                 ruto = TextBox18.Text.Substring(1)
-                                SDIS2 = 30
-                                KYORI3 = -20
+                                sdis2 = 30
+                                kyori3 = -20
                             End If
                             p = ruto.IndexOf("√")
                             bunsin = ruto.Substring(p + 1)
                             ruto = ruto.Substring(0, (p + 1))
-                            bunsi = ((p + 1) * 27) + 575 + SDIS2
-                            KYORI2 = bunsin.Length * 27
-                            g.DrawString(ruto, fnt, Brushes.Black, KYORI + SDIS2 + 5, 5)
-                            g.DrawLine(rutopen, bunsi + SDIS2 + 15 + KYORI3, 10, bunsi + KYORI2 + SDIS2 + 30 + KYORI3, 10)
+                            bunsi = ((p + 1) * 27) + 575 + sdis2
+                            kyori2 = bunsin.Length * 27
+                            g.DrawString(ruto, fnt, Brushes.Black, kyori + sdis2 + 5, 5)
+                            g.DrawLine(rutopen, bunsi + sdis2 + 15 + kyori3, 10, bunsi + kyori2 + sdis2 + 30 + kyori3, 10)
                             g.DrawString(bunsin, fnt, Brushes.Black, bunsi + 15, 5)
 
-                            g.DrawLine(rutopen, 585 + SDIS2, 56, bunsi + KYORI2 + KYORI3 + SDIS2 + 30, 56)
-                            sdis = (bunsi + KYORI2 - 575 - TextBox17.Text.Length * 30 + KYORI3 + SDIS2 + 30 + KYORI3) / 2
-                            g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis + SDIS2, 56)
+                            g.DrawLine(rutopen, 585 + sdis2, 56, bunsi + kyori2 + kyori3 + sdis2 + 30, 56)
+                            sdis = (bunsi + kyori2 - 575 - TextBox17.Text.Length * 30 + kyori3 + sdis2 + 30 + kyori3) / 2
+                            g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis + sdis2, 56)
                         Else
-                            SDIS2 = 0
-                            KYORI = 575
+                            sdis2 = 0
+                            kyori = 575
                             ruto = TextBox18.Text
                             p = ruto.IndexOf("√")
                             bunsin = ruto.Substring(p + 1)
                             ruto = ruto.Substring(0, (p + 1))
                             bunsi = ((p + 1) * 27) + 585
-                            KYORI2 = bunsin.Length * 27 + 15
-                            g.DrawString(ruto, fnt, Brushes.Black, KYORI + 5, 5)
-                            g.DrawLine(rutopen, bunsi + 5, 10, bunsi + KYORI2, 10)
+                            kyori2 = bunsin.Length * 27 + 15
+                            g.DrawString(ruto, fnt, Brushes.Black, kyori + 5, 5)
+                            g.DrawLine(rutopen, bunsi + 5, 10, bunsi + kyori2, 10)
                             g.DrawString(bunsin, fnt, Brushes.Black, bunsi, 5)
-                            g.DrawString(TextBox19.Text, fnt, Brushes.Black, bunsi + KYORI2 - 5, 5)
-                            SDIS2 = TextBox19.Text.Length * 27
-                            SDIS2 = TextBox18.Text.Length * 27
-                            KYORI = -20
-                            g.DrawLine(rutopen, 585, 56, bunsi + KYORI2 + KYORI + 5 + SDIS2, 56)
-                            sdis = (bunsi + KYORI2 + 5 - 585 - TextBox17.Text.Length * 27 + KYORI + SDIS2) / 2
+                            g.DrawString(TextBox19.Text, fnt, Brushes.Black, bunsi + kyori2 - 5, 5)
+                            sdis2 = TextBox19.Text.Length * 27
+                            sdis2 = TextBox18.Text.Length * 27
+                            kyori = -20
+                            g.DrawLine(rutopen, 585, 56, bunsi + kyori2 + kyori + 5 + sdis2, 56)
+                            sdis = (bunsi + kyori2 + 5 - 585 - TextBox17.Text.Length * 27 + kyori + sdis2) / 2
                             g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
                         End If
                     End If
@@ -973,7 +971,7 @@ Partial Public Class Form71
         End If
         ' The new picture is shown only after all drawing is done. kaitohan and reportmondai are
         ' reached only by a completed check, never by an early exit.
-        PictureBox1.Image = image_paint
+        PictureBox1.Image = canvasb
         PictureBox1.BringToFront()       '押しボタンじゃなteytも見えるようにする
         kaitohan = True
 
