@@ -617,7 +617,7 @@ Partial Public Class Form71
                         g.DrawString("+", fnt, Brushes.Black, 575, 28)
                         g.DrawString("-", fnt, Brushes.Black, 575, 43)
                         kyori = 30
-                        ruto = (TextBox15.Text.Substring(1))
+                        ruto = TextBox15.Text.Substring(1)
                     Else
                         ruto = TextBox15.Text
                         kyori = 0
@@ -630,7 +630,7 @@ Partial Public Class Form71
                             g.DrawString("+", fnt, Brushes.Black, sdis, 28)
                             g.DrawString("-", fnt, Brushes.Black, sdis, 43)
                             sdis2 = 30
-                            g.DrawString((TextBox16.Text.Substring(1)), fnt, Brushes.Black, sdis + sdis2, 30)
+                            g.DrawString(TextBox16.Text.Substring(1), fnt, Brushes.Black, sdis + sdis2, 30)
                         Else
                             sdis2 = 0
                             g.DrawString(TextBox16.Text, fnt, Brushes.Black, sdis + sdis2, 30)
@@ -650,7 +650,7 @@ Partial Public Class Form71
                                 p2 = TextBox16.Text.IndexOf("√")
                                 ' The text up to and including √ is drawn as typed. The part after
                                 ' √ gets an overline drawn with rutopen.
-                                ruto = TextBox16.Text.Substring(0, (p2 + 1))
+                                ruto = TextBox16.Text.Substring(0, p2 + 1)
                                 bunsin = TextBox16.Text.Substring(p2 + 1)
                                 kyori2 = bunsin.Length * 27 - 10
                                 kyori = ruto.Length * 27 + sdis + sdis2
@@ -666,7 +666,7 @@ Partial Public Class Form71
 
                             End If
                         Else
-                            ruto = TextBox16.Text.Substring(0, (p2 + 1))
+                            ruto = TextBox16.Text.Substring(0, p2 + 1)
                             bunsin = TextBox16.Text.Substring(p2 + 1)
                             kyori2 = bunsin.Length * 27 + 10
                             kyori = ruto.Length * 27 + sdis + sdis2 + 10
@@ -690,7 +690,7 @@ Partial Public Class Form71
                         TextBox15.Text = TextBox15.Text.Substring(1)
                         p = TextBox15.Text.IndexOf("√")
                         bunsi = (p * 30) + 575 + sdis2
-                        ruto = TextBox15.Text.Substring(0, (p + 1))
+                        ruto = TextBox15.Text.Substring(0, p + 1)
                         bunsin = TextBox15.Text.Substring(p + 1)
                         kyori = bunsin.Length * 29
                         g.DrawString(ruto, fnt, Brushes.Black, 575 + sdis2, 30)
@@ -699,7 +699,7 @@ Partial Public Class Form71
                         g.DrawString(TextBox16.Text, fnt, Brushes.Black, bunsi + sdis2 + (bunsin.Length * 30), 30)
                     Else
                         bunsi = (p * 30) + 575 + sdis2 + 30
-                        ruto = TextBox15.Text.Substring(0, (p + 1))
+                        ruto = TextBox15.Text.Substring(0, p + 1)
                         bunsin = TextBox15.Text.Substring(p + 1)
                         kyori = bunsin.Length * 29
                         g.DrawString(ruto, fnt, Brushes.Black, 575 + sdis2, 30)
@@ -816,7 +816,7 @@ Partial Public Class Form71
                                     g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
 
                                 Else
-                                    ruto = TextBox19.Text.Substring(0, (p2 + 1))
+                                    ruto = TextBox19.Text.Substring(0, p2 + 1)
                                     bunsin = TextBox19.Text.Substring(p2 + 1)
                                     kyori3 = 20
                                     g.DrawString(TextBox19.Text, fnt, Brushes.Black, kyori, 5)
@@ -849,7 +849,7 @@ Partial Public Class Form71
                             ' shifted left by one.
                             TextBox19.Text = TextBox19.Text.Substring(1)
                             p2 = TextBox19.Text.IndexOf("√")
-                            ruto = TextBox19.Text.Substring(0, (p2 + 1))
+                            ruto = TextBox19.Text.Substring(0, p2 + 1)
                             bunsin = TextBox19.Text.Substring(p2 + 1)
                             kyori2 = bunsin.Length * 27 - 10
                             kyori4 = ruto.Length * 27 + kyori + sdis2
@@ -870,7 +870,7 @@ Partial Public Class Form71
                             g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + sdis, 56)
                         Else
                             sdis2 = 0
-                            ruto = TextBox19.Text.Substring(0, (p2 + 1))
+                            ruto = TextBox19.Text.Substring(0, p2 + 1)
                             bunsin = TextBox19.Text.Substring(p2 + 1)
                             kyori2 = bunsin.Length * 27 + 10
                             kyori4 = ruto.Length * 27 + kyori + sdis2 + 10
@@ -900,7 +900,7 @@ Partial Public Class Form71
                         ' down to the part ending in √.
                         p = ruto.IndexOf("√")
                         bunsin = ruto.Substring(p + 1)
-                        ruto = ruto.Substring(0, (p + 1))
+                        ruto = ruto.Substring(0, p + 1)
                         bunsi = ((p + 1) * 27) + 585 + 30
                         kyori2 = bunsin.Length * 27 + 15
                         g.DrawString(ruto, fnt, Brushes.Black, kyori + 35, 5)
@@ -935,7 +935,7 @@ Partial Public Class Form71
                             End If
                             p = ruto.IndexOf("√")
                             bunsin = ruto.Substring(p + 1)
-                            ruto = ruto.Substring(0, (p + 1))
+                            ruto = ruto.Substring(0, p + 1)
                             bunsi = ((p + 1) * 27) + 575 + sdis2
                             kyori2 = bunsin.Length * 27
                             g.DrawString(ruto, fnt, Brushes.Black, kyori + sdis2 + 5, 5)
@@ -951,7 +951,7 @@ Partial Public Class Form71
                             ruto = TextBox18.Text
                             p = ruto.IndexOf("√")
                             bunsin = ruto.Substring(p + 1)
-                            ruto = ruto.Substring(0, (p + 1))
+                            ruto = ruto.Substring(0, p + 1)
                             bunsi = ((p + 1) * 27) + 585
                             kyori2 = bunsin.Length * 27 + 15
                             g.DrawString(ruto, fnt, Brushes.Black, kyori + 5, 5)

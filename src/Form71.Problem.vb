@@ -225,35 +225,35 @@ Partial Public Class Form71
 
         ' Two of four outcomes, so fa1 is positive or negative with equal chance.
         If rnd.Next(0, 4) < 2 Then
-            fa1 = CInt(rnd.Next(1, 11))
+            fa1 = rnd.Next(1, 11)
         Else
-            fa1 = CInt(rnd.Next(1, 11)) * -1
+            fa1 = rnd.Next(1, 11) * -1
         End If
-        ba1 = CInt(rnd.Next(1, 21))
+        ba1 = rnd.Next(1, 21)
         ' The list is ascending, so a larger ba1 draws only from a shorter prefix. This keeps da2
         ' at most 400 (ba1 = 3: 9 × 30 = 270; ba1 = 5: 25 × 15 = 375; ba1 = 20: 400).
         Select Case ba1
             Case 1 To 2
-                da1 = CInt(randumkos(rnd.Next(0, 32)))
+                da1 = randumkos(rnd.Next(0, 32))
             Case 3
-                da1 = CInt(randumkos(rnd.Next(0, 19)))
+                da1 = randumkos(rnd.Next(0, 19))
             Case 4 To 5
-                da1 = CInt(randumkos(rnd.Next(0, 11)))
+                da1 = randumkos(rnd.Next(0, 11))
             Case 6 To 7
-                da1 = CInt(randumkos(rnd.Next(0, 6)))
+                da1 = randumkos(rnd.Next(0, 6))
             Case 8 To 20
                 da1 = 1
         End Select
         ' The right side is b² times a value from randumkos, so x = a ± b√d with a = fa1. Example:
         ' fa1 = 3, ba1 = 2, da1 = 5 gives da2 = 20 and the answer 3 ± 2√5.
-        da2 = CInt(ba1 * ba1 * da1)
+        da2 = ba1 * ba1 * da1
 
         ' f1 is -fa1 with its sign written out, since the equation reads (x - a)². fa1 = -4 gives
         ' "+4" and fa1 = 4 gives "-4". ToString adds no plus sign itself.
-        If CInt(fa1 * -1) > 0 Then
-            f1 = "+" & CInt(fa1 * -1).ToString()
+        If (fa1 * -1) > 0 Then
+            f1 = "+" & (fa1 * -1).ToString()
         Else
-            f1 = CInt(fa1 * -1).ToString()
+            f1 = (fa1 * -1).ToString()
         End If
         d2 = da2.ToString()
 
@@ -268,8 +268,8 @@ Partial Public Class Form71
         ' the previous problem's values; moncase records which branch was taken.
         If da1 = 1 Then
             moncase = 1
-            kota1 = CInt(fa1 + ba1)
-            kota2 = CInt(fa1 - ba1)
+            kota1 = fa1 + ba1
+            kota2 = fa1 - ba1
             kota3 = 1
             kota4 = 1
         Else
@@ -295,7 +295,7 @@ Partial Public Class Form71
             ggb.DrawString(f1, fnt, Brushes.Black, sdis1 + 50, 25)
             ' Each character of f1 is given 30 pixels, so ")" and what follows move right with its
             ' length. "+10" shifts them by 90.
-            sdis2 = (f1.Length * 30)
+            sdis2 = f1.Length * 30
             ggb.DrawString(")", fnt, Brushes.Black, sdis1 + sdis2 + 50, 25)
             ggb.DrawString("2", fntsisu, Brushes.Black, sdis1 + sdis2 + 70, 23)
             ggb.DrawString("=" & d2, fnt, Brushes.Black, sdis1 + sdis2 + 90, 25)
@@ -306,13 +306,13 @@ Partial Public Class Form71
             ggb.DrawString("(", fnt, Brushes.Black, sdis1, 25)
             ggb.DrawString("x", fnmoji, Brushes.Black, sdis1 + 20, 15)
             ggb.DrawString(f1, fnt, Brushes.Black, sdis1 + 50, 25)
-            sdis2 = (f1.Length * 30)
+            sdis2 = f1.Length * 30
             ggb.DrawString(")", fnt, Brushes.Black, sdis1 + sdis2 + 50, 25)
             ggb.DrawString("2", fntsisu, Brushes.Black, sdis1 + sdis2 + 70, 23)
             ' da2 is at least 1, so this prints with its own leading minus and gives the form
             ' (x-a)² - b = 0.
             ggb.DrawString((da2 * -1).ToString(), fnt, Brushes.Black, sdis1 + sdis2 + 90, 25)
-            sdis3 = (((da2 * -1).ToString()).Length * 30)
+            sdis3 = (da2 * -1).ToString().Length * 30
             ggb.DrawString("=0", fnt, Brushes.Black, sdis1 + sdis2 + sdis3 + 90, 25)
         End If
 
@@ -506,7 +506,7 @@ Partial Public Class Form71
         End If
         ' Cells are placed 240 by 60 apart but drawn 200 by 55, which leaves a gap between
         ' entries.
-        gb.DrawImage(canvasc, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
+        gb.DrawImage(canvasc, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
         gb.Dispose()
         canvasc.Dispose()
@@ -536,7 +536,7 @@ Partial Public Class Form71
             kiroku.Dispose()
 
         End If
-        gb.DrawImage(canvasc, ((monsux - 1) * 240), ((monsuy - 1) * 60), 200, 55) '手書き除く
+        gb.DrawImage(canvasc, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55) '手書き除く
         Form72.PictureBox1.Image = canvasall
         gb.Dispose()
         canvasc.Dispose()
