@@ -700,7 +700,7 @@ Public Class Form61
         Dim tx6 As Single
         Dim tx5 As Single
         Dim tx3 As Single
-        ' Each side is parsed from the boxes of its entry mode, as in Form31: the integer box when
+        ' Each side is parsed from the boxes of its entry mode: the integer box when
         ' uekai or uekaib is 3, numerator and denominator when it is 2. tx5 and tx3 get the left
         ' and right values, a fraction as sign × numerator ÷ denominator. Grading goes on only
         ' when the left entry is a number, and the right one as well in two-root mode.

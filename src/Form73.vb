@@ -1,6 +1,6 @@
 Public Class Form73
     ''' <summary>
-    ''' As in Form33: canvas is the picture shown in PictureBox1, bunvas the strip where each row is
+    ''' canvas is the picture shown in PictureBox1, bunvas the strip where each row is
     ''' composed, mgaa takes the first row without its top 25 rows, and mgbb is where rutokai
     ''' builds one expression.
     ''' </summary>
@@ -99,7 +99,7 @@ Public Class Form73
     End Sub
 
     ''' <summary>
-    ''' Form33's rutokai for a denominator of 1: draws one root expression on one line at y=25 onto
+    ''' For a denominator of 1: draws one root expression on one line at y=25 onto
     ''' gb and copies it to ggb at (itix, itiy). a is the leading term, c the coefficient in front of
     ''' the root and b the radicand. The return value is the drawn width, used to place whatever
     ''' follows.
