@@ -171,18 +171,18 @@ Partial Public Class Form31
             PictureBox1.BringToFront()
             uekai = 1
             uekaib = 1
-            Dim gb As New Bitmap(800, 100)
-            Dim gg As Graphics = Graphics.FromImage(gb)
-            gg.FillRectangle(Brushes.White, 0, 0, 800, 114)
-            Dim fntm As New Font("Times New Roman", 40, FontStyle.Bold)
-            PictureBox1.Image = gb
-            Dim fb As New Bitmap(PictureBox1.Image)
+            Dim monkon As New Bitmap(800, 100)
+            Dim msp As Graphics = Graphics.FromImage(monkon)
+            msp.FillRectangle(Brushes.White, 0, 0, 800, 114)
+            Dim fnmoji2 As New Font("Times New Roman", 40, FontStyle.Bold)
+            PictureBox1.Image = monkon
+            Dim monkonb As New Bitmap(PictureBox1.Image)
 
 
-            Dim fa As New Bitmap(PictureBox1.Width, PictureBox1.Height)
-            Dim ff As Graphics = Graphics.FromImage(fa)
-            ff.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-            ff.DrawImage(fb, 0, 0, 510, 370)
+            Dim canvasb As New Bitmap(PictureBox1.Width, PictureBox1.Height)
+            Dim g1 As Graphics = Graphics.FromImage(canvasb)
+            g1.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+            g1.DrawImage(monkonb, 0, 0, 510, 370)
             Dim pent As New Pen(Color.Black, 5)
             Dim rnd As New System.Random()
             Dim ba As Integer = rnd.Next(0, 2)
@@ -474,8 +474,8 @@ Partial Public Class Form31
             sdis3 = b1.Length * 30
             ggb.DrawString("x", fnmoji, Brushes.Black, sdis1 + sdis2 + sdis3 + 50, 15)
             ggb.DrawString(d1 & "=0", fnt, Brushes.Black, sdis1 + sdis2 + sdis3 + 80, 25)
-            ff.DrawImage(bunvas, 20, 8, 490, 160)
-            PictureBox1.Image = fa
+            g1.DrawImage(bunvas, 20, 8, 490, 160)
+            PictureBox1.Image = canvasb
             ' The hidden text boxes hold the expected roots for checking: the irrational form for
             ' moncase 0, and numerators and denominators otherwise.
             If moncase = 0 Then
@@ -533,12 +533,12 @@ Partial Public Class Form31
 
             kaitohan = False
             kaisetu = False
-            gg.Dispose()
-            ff.Dispose()
-            fntm.Dispose()
+            msp.Dispose()
+            g1.Dispose()
+            fnmoji2.Dispose()
             pent.Dispose()
-            fb.Dispose()
-            gb.Dispose()
+            monkonb.Dispose()
+            monkon.Dispose()
         End If
 
 
@@ -588,47 +588,47 @@ Partial Public Class Form31
 
     Sub kaitomae()
 
-        Dim gb As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
-        Dim gg As Graphics = Graphics.FromImage(gb)
-        Dim fnt As New Font("Arial", 20)
-        gg.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124)
-        gg.DrawString("答えを入れ", fnt, Brushes.SlateGray, 13, 25)
-        gg.DrawString("解答クリック", fnt, Brushes.DimGray, 10, 65)
-        gg.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = gb
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124)
+        mspbb.DrawString("答えを入れ", fnmoji3, Brushes.SlateGray, 13, 25)
+        mspbb.DrawString("解答クリック", fnmoji3, Brushes.DimGray, 10, 65)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub kaitogosei()
-        Dim gb As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
-        Dim gg As Graphics = Graphics.FromImage(gb)
-        Dim fnt As New Font("Arial", 40, FontStyle.Bold)
-        gg.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124)
-        gg.DrawString("正解", fnt, Brushes.Violet, 16, 36)
-        gg.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = gb
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 40, FontStyle.Bold)
+        mspbb.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124)
+        mspbb.DrawString("正解", fnmoji3, Brushes.Violet, 16, 36)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub kaitogomati()
-        Dim gb As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
-        Dim gg As Graphics = Graphics.FromImage(gb)
-        Dim fnt As New Font("Arial", 30)
-        gg.FillEllipse(Brushes.Yellow, 0, 0, 170, 124)
-        gg.FillRectangle(Brushes.Yellow, 10, 10, 150, 104)
-        gg.DrawString("間違い", fnt, Brushes.Gray, 16, 39)
-        gg.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = gb
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 30)
+        mspbb.FillEllipse(Brushes.Yellow, 0, 0, 170, 124)
+        mspbb.FillRectangle(Brushes.Yellow, 10, 10, 150, 104)
+        mspbb.DrawString("間違い", fnmoji3, Brushes.Gray, 16, 39)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub tokikata()
-        Dim gb As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
-        Dim gg As Graphics = Graphics.FromImage(gb)
-        Dim fnt As New Font("Arial", 20)
-        gg.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124)
-        gg.DrawString("次の問題を", fnt, Brushes.SlateGray, 13, 25)
-        gg.DrawString("　クリック", fnt, Brushes.DimGray, 20, 65)
-        gg.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = gb
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height) ''楽のOKとNGの!マーク
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124)
+        mspbb.DrawString("次の問題を", fnmoji3, Brushes.SlateGray, 13, 25)
+        mspbb.DrawString("　クリック", fnmoji3, Brushes.DimGray, 20, 65)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
 
     Sub monde()
@@ -649,23 +649,23 @@ Partial Public Class Form31
         ' gives column 2.
         monsux = Math.Ceiling(monsu / 8)
 
-        Dim fb As New Bitmap(PictureBox1.Image)
+        Dim canvasc As New Bitmap(PictureBox1.Image)
         Dim gz As Graphics = Graphics.FromImage(canvasall)
         gz.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
-        ' After the first call Form32 shows canvasall itself, so its image is copied into gon
+        ' After the first call Form32 shows canvasall itself, so its image is copied into kiroku
         ' before being drawn back onto canvasall.
         If Form32.PictureBox1.Image IsNot Nothing Then
-            Dim gon As New Bitmap(Form32.PictureBox1.Image)
-            gz.DrawImage(gon, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
-            gon.Dispose()
+            Dim kiroku As New Bitmap(Form32.PictureBox1.Image)
+            gz.DrawImage(kiroku, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
+            kiroku.Dispose()
         End If
 
         ' Each cell is 240 by 60 pixels, and the thumbnail is drawn at 200 by 55 so a margin is
         ' left between cells.
-        gz.DrawImage(fb, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gz.DrawImage(canvasc, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         gz.Dispose()
-        fb.Dispose()
+        canvasc.Dispose()
 
         Form32.PictureBox1.Image = canvasall
     End Sub
@@ -679,19 +679,19 @@ Partial Public Class Form31
         End If
         monsux = Math.Ceiling(monsu / 8)
 
-        Dim fb As New Bitmap(PictureBox1.Image)
+        Dim canvasc As New Bitmap(PictureBox1.Image)
         Dim gz As Graphics = Graphics.FromImage(canvasall)
         gz.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
 
         If Form32.PictureBox1.Image IsNot Nothing Then
-            Dim gon As New Bitmap(Form32.PictureBox1.Image)
-            gz.DrawImage(gon, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
-            gon.Dispose()
+            Dim kiroku As New Bitmap(Form32.PictureBox1.Image)
+            gz.DrawImage(kiroku, 0, 0, Form32.PictureBox1.Width, Form32.PictureBox1.Height)
+            kiroku.Dispose()
         End If
 
-        gz.DrawImage(fb, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gz.DrawImage(canvasc, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         gz.Dispose()
-        fb.Dispose()
+        canvasc.Dispose()
 
         Form32.PictureBox1.Image = canvasall
 
