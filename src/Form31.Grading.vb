@@ -718,7 +718,7 @@ Partial Public Class Form31
                                 Else ' ..+..の場合
                                     g.DrawString(TextBox19.Text, fnt, Brushes.Black, c2 + 30 + 30, 5)
                                     g.DrawLine(rutopen, 585, 56, 645 + TextBox19.Text.Length * 30, 56)
-                                    gap = (60 + +TextBox19.Text.Length * 30 - TextBox17.Text.Length * 30) / 2
+                                    gap = (60 + TextBox19.Text.Length * 30 - TextBox17.Text.Length * 30) / 2
                                     g.DrawString(TextBox17.Text, fnt, Brushes.Black, 575 + gap, 56)
                                 End If
                             End If

@@ -446,11 +446,11 @@ Partial Public Class Form31
                             kota2st = "±" & b2 & "√" & da2s.ToString & (ba1u * -1).ToString
                         End If
                     Else
-                        kota1st = (ba1u).ToString & "±" & b2 & "√" & da2s.ToString
+                        kota1st = ba1u.ToString & "±" & b2 & "√" & da2s.ToString
                         If ba1u > 0 Then
-                            kota2st = "±" & b2 & "√" & da2s.ToString & "+" & (ba1u).ToString
+                            kota2st = "±" & b2 & "√" & da2s.ToString & "+" & ba1u.ToString
                         Else
-                            kota2st = "±" & b2 & "√" & da2s.ToString & (ba1u).ToString
+                            kota2st = "±" & b2 & "√" & da2s.ToString & ba1u.ToString
                         End If
                     End If
 
