@@ -62,28 +62,28 @@ Public Class Form33
         Dim cc4 As String
         Dim dd5 As String
         Dim aaa, bbb As Integer
-        Dim KukeX As Integer
-        Dim Scall As Integer
+        Dim haba As Integer
+        Dim cx As Integer
 
         ' Copying from y=25 drops the top 25 rows of the strip. This lifts the first two rows in
         ' mgaa.
         Dim soruce_area As New Rectangle(0, 25, 1000, 100)
         Dim dest_area As New Rectangle(0, 0, soruce_area.Width, soruce_area.Height)
 
-        Scall = 10
+        cx = 10
         ' The canvas is wiped first, so no row of an earlier drawing is left below the new ones.
         gg.FillRectangle(Brushes.White, 0, 0, 1000, 400)
         ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
-        ggb.DrawString(fbun, fnt, Brushes.Black, Scall, 25)
+        ggb.DrawString(fbun, fnt, Brushes.Black, cx, 25)
         aaa = fbun.Length * 30
-        ggb.DrawString("x", fnmoji, Brushes.Black, Scall + aaa, 15)
-        ggb.DrawString("2", fntsisu, Brushes.Black, Scall + aaa + 35, 23)
-        ggb.DrawString(bbun, fnt, Brushes.Black, Scall + aaa + 50, 25)
+        ggb.DrawString("x", fnmoji, Brushes.Black, cx + aaa, 15)
+        ggb.DrawString("2", fntsisu, Brushes.Black, cx + aaa + 35, 23)
+        ggb.DrawString(bbun, fnt, Brushes.Black, cx + aaa + 50, 25)
         bbb = bbun.Length * 30
-        ggb.DrawString("x", fnmoji, Brushes.Black, Scall + aaa + bbb + 50, 15)
-        ggb.DrawString(fbunzi & "=0", fnt, Brushes.Black, Scall + aaa + bbb + 80, 25)
-        KukeX = (fbunzi & "=0").Length * 30
-        ggb.DrawString("より", fnt2, Brushes.Black, Scall + aaa + bbb + KukeX + 90, 30)
+        ggb.DrawString("x", fnmoji, Brushes.Black, cx + aaa + bbb + 50, 15)
+        ggb.DrawString(fbunzi & "=0", fnt, Brushes.Black, cx + aaa + bbb + 80, 25)
+        haba = (fbunzi & "=0").Length * 30
+        ggb.DrawString("より", fnt2, Brushes.Black, cx + aaa + bbb + haba + 90, 30)
         g.DrawImage(bunvas, dest_area, soruce_area, GraphicsUnit.Pixel)
         ' mgaa is 1000x416 and is drawn at 500x260, which scales x by 0.5 and y by 0.625.
         gg.DrawImage(mgaa, 0, 0, 500, 260)
@@ -152,13 +152,13 @@ Public Class Form33
             End If
             cc4 = h.ToString
             dd5 = (2 * a).ToString
-            Scall = rutokai(60, 0, aa2, bb3, cc4, dd5, 1)
+            cx = rutokai(60, 0, aa2, bb3, cc4, dd5, 1)
             ' The further form with -c, d, h over f is added on the same row only when f differs
             ' from 2a. Its position comes from the width returned by rutokai.
             If f <> 2 * a Then
-                ggb.DrawString("から", fnt2, Brushes.Black, Scall + 70, 30)
-                ggb.DrawString("x", fnmoji, Brushes.Black, Scall + 160, 15)
-                ggb.DrawString("=", fnt, Brushes.Black, Scall + 190, 23)
+                ggb.DrawString("から", fnt2, Brushes.Black, cx + 70, 30)
+                ggb.DrawString("x", fnmoji, Brushes.Black, cx + 160, 15)
+                ggb.DrawString("=", fnt, Brushes.Black, cx + 190, 23)
 
                 aa2 = (c * -1).ToString
                 bb3 = d.ToString
@@ -172,7 +172,7 @@ Public Class Form33
                 ' An Integer is assigned to a String here through implicit conversion.
                 dd5 = f
 
-                rutokai(Scall + 220, 0, aa2, bb3, cc4, dd5, 1)
+                rutokai(cx + 220, 0, aa2, bb3, cc4, dd5, 1)
             End If
             gg.DrawImage(bunvas, 0, 200, 500, 260)
 
@@ -194,10 +194,10 @@ Public Class Form33
                 cc4 = h.ToString
             End If
             dd5 = f
-            Scall = rutokai(60, 0, aa2, bb3, cc4, dd5, 2)
-            ggb.DrawString("x", fnmoji, Brushes.Black, Scall + 100, 15)
-            ggb.DrawString("=", fnt, Brushes.Black, Scall + 130, 23)
-            rutokai(Scall + 160, 0, aa2, bb3, cc4, dd5, 3)
+            cx = rutokai(60, 0, aa2, bb3, cc4, dd5, 2)
+            ggb.DrawString("x", fnmoji, Brushes.Black, cx + 100, 15)
+            ggb.DrawString("=", fnt, Brushes.Black, cx + 130, 23)
+            rutokai(cx + 160, 0, aa2, bb3, cc4, dd5, 3)
             gg.DrawImage(bunvas, 0, 270, 500, 260)
 
             ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
@@ -205,10 +205,10 @@ Public Class Form33
             ggb.DrawString("=", fnt, Brushes.Black, 30, 23)
             ' The final answers are drawn as the fractions kota2/kota4 and kota1/kota3, in that
             ' order.
-            Scall = bun(60, 0, kota2, kota4, 1, "0")
-            ggb.DrawString("x", fnmoji, Brushes.Black, Scall + 100, 15)
-            ggb.DrawString("=", fnt, Brushes.Black, Scall + 130, 23)
-            bun(Scall + 160, 0, kota1, kota3, 1, "0")
+            cx = bun(60, 0, kota2, kota4, 1, "0")
+            ggb.DrawString("x", fnmoji, Brushes.Black, cx + 100, 15)
+            ggb.DrawString("=", fnt, Brushes.Black, cx + 130, 23)
+            bun(cx + 160, 0, kota1, kota3, 1, "0")
             gg.DrawImage(bunvas, 0, 340, 500, 260)
 
         End If
@@ -225,7 +225,7 @@ Public Class Form33
             bb3 = (2 * a).ToString
             ' The strings go to Integer parameters through implicit conversion. They always come
             ' from Integer.ToString here.
-            Scall = bun(60, 0, aa2, bb3, 1, "0")
+            cx = bun(60, 0, aa2, bb3, 1, "0")
             gg.DrawImage(bunvas, 0, 130, 500, 260)
 
             ggb.FillRectangle(Brushes.White, 0, 0, 1000, 145)
@@ -233,7 +233,7 @@ Public Class Form33
             ggb.DrawString("=", fnt, Brushes.Black, 30, 23)
             aa2 = kota1.ToString
             bb3 = kota3.ToString
-            Scall = bun(60, 0, aa2, bb3, 1, "0")
+            cx = bun(60, 0, aa2, bb3, 1, "0")
             gg.DrawImage(bunvas, 0, 200, 500, 260)
 
         End If
@@ -377,20 +377,20 @@ Public Class Form33
         ' x uses max2 twice.
         gb.DrawString("2", fntsisu, Brushes.Black, max2 + max2 + 75 + 35, 5)
 
-        Dim Aaa As String = "-4×" & a & "×" & c
-        ima1 = Aaa.Length * 27 + ma2 + ma3
-        gb.DrawString(Aaa, fnt, Brushes.Black, max2 + max2 + 75 + 30 + 20, 0 + 1)
+        Dim ac4 As String = "-4×" & a & "×" & c
+        ima1 = ac4.Length * 27 + ma2 + ma3
+        gb.DrawString(ac4, fnt, Brushes.Black, max2 + max2 + 75 + 30 + 20, 0 + 1)
         gb.DrawLine(rutopen, max2 + 70 + 35, 0 + 6, max2 + max2 + ima1 + 75 + 120, 0 + 6)
 
         gb.DrawLine(rutopen, 0 + 5, 0 + 53, max2 + max2 + ima1 + 75 + 120 + 5, 0 + 53)
         ma8 = max2 + max2 + ima1 + 75 + 120 + 5
-        Dim boo As String = "2×" & a
-        ima2 = boo.Length * 27
+        Dim bunbo As String = "2×" & a
+        ima2 = bunbo.Length * 27
         ' This centres the denominator under the bar. Example with b="5", a="1", c="6": max2=27,
         ' "-4×1×6" gives ima1=162, the bar ends at 27+27+162+75+120+5=416, and "2×1" is 81 wide.
         ' That gives (416-81)/2=167.5, which Integer assignment rounds to 168.
         ima1 = (max2 + max2 + ima1 + 75 + 120 + 5 - ima2 + ma2) / 2
-        gb.DrawString(boo, fnt, Brushes.Black, ima1, 0 + 56)
+        gb.DrawString(bunbo, fnt, Brushes.Black, ima1, 0 + 56)
 
         ggb.DrawImage(mgbb, itix, itiy)
         Return ma8
