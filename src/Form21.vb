@@ -172,25 +172,25 @@ Public Class Form21
             PictureBox1.BringToFront()
             uekai = 1
             uekaib = 1
-            Dim dbb As New Bitmap(800, 100)
-            Dim gbb As Graphics = Graphics.FromImage(dbb)
-            gbb.FillRectangle(Brushes.White, 0, 0, 800, 114)
-            Dim fnbb As New Font("Times New Roman", 40, FontStyle.Bold)
-            PictureBox1.Image = dbb
-            Dim ctx As New Bitmap(PictureBox1.Image)
-            Dim dcp As New Bitmap(PictureBox1.Width, PictureBox1.Height)
-            Dim gcp As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(dcp)
-            gcp.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-            gcp.DrawImage(ctx, 0, 0, 510, 370)
+            Dim monkon As New Bitmap(800, 100)
+            Dim msp As Graphics = Graphics.FromImage(monkon)
+            msp.FillRectangle(Brushes.White, 0, 0, 800, 114)
+            Dim fnmoji2 As New Font("Times New Roman", 40, FontStyle.Bold)
+            PictureBox1.Image = monkon
+            Dim monkonb As New Bitmap(PictureBox1.Image)
+            Dim canvasb As New Bitmap(PictureBox1.Width, PictureBox1.Height)
+            Dim g1 As Graphics = Graphics.FromImage(canvasb)
+            g1.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+            g1.DrawImage(monkonb, 0, 0, 510, 370)
 
-            Dim line As New Pen(Color.Black, CType(5, Single))
+            Dim line As New Pen(Color.Black, 5)
             Dim rnd As New Random()
-            Dim judge As Integer = rnd.Next(0, 2)
-            Dim kaso As Integer = rnd.Next(0, 5)
+            Dim f As Integer = rnd.Next(0, 2)
+            Dim cases As Integer = rnd.Next(0, 5)
 
-            ' kaso 0–2 (3 in 5) gives two distinct roots, 3 gives roots 0 and fa1, and 4 gives a
+            ' cases 0–2 (3 in 5) gives two distinct roots, 3 gives roots 0 and fa1, and 4 gives a
             ' double root.
-            Select Case kaso
+            Select Case cases
                 Case 0, 1, 2
                     moncase = 0
                     ' Two different roots: fa1 is in ±1..14, ba1 is in ±1..10, and each sign has
@@ -254,7 +254,7 @@ Public Class Form21
                         ggb.DrawString("x", fnmoji, Brushes.Black, sdis1 + sdis2 + 50, 15)
                         ggb.DrawString(d2 & "=0", fnt, Brushes.Black, sdis1 + sdis2 + 80, 25)
                     End If
-                    gcp.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
                 Case 3
                     moncase = 1
                     If rnd.Next(0, 4) < 2 Then
@@ -302,7 +302,7 @@ Public Class Form21
 
                     ggb.DrawString("x", fnmoji, Brushes.Black, sdis1 + sdis2 + sdis3 + 50, 15)
                     ggb.DrawString("=0", fnt, Brushes.Black, sdis1 + sdis2 + sdis3 + 80, 25)
-                    gcp.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
                 Case 4
                     moncase = 2
                     If rnd.Next(0, 4) < 2 Then
@@ -333,13 +333,13 @@ Public Class Form21
                     sdis2 = d1.Length * 30
                     ggb.DrawString("x", fnmoji, Brushes.Black, sdis1 + sdis2 + 50, 15)
                     ggb.DrawString(d2 & "=0", fnt, Brushes.Black, sdis1 + sdis2 + 80, 25)
-                    gcp.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
             End Select
-            PictureBox1.Image = dcp
-            gbb.Dispose()
-            fnbb.Dispose()
-            ctx.Dispose()
-            gcp.Dispose()
+            PictureBox1.Image = canvasb
+            msp.Dispose()
+            fnmoji2.Dispose()
+            monkonb.Dispose()
+            g1.Dispose()
             line.Dispose()
             ' These hidden boxes keep the roots as text: TextBox1 holds the larger root, TextBox2
             ' the smaller, and TextBox4 the denominator.
@@ -428,50 +428,50 @@ Public Class Form21
     ''' it.
     ''' </summary>
     Sub kaitomae()
-        Dim dt As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim gt As Graphics = Graphics.FromImage(dt)
-        Dim fnt As New Font("Arial", 20)
-        gt.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124)
-        gt.DrawString("答えを入れ", fnt, Brushes.SlateGray, 13, 25)
-        gt.DrawString("解答クリック", fnt, Brushes.DimGray, 10, 65)
-        gt.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = dt
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124)
+        mspbb.DrawString("答えを入れ", fnmoji3, Brushes.SlateGray, 13, 25)
+        mspbb.DrawString("解答クリック", fnmoji3, Brushes.DimGray, 10, 65)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub kaitogosei()
-        Dim dt As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim gt As Graphics = Graphics.FromImage(dt)
-        Dim fnt As New Font("Arial", 40, FontStyle.Bold)
-        gt.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124)
-        gt.DrawString("正解", fnt, Brushes.Violet, 16, 36)
-        gt.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = dt
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 40, FontStyle.Bold)
+        mspbb.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124)
+        mspbb.DrawString("正解", fnmoji3, Brushes.Violet, 16, 36)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
 
     End Sub
     Sub kaitogomati()
-        Dim dt As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim gt As Graphics = Graphics.FromImage(dt)
-        Dim fnt As New Font("Arial", 30)
-        gt.FillEllipse(Brushes.Yellow, 0, 0, 170, 124)
-        gt.FillRectangle(Brushes.Yellow, 10, 10, 150, 104)
-        gt.DrawString("間違い", fnt, Brushes.Gray, 16, 39)
-        gt.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = dt
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 30)
+        mspbb.FillEllipse(Brushes.Yellow, 0, 0, 170, 124)
+        mspbb.FillRectangle(Brushes.Yellow, 10, 10, 150, 104)
+        mspbb.DrawString("間違い", fnmoji3, Brushes.Gray, 16, 39)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
 
     End Sub
     Sub tokikata()
 
-        Dim dt As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim gt As Graphics = Graphics.FromImage(dt)
-        Dim fnt As New Font("Arial", 20)
-        gt.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124)
-        gt.DrawString("次の問題を", fnt, Brushes.SlateGray, 13, 25)
-        gt.DrawString("　クリック", fnt, Brushes.DimGray, 20, 65)
-        gt.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = dt
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124)
+        mspbb.DrawString("次の問題を", fnmoji3, Brushes.SlateGray, 13, 25)
+        mspbb.DrawString("　クリック", fnmoji3, Brushes.DimGray, 20, 65)
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub monde()
 
@@ -486,14 +486,14 @@ Public Class Form21
 
         ' canvasall is the image shown on Form22. A copy of the current sheet is drawn back first,
         ' then the new cell on top.
-        Dim bm As New Bitmap(PictureBox1.Image)
+        Dim canvasc As New Bitmap(PictureBox1.Image)
         Dim gm As Graphics = Graphics.FromImage(canvasall)
         gm.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         If Form22.PictureBox1.Image Is Nothing = False Then
-            Dim dl As New Bitmap(Form22.PictureBox1.Image)
-            gm.DrawImage(dl, 0, 0, Form22.PictureBox1.Width, Form22.PictureBox1.Height)
+            Dim kiroku As New Bitmap(Form22.PictureBox1.Image)
+            gm.DrawImage(kiroku, 0, 0, Form22.PictureBox1.Width, Form22.PictureBox1.Height)
         End If
-        gm.DrawImage(bm, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gm.DrawImage(canvasc, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         Form22.PictureBox1.Image = canvasall
 
     End Sub
@@ -510,14 +510,14 @@ Public Class Form21
         If monsuy = 0 Then monsuy = 8
         monsux = CType(Math.Ceiling(monsu / 8), Integer)
 
-        Dim bm As New Bitmap(PictureBox1.Image)
+        Dim canvasc As New Bitmap(PictureBox1.Image)
         Dim gm As Graphics = Graphics.FromImage(canvasall)
         gm.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         If Form22.PictureBox1.Image Is Nothing = False Then
-            Dim dl As New Bitmap(Form22.PictureBox1.Image)
-            gm.DrawImage(dl, 0, 0, Form22.PictureBox1.Width, Form22.PictureBox1.Height)
+            Dim kiroku As New Bitmap(Form22.PictureBox1.Image)
+            gm.DrawImage(kiroku, 0, 0, Form22.PictureBox1.Width, Form22.PictureBox1.Height)
         End If
-        gm.DrawImage(bm, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
+        gm.DrawImage(canvasc, (monsux - 1) * 240, (monsuy - 1) * 60, 200, 55)
         Form22.PictureBox1.Image = canvasall
         monsu = monsu + 1
 
@@ -531,16 +531,16 @@ Public Class Form21
     Sub kurikaito()
 
 
-        Dim numA As Single
+        Dim iv As Single
         ' The integer box of each side in integer mode is parsed before anything else. A side in
         ' fraction mode leaves its hidden integer box empty, and the right box is skipped in
         ' one-root mode (p5 False), because it is hidden and cleared there.
-        If uekai = 3 And Single.TryParse(TextBox5.Text, numA) = False Then
+        If uekai = 3 And Single.TryParse(TextBox5.Text, iv) = False Then
             MessageBox.Show("左の入力値が正しくありません")
             Exit Sub
         End If
         If p5 = True And uekaib = 3 Then
-            If Single.TryParse(TextBox3.Text, numA) = False Then
+            If Single.TryParse(TextBox3.Text, iv) = False Then
                 MessageBox.Show("右の入力値が正しくありません")
                 Exit Sub
             End If
@@ -550,7 +550,7 @@ Public Class Form21
         Button1.Show()
         Dim bmd As New Bitmap(PictureBox1.Image)
         Dim gmd As Graphics = Graphics.FromImage(bmd)
-        Dim line As New Pen(Color.Black, CType(5, Single))
+        Dim line As New Pen(Color.Black, 5)
         Dim fnt2 As New Font("ＭＳ Ｐゴシック", 20)
         Dim fnmoji As New Font("Times New Roman", 40, FontStyle.Bold Or FontStyle.Italic)
         Dim zenkai1 As Boolean, zenkai2 As Boolean
@@ -580,10 +580,10 @@ Public Class Form21
         ' The swap stays in the fields after this call. With a side in fraction mode its integer
         ' box is empty, so the roots keep their order.
         If uekai = 3 And uekaib = 3 AndAlso Single.Parse(TextBox5.Text) < Single.Parse(TextBox3.Text) Then
-            Dim ktud As Integer
-            ktud = kota1
+            Dim w As Integer
+            w = kota1
             kota1 = kota2
-            kota2 = ktud
+            kota2 = w
         End If
         If uekai = 2 Then
             If TextBox6.Text = "" Or TextBox7.Text = "" Then
@@ -709,7 +709,7 @@ Public Class Form21
         ' Accuracy is correct answers over problems shown, in Double. Label6 is at least 1 here
         ' because Button1 raises it before any answer. For example, 2 correct of 3 shows
         ' 66.66666666666667.
-        Label10.Text = (CType(Integer.Parse(Label8.Text) * 100, Double) / Integer.Parse(Label6.Text)).ToString
+        Label10.Text = (Integer.Parse(Label8.Text) * 100 / Integer.Parse(Label6.Text)).ToString
         gmd.DrawString("x", fnmoji, Brushes.Black, 515, 21)
         gmd.DrawString("=", fnt, Brushes.Black, 545, 30)
         gmd.DrawString(",", fnt, Brushes.Black, 698, 42)
@@ -728,7 +728,7 @@ Public Class Form21
             Dim ao, bo As Integer
             ao = TextBox7.TextLength
             bo = TextBox6.TextLength
-            gmd.DrawLine(line, 590, 56, 600 + 27 * (System.Math.Max(ao, bo)), 56)
+            gmd.DrawLine(line, 590, 56, 600 + 27 * Math.Max(ao, bo), 56)
             If ao > bo Then
                 gmd.DrawString(TextBox7.Text, fnt, Brushes.Black, 587, 5)
                 gmd.DrawString(TextBox6.Text, fnt, Brushes.Black, 587 + ((27 * (ao - bo)) / 2), 52)
@@ -743,7 +743,7 @@ Public Class Form21
             aoa = TextBox7.TextLength
             boa = TextBox6.TextLength
             gmd.DrawString("-", fnt, Brushes.Black, 575, 30)
-            gmd.DrawLine(line, 620, 56, 630 + 27 * (System.Math.Max(aoa, boa)), 56)
+            gmd.DrawLine(line, 620, 56, 630 + 27 * Math.Max(aoa, boa), 56)
             If aoa > boa Then
                 gmd.DrawString(TextBox7.Text, fnt, Brushes.Black, 617, 5)
                 gmd.DrawString(TextBox6.Text, fnt, Brushes.Black, 617 + ((27 * (aoa - boa)) / 2), 52)
@@ -757,7 +757,7 @@ Public Class Form21
             aob = TextBox7.TextLength
             bob = TextBox6.TextLength
             gmd.DrawString("+", fnt, Brushes.Black, 575, 30)
-            gmd.DrawLine(line, 620, 56, 630 + 27 * (System.Math.Max(aob, bob)), 56)
+            gmd.DrawLine(line, 620, 56, 630 + 27 * Math.Max(aob, bob), 56)
             If aob > bob Then
                 gmd.DrawString(TextBox7.Text, fnt, Brushes.Black, 617, 5)
                 gmd.DrawString(TextBox6.Text, fnt, Brushes.Black, 617 + ((27 * (aob - bob)) / 2), 52)
@@ -770,7 +770,7 @@ Public Class Form21
             Dim cc, dd As Integer
             cc = TextBox9.TextLength
             dd = TextBox8.TextLength
-            gmd.DrawLine(line, 795, 56, 805 + 27 * (System.Math.Max(cc, dd)), 56)
+            gmd.DrawLine(line, 795, 56, 805 + 27 * Math.Max(cc, dd), 56)
             If cc > dd Then
                 gmd.DrawString(TextBox9.Text, fnt, Brushes.Black, 792, 5)
                 gmd.DrawString(TextBox8.Text, fnt, Brushes.Black, 792 + ((27 * (cc - dd)) / 2), 52)
@@ -784,7 +784,7 @@ Public Class Form21
             ccb = TextBox9.TextLength
             ddb = TextBox8.TextLength
             gmd.DrawString("-", fnt, Brushes.Black, 780, 30)
-            gmd.DrawLine(line, 825, 56, 835 + 27 * (System.Math.Max(ccb, ddb)), 56)
+            gmd.DrawLine(line, 825, 56, 835 + 27 * Math.Max(ccb, ddb), 56)
             If ccb > ddb Then
                 gmd.DrawString(TextBox9.Text, fnt, Brushes.Black, 822, 5)
                 gmd.DrawString(TextBox8.Text, fnt, Brushes.Black, 822 + ((27 * (ccb - ddb)) / 2), 52)
@@ -798,7 +798,7 @@ Public Class Form21
             ccc = TextBox9.TextLength
             ddd = TextBox8.TextLength
             gmd.DrawString("+", fnt, Brushes.Black, 780, 30)
-            gmd.DrawLine(line, 825, 56, 835 + 27 * (System.Math.Max(ccc, ddd)), 56)
+            gmd.DrawLine(line, 825, 56, 835 + 27 * Math.Max(ccc, ddd), 56)
             If ccc > ddd Then
                 gmd.DrawString(TextBox9.Text, fnt, Brushes.Black, 822, 5)
                 gmd.DrawString(TextBox8.Text, fnt, Brushes.Black, 822 + ((27 * (ccc - ddd)) / 2), 52)
@@ -1256,25 +1256,25 @@ Public Class Form21
     ''' </summary>
     Function bun(ByVal xx As Integer, ByVal yy As Integer, ByVal buna As Integer, ByVal bunb As Integer, ByVal fu As Integer, ByVal moji As String) As Integer
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
-        Dim ttl As Integer
+        Dim nagasa As Integer
         Dim cc As Integer
         Dim bd, ad As Integer
         Dim bunum As String = Math.Abs(buna).ToString
         Dim bunbo As String = Math.Abs(bunb).ToString
-        Dim zzz As Integer
+        Dim fugou As Integer
         ' The sign comes from the product of numerator and denominator. A zero numerator gives a
         ' product of 0, which counts as negative here.
         If buna * bunb > 0 Then
-            zzz = 1
+            fugou = 1
         Else
-            zzz = -1
+            fugou = -1
         End If
         ' fu = 0 draws no sign, fu = 1 draws only "-", and any other value also draws "+" for
         ' positive values.
         If fu = 0 Then
             cc = 0
         Else
-            If zzz = -1 Then
+            If fugou = -1 Then
                 gb.DrawString("-", fnt, Brushes.Black, 0, 23)
                 cc = 35
             Else
@@ -1306,14 +1306,14 @@ Public Class Form21
 
         Else
             ' Centers the shorter part over or under the longer. For example, "3" over "12" gives
-            ' ttl = 1·30/2 = 15.
-            ttl = Math.Abs(bunbo.Length - bunum.Length) * 30 / 2
+            ' nagasa = 1·30/2 = 15.
+            nagasa = Math.Abs(bunbo.Length - bunum.Length) * 30 / 2
             If bunum.Length <= bunbo.Length Then
                 gb.DrawString(bunbo, fnt, Brushes.Black, 3 + cc, 45)
-                gb.DrawString(bunum, fnt, Brushes.Black, 3 + ttl + cc, 0)
+                gb.DrawString(bunum, fnt, Brushes.Black, 3 + nagasa + cc, 0)
                 bd = bunbo.Length * 30 + 13
             Else
-                gb.DrawString(bunbo, fnt, Brushes.Black, 3 + cc + ttl, 45)
+                gb.DrawString(bunbo, fnt, Brushes.Black, 3 + cc + nagasa, 45)
                 gb.DrawString(bunum, fnt, Brushes.Black, 3 + cc, 0)
                 bd = bunum.Length * 30 + 13
             End If
