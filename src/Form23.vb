@@ -44,7 +44,7 @@ Public Class Form23
 
         Dim takakeibun As Bitmap
         ' Form21's PictureBox1 must already hold an image when this form loads.
-        takakeibun = New Bitmap(My.Forms.Form21.PictureBox1.Image)
+        takakeibun = New Bitmap(Form21.PictureBox1.Image)
 
         g13.InterpolationMode = InterpolationMode.HighQualityBicubic
         g13.DrawImage(takakeibun, 0, 0, 400, 80)
@@ -54,27 +54,27 @@ Public Class Form23
     End Sub
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
-        Dim kota1, kota2, kota3, a, b, c, d, atama, sisu, pl, atamaka As Integer, fu, fu2, moncase As Integer
+        Dim kota1, kota2, kota3, a, b, c, d, atama, sisu, pl, atamaka As Integer, fa1, fa2, moncase As Integer
         Dim f1, b1, d1, d2 As String
 
         ' All inputs come from Form21's default instance, so this button shows whatever Form21
         ' last stored.
-        fu = My.Forms.Form21.fa1
-        fu2 = My.Forms.Form21.fa2
-        a = My.Forms.Form21.ba1
+        fa1 = Form21.fa1
+        fa2 = Form21.fa2
+        a = Form21.ba1
 
-        f1 = My.Forms.Form21.f1
-        b1 = My.Forms.Form21.b1
+        f1 = Form21.f1
+        b1 = Form21.b1
 
-        c = My.Forms.Form21.da1
-        d = My.Forms.Form21.da2
+        c = Form21.da1
+        d = Form21.da2
 
-        d1 = My.Forms.Form21.d1
-        d2 = My.Forms.Form21.d2
-        moncase = My.Forms.Form21.moncase
-        kota1 = My.Forms.Form21.kota1
-        kota3 = My.Forms.Form21.kota3
-        kota2 = My.Forms.Form21.kota2
+        d1 = Form21.d1
+        d2 = Form21.d2
+        moncase = Form21.moncase
+        kota1 = Form21.kota1
+        kota3 = Form21.kota3
+        kota2 = Form21.kota2
 
         ' Copying through rectSrc drops the top 25 rows of bunvas, so the line sits higher. The
         ' third step draws bunvas directly and is not cropped.
@@ -284,34 +284,34 @@ Public Class Form23
     Function bun(xx As Integer, yy As Integer, buna As Integer, bunb As Integer, fu As Integer, moji As String) As Integer
 
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
-        Dim bunen As Integer, sisuu As Integer, ph As Integer, sa As Integer
+        Dim gonzon As Integer, sizesuu As Integer, bunsen As Integer, fugou As Integer
 
-        Dim sabun As Integer, shs As String, dhs As String
-        shs = Math.Abs(buna).ToString '分子（絶対値）
-        dhs = Math.Abs(bunb).ToString '分母（絶対値）
+        Dim sabun As Integer, suba As String, subb As String
+        suba = Math.Abs(buna).ToString '分子（絶対値）
+        subb = Math.Abs(bunb).ToString '分母（絶対値）
 
 
         ' A zero numerator counts as positive. The product must stay within Integer range.
         If buna * bunb >= 0 Then
-            sa = 1
+            fugou = 1
         Else
-            sa = -1
+            fugou = -1
         End If
 
 
         ' fu = 0 never draws a sign, even for a negative value. fu = 1 draws only a minus. Any
         ' other value always draws + or -.
         If fu = 0 Then
-            bunen = 0
+            gonzon = 0
         Else
-            If sa = -1 Then
+            If fugou = -1 Then
                 gb.DrawString("-", fnt, Brushes.Black, 0, 23)
-                bunen = 35
+                gonzon = 35
             ElseIf fu = 1 Then
-                bunen = 0
+                gonzon = 0
             Else
                 gb.DrawString("+", fnt, Brushes.Black, 0, 23)
-                bunen = 35
+                gonzon = 35
             End If
         End If
 
@@ -319,44 +319,44 @@ Public Class Form23
         If Math.Abs(bunb) = 1 Then
             ' A coefficient of 1 is left out before a variable (x rather than 1x). It is kept only
             ' when there is no variable.
-            If shs = 1 Then
+            If suba = 1 Then
 
                 If moji = "0" Then
-                    gb.DrawString(shs, fnt, Brushes.Black, bunen, 23)
-                    sisuu = shs.Length * 30
-                    ph = bunen + sisuu
+                    gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                    sizesuu = suba.Length * 30
+                    bunsen = gonzon + sizesuu
                 Else
-                    ph = bunen
+                    bunsen = gonzon
                 End If
             Else
-                gb.DrawString(shs, fnt, Brushes.Black, bunen, 23)
-                sisuu = shs.Length * 30
-                ph = bunen + sisuu
+                gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                sizesuu = suba.Length * 30
+                bunsen = gonzon + sizesuu
 
             End If
         Else
             ' A zero numerator over any other denominator is shown as 0, not as a fraction.
             If buna = 0 Then
-                gb.DrawString("0", fnt, Brushes.Black, bunen, 23)
-                ph = bunen + 30
+                gb.DrawString("0", fnt, Brushes.Black, gonzon, 23)
+                bunsen = gonzon + 30
             Else
                 ' The shorter number is centred over the longer one. For 3/12 the offset is
                 ' (2-1)*30/2 = 15 px.
-                sabun = (Math.Abs(dhs.Length - shs.Length) * 30) / 2
-                If shs.Length <= dhs.Length Then
-                    gb.DrawString(dhs, fnt, Brushes.Black, 3 + bunen, 45) '下の数字（分母）
-                    gb.DrawString(shs, fnt, Brushes.Black, 3 + sabun + bunen, 0) '上の数字(分子）
-                    sisuu = dhs.Length * 30 + 13
+                sabun = (Math.Abs(subb.Length - suba.Length) * 30) / 2
+                If suba.Length <= subb.Length Then
+                    gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon, 45) '下の数字（分母）
+                    gb.DrawString(suba, fnt, Brushes.Black, 3 + sabun + gonzon, 0) '上の数字(分子）
+                    sizesuu = subb.Length * 30 + 13
                 Else
-                    gb.DrawString(dhs, fnt, Brushes.Black, 3 + bunen + sabun, 45) '下の数字（分母）
-                    gb.DrawString(shs, fnt, Brushes.Black, 3 + bunen, 0) '上の数字(分子）
-                    sisuu = shs.Length * 30 + 13
+                    gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon + sabun, 45) '下の数字（分母）
+                    gb.DrawString(suba, fnt, Brushes.Black, 3 + gonzon, 0) '上の数字(分子）
+                    sizesuu = suba.Length * 30 + 13
                 End If
 
                 ' The bar spans the longer number plus 13 px. The next piece starts 4 px before
                 ' the bar's end.
-                gb.DrawLine(bunpen, 5 + bunen, 50, bunen + sisuu, 50) '分数の線
-                ph = bunen + sisuu - 4
+                gb.DrawLine(bunpen, 5 + gonzon, 50, gonzon + sizesuu, 50) '分数の線
+                bunsen = gonzon + sizesuu - 4
 
             End If
         End If
@@ -365,14 +365,14 @@ Public Class Form23
         ' "0" in moji means no variable.
         If moji = "0" Then
         Else
-            gb.DrawString(moji, fnmoji, Brushes.Black, ph, 15)
-            ph = ph + moji.Length * 30 + 10
+            gb.DrawString(moji, fnmoji, Brushes.Black, bunsen, 15)
+            bunsen = bunsen + moji.Length * 30 + 10
         End If
 
         ' The tile's white band also covers what was under it on bunvas.
         ggb.DrawImage(mgbb, xx, yy)
 
-        Return ph
+        Return bunsen
 
     End Function
 
@@ -381,30 +381,30 @@ Public Class Form23
     ''' one window rather than opening copies.
     ''' </summary>
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        My.Forms.Form26.Show()
+        Form26.Show()
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        My.Forms.Form27.Show()
+        Form27.Show()
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        My.Forms.Form28.Show()
+        Form28.Show()
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
-        My.Forms.Form29.Show()
+        Form29.Show()
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
-        My.Forms.Form16.Show()
+        Form16.Show()
     End Sub
 
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
-        My.Forms.Form18.Show()
+        Form18.Show()
     End Sub
 
     Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button8.Click
-        My.Forms.Form4.Show()
+        Form4.Show()
     End Sub
 End Class
