@@ -187,27 +187,27 @@ Public Class Form51
             g1.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             g1.DrawImage(cv, 0, 0, 510, 370)
             Dim bunpen As New Pen(Color.Black, 5)
-            Dim ake As New Random()
+            Dim rand As New Random()
             '2次方程式の問題作成
-            Dim s As Integer = ake.Next(0, 2)
-            ' s2 picks the problem type. Values 0 to 2 (three chances in eight) give moncase 0,
+            Dim s As Integer = rand.Next(0, 2)
+            ' cases picks the problem type. Values 0 to 2 (three chances in eight) give moncase 0,
             ' and 3 to 7 each give one of moncase 1 to 5.
-            Dim s2 As Integer = ake.Next(0, 8)
-            Select Case s2
+            Dim cases As Integer = rand.Next(0, 8)
+            Select Case cases
                 Case 0, 1, 2 '強制的についても大丈夫なように両方ともマイナス
                     moncase = 0
                     ' This picks two distinct roots fa1 and ba1, from ±1..14 and ±1..10; the loop
                     ' rejects a double root.
                     Do
-                        If ake.Next(0, 4) < 2 Then
-                            fa1 = ake.Next(1, 15)
+                        If rand.Next(0, 4) < 2 Then
+                            fa1 = rand.Next(1, 15)
                         Else
-                            fa1 = ake.Next(1, 15) * (-1)
+                            fa1 = rand.Next(1, 15) * (-1)
                         End If
-                        If ake.Next(0, 4) < 2 Then
-                            ba1 = ake.Next(1, 11)
+                        If rand.Next(0, 4) < 2 Then
+                            ba1 = rand.Next(1, 11)
                         Else
-                            ba1 = ake.Next(1, 11) * (-1)
+                            ba1 = rand.Next(1, 11) * (-1)
                         End If
                     Loop Until fa1 <> ba1
                     If fa1 * (-1) > 0 Then
@@ -255,7 +255,7 @@ Public Class Form51
                     End If
                     ' fa2 is the leading coefficient, 2 to 7, so the shown equation never starts
                     ' with x² alone.
-                    fa2 = ake.Next(2, 8)
+                    fa2 = rand.Next(2, 8)
                     f2u = fa2.ToString
                     If da1 * fa2 > 0 Then
                         f2s = "+" + (da1 * fa2).ToString
@@ -294,20 +294,20 @@ Public Class Form51
                 Case 3 'ax^2+bx=0型
                     moncase = 1
                     ' The roots are 0 and fa1; ba1 is the leading coefficient, from ±2..14.
-                    If ake.Next(0, 4) < 2 Then
-                        fa1 = ake.Next(1, 11)
+                    If rand.Next(0, 4) < 2 Then
+                        fa1 = rand.Next(1, 11)
                     Else
-                        fa1 = ake.Next(1, 11) * (-1)
+                        fa1 = rand.Next(1, 11) * (-1)
                     End If
                     If fa1 * (-1) > 0 Then
                         f1 = "+" + (fa1 * (-1)).ToString
                     Else
                         f1 = (fa1 * (-1)).ToString
                     End If
-                    If ake.Next(0, 4) < 2 Then
-                        ba1 = ake.Next(2, 15)
+                    If rand.Next(0, 4) < 2 Then
+                        ba1 = rand.Next(2, 15)
                     Else
-                        ba1 = ake.Next(2, 15) * (-1)
+                        ba1 = rand.Next(2, 15) * (-1)
                     End If
                     b1 = ba1.ToString
                     If ba1 = 1 Then
@@ -352,10 +352,10 @@ Public Class Form51
                     g1.DrawImage(bunvas, 20, 8, 490, 160)
                 Case 4 'a2x^2+b2x+c2=0型
                     moncase = 2
-                    If ake.Next(0, 4) < 2 Then
-                        fa1 = ake.Next(1, 10)
+                    If rand.Next(0, 4) < 2 Then
+                        fa1 = rand.Next(1, 10)
                     Else
-                        fa1 = ake.Next(1, 10) * (-1)
+                        fa1 = rand.Next(1, 10) * (-1)
                     End If
                     If fa1 * (-1) > 0 Then
                         f1 = "+" + (fa1 * (-1)).ToString
@@ -372,7 +372,7 @@ Public Class Form51
                     End If
                     da2 = fa1 * fa1
                     d2 = "+" + da2.ToString
-                    fa2 = ake.Next(2, 8)
+                    fa2 = rand.Next(2, 8)
                     f2u = fa2.ToString
                     If da1 * fa2 > 0 Then
                         f2s = "+" + (da1 * fa2).ToString
@@ -402,15 +402,15 @@ Public Class Form51
                     ' These are the same roots as moncase 0, but the equation is divided by fa2
                     ' and shown with fractional coefficients.
                     Do
-                        If ake.Next(0, 4) < 2 Then
-                            fa1 = ake.Next(1, 15)
+                        If rand.Next(0, 4) < 2 Then
+                            fa1 = rand.Next(1, 15)
                         Else
-                            fa1 = ake.Next(1, 15) * (-1)
+                            fa1 = rand.Next(1, 15) * (-1)
                         End If
-                        If ake.Next(0, 4) < 2 Then
-                            ba1 = ake.Next(1, 11)
+                        If rand.Next(0, 4) < 2 Then
+                            ba1 = rand.Next(1, 11)
                         Else
-                            ba1 = ake.Next(1, 11) * (-1)
+                            ba1 = rand.Next(1, 11) * (-1)
                         End If
                     Loop Until fa1 <> ba1
                     If fa1 * (-1) > 0 Then
@@ -451,7 +451,7 @@ Public Class Form51
                         kota1 = fa1
                         kota2 = ba1
                     End If
-                    fa2 = ake.Next(2, 8)
+                    fa2 = rand.Next(2, 8)
                     f2u = fa2.ToString
                     If da1 * fa2 > 0 Then
                         f2s = "+" + (da1 * fa2).ToString
@@ -530,19 +530,19 @@ Public Class Form51
                     g1.DrawImage(bunvas, 20, 8, 490, 160)
                 Case 6 'Bunsu2次式の係数は1型
                     moncase = 4
-                    If ake.Next(0, 4) < 2 Then
+                    If rand.Next(0, 4) < 2 Then
                         ' The roots are 0 and fa1, with fa1 from ±2..15; ba1 is ±1, the sign of
                         ' the x² numerator.
-                        fa1 = ake.Next(2, 16)
+                        fa1 = rand.Next(2, 16)
                     Else
-                        fa1 = ake.Next(2, 16) * (-1)
+                        fa1 = rand.Next(2, 16) * (-1)
                     End If
                     If fa1 * (-1) > 0 Then
                         f1 = "+" + (fa1 * (-1)).ToString
                     Else
                         f1 = (fa1 * (-1)).ToString
                     End If
-                    If ake.Next(0, 4) < 2 Then
+                    If rand.Next(0, 4) < 2 Then
                         ba1 = 1
                     Else
                         ba1 = -1
@@ -607,10 +607,10 @@ Public Class Form51
                 Case 7 'apxxbpx=0型
                     moncase = 5
                     ' This gives a double root fa1 from ±2..9, with da1 and da2 as in moncase 2.
-                    If ake.Next(0, 4) < 2 Then
-                        fa1 = ake.Next(2, 10)
+                    If rand.Next(0, 4) < 2 Then
+                        fa1 = rand.Next(2, 10)
                     Else
-                        fa1 = ake.Next(2, 10) * (-1)
+                        fa1 = rand.Next(2, 10) * (-1)
                     End If
                     If fa1 * (-1) > 0 Then
                         f1 = "+" + (fa1 * (-1)).ToString
@@ -628,7 +628,7 @@ Public Class Form51
                     ' fa2 becomes |fa1|, fa1², or a product of small divisors of da1 and da2.
                     ' Since |fa1| is at least 2, fa2 is at least 2 on the first pass.
                     Do
-                        Select Case ake.Next(0, 3)
+                        Select Case rand.Next(0, 3)
                             Case 0
                                 fa2 = Math.Abs(fa1)
                             Case 1
@@ -1729,23 +1729,23 @@ Public Class Form51
     ''' </summary>
     Public Function bun(xx As Integer, yy As Integer, buna As Integer, bunb As Integer, fu As Integer, moji As String) As Integer
         Dim stra, strb As String
-        Dim i1, i2, s1, moji2, bunbox As Integer
+        Dim i1, i2, s1, sizesuu, fugou As Integer
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
         stra = Math.Abs(buna).ToString
         strb = Math.Abs(bunb).ToString
         ' The sign comes from the product, so a negative denominator also gives a minus. The shown
         ' callers never pass a zero numerator.
         If buna * bunb > 0 Then
-            bunbox = 1 'プラス
+            fugou = 1 'プラス
         Else
-            bunbox = -1
+            fugou = -1
         End If
         ' fu 0 draws no sign; fu 1 draws a sign only when negative, for a leading term; any other
         ' fu always draws "+" or "-".
         If fu = 0 Then
             s1 = 0
         Else
-            If bunbox = -1 Then
+            If fugou = -1 Then
                 gb.DrawString("-", fnt, Brushes.Black, 0, 23)
                 s1 = 35
             Else
@@ -1763,15 +1763,15 @@ Public Class Form51
             If stra = 1 Then
                 If moji = "0" Then
                     gb.DrawString(stra, fnt, Brushes.Black, s1, 23)
-                    moji2 = stra.Length * 30
-                    i1 = s1 + moji2
+                    sizesuu = stra.Length * 30
+                    i1 = s1 + sizesuu
                 Else
                     i1 = s1
                 End If
             Else
                 gb.DrawString(stra, fnt, Brushes.Black, s1, 23)
-                moji2 = stra.Length * 30
-                i1 = s1 + moji2
+                sizesuu = stra.Length * 30
+                i1 = s1 + sizesuu
             End If
         Else
             ' The shorter string is centred: "3" over "12" shifts the 3 by 15 px.
@@ -1779,15 +1779,15 @@ Public Class Form51
             If stra.Length <= strb.Length Then
                 gb.DrawString(strb, fnt, Brushes.Black, 3 + s1, 45)
                 gb.DrawString(stra, fnt, Brushes.Black, 3 + i2 + s1, 0)
-                moji2 = strb.Length * 30 + 13
+                sizesuu = strb.Length * 30 + 13
             Else
                 gb.DrawString(strb, fnt, Brushes.Black, 3 + s1 + i2, 45)
                 gb.DrawString(stra, fnt, Brushes.Black, 3 + s1, 0)
-                moji2 = stra.Length * 30 + 13
+                sizesuu = stra.Length * 30 + 13
             End If
-            gb.DrawLine(bunpen, 5 + s1, 50, s1 + moji2, 50)
+            gb.DrawLine(bunpen, 5 + s1, 50, s1 + sizesuu, 50)
             ' The next item starts 4 px before the end of the bar.
-            i1 = s1 + moji2 - 4
+            i1 = s1 + sizesuu - 4
         End If
         If moji = "0" Then
         Else
