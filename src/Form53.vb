@@ -56,7 +56,7 @@ Public Class Form53
         Dim rect As New Rectangle(0, 0, 1000, 100)
         Dim rect3 As New Rectangle(0, 0, rect2.Width, rect2.Height)
         Dim iii, 文字数, nn, kai1, kai2, xa, xb, ka, kb, ta, tb As Integer
-        Dim fa1, fa2, wari As String
+        Dim f1, b1, wari As String
 
         ' The equation is (xa/xb)x² + (ka/kb)x + ta/tb = 0, read back from the fields each kind
         ' sets, and its roots are kai1 and kai2. The roots come from fa1 and ba1, since kurikaito
@@ -143,17 +143,17 @@ Public Class Form53
         g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
         gg.DrawImage(mgaa, 0, 110, 500, 260)
 
-        ' fa1 and fa2 are the negated roots, with an explicit "+" when positive, so "(x" & fa1 &
+        ' f1 and b1 are the negated roots, with an explicit "+" when positive, so "(x" & f1 &
         ' ")" reads (x-2) for a root of 2.
         If kai1 * -1 > 0 Then
-            fa1 = "+" & (kai1 * -1).ToString
+            f1 = "+" & (kai1 * -1).ToString
         Else
-            fa1 = (kai1 * -1).ToString
+            f1 = (kai1 * -1).ToString
         End If
         If kai2 * -1 > 0 Then
-            fa2 = "+" & (kai2 * -1).ToString
+            b1 = "+" & (kai2 * -1).ToString
         Else
-            fa2 = (kai2 * -1).ToString
+            b1 = (kai2 * -1).ToString
         End If
         Select Case Form51.moncase
             Case 0, 3
@@ -161,10 +161,10 @@ Public Class Form53
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa1 & ")(", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa1.Length * 30
+                ggb.DrawString(f1 & ")(", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = f1.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 80, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
                 gg.DrawImage(mgaa, 0, 150, 500, 260)
 
@@ -172,11 +172,11 @@ Public Class Form53
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = (fa1 & ")=0 ,  (").Length * 30 - 45
+                ggb.DrawString(f1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = (f1 & ")=0 ,  (").Length * 30 - 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
-                nn = (fa2 & ")=0").Length * 30
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                nn = (b1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + nn + 50, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
                 gg.DrawImage(mgaa, 0, 190, 500, 260)
@@ -187,7 +187,7 @@ Public Class Form53
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii, 15)
                 ggb.DrawString("(", fnt, Brushes.Black, iii + 35, 25)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 55, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 85, 25)
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 85, 25)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
                 gg.DrawImage(mgaa, 0, 150, 500, 260)
 
@@ -197,8 +197,8 @@ Public Class Form53
                 ggb.DrawString("=0 ,  (", fnt, Brushes.Black, iii + 30, 25)
                 ' 185 is a fixed offset sized to the fixed text "=0 ,  (".
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 185, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 215, 25)
-                nn = (fa2 & ")=0").Length * 30
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 215, 25)
+                nn = (b1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + nn + 235, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
                 gg.DrawImage(mgaa, 0, 190, 500, 260)
@@ -208,8 +208,8 @@ Public Class Form53
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa1 & ")", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa1.Length * 30
+                ggb.DrawString(f1 & ")", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = f1.Length * 30
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 文字数 + 65, 25)
                 ggb.DrawString("=0", fnt, Brushes.Black, iii + 文字数 + 85, 25)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
@@ -219,8 +219,8 @@ Public Class Form53
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 50, 25)
-                nn = (fa1 & ")=0").Length * 30
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 50, 25)
+                nn = (f1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + nn + 70, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
                 gg.DrawImage(mgaa, 0, 190, 500, 260)
@@ -263,7 +263,7 @@ Public Class Form53
         ' xx to xx + 350 across those rows.
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
         Dim stra, strb As String
-        Dim i1, i2, s1, moji2 As Integer
+        Dim i1, i2, s1, sizesuu As Integer
         stra = Math.Abs(buna).ToString
         strb = Math.Abs(bunb).ToString
         If buna * bunb < 0 Then
@@ -282,8 +282,8 @@ Public Class Form53
                 i1 = s1
             Else
                 gb.DrawString(stra, fnt, Brushes.Black, s1, 23)
-                moji2 = stra.Length * 30
-                i1 = s1 + moji2
+                sizesuu = stra.Length * 30
+                i1 = s1 + sizesuu
             End If
         Else
             ' The shorter of numerator and denominator is centred: "3" over "12" shifts the 3 by
@@ -292,15 +292,15 @@ Public Class Form53
             If stra.Length <= strb.Length Then
                 gb.DrawString(strb, fnt, Brushes.Black, 3 + s1, 45)
                 gb.DrawString(stra, fnt, Brushes.Black, 3 + i2 + s1, 0)
-                moji2 = strb.Length * 30 + 13
+                sizesuu = strb.Length * 30 + 13
             Else
                 gb.DrawString(strb, fnt, Brushes.Black, 3 + s1 + i2, 45)
                 gb.DrawString(stra, fnt, Brushes.Black, 3 + s1, 0)
-                moji2 = stra.Length * 30 + 13
+                sizesuu = stra.Length * 30 + 13
             End If
             ' The bar at y 50 sits between the numerator at y 0 and the denominator at y 45.
-            gb.DrawLine(bunpen, 5 + s1, 50, s1 + moji2, 50)
-            i1 = s1 + moji2 - 4
+            gb.DrawLine(bunpen, 5 + s1, 50, s1 + sizesuu, 50)
+            i1 = s1 + sizesuu - 4
         End If
         If moji <> "0" Then
             gb.DrawString(moji, fnmoji, Brushes.Black, i1, 15)
