@@ -92,16 +92,16 @@ Public Class Form63
         ' In every case gf1 and gf2 are the two values printed as the answers, and the factors are
         ' built as (x - gf1)(x - gf2). In case 2 the answers are written as gf3·x = gf1, gf2.
         Dim moncase As Integer = Form61.moncase
-        Dim gg7 As Integer = Form61.kota1
-        Dim gg9 As Integer = Form61.kota3   'どのタイプの解説を説明しているか
-        Dim gg8 As Integer = Form61.kota2
+        Dim kota1 As Integer = Form61.kota1
+        Dim kota3 As Integer = Form61.kota3   'どのタイプの解説を説明しているか
+        Dim kota2 As Integer = Form61.kota2
         Dim rect2 As New Rectangle(0, 25, 1000, 100)
         Dim rect As New Rectangle(0, 0, 1000, 100)
         Dim rect3 As New Rectangle(0, 0, rect2.Width, rect2.Height)
 
         Dim iii, 文字数, ga2, nn, gata, gata2 As Integer
         Dim kuku, aka, kuta, kuta2, watasi1, watasi2 As Integer
-        Dim fa1, fa2, magai, gada, acc As String
+        Dim f1, b1, magai, gada, acc As String
 
         ' The canvas is whitened first, so no row of an earlier solution is left beside this one.
         gg.FillRectangle(Brushes.White, 0, 0, 1000, 400)
@@ -146,7 +146,7 @@ Public Class Form63
                         ga2 = (gf6 & "=" & gf3).Length * 28
                         ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + ga2 + 80, 15)
                         ggb.DrawString(gf4, fnt, Brushes.Black, iii + 文字数 + ga2 + 110, 25)
-                        nn = gf4.ToString.Length * 30
+                        nn = gf4.Length * 30
                         ggb.DrawString("の右辺を移項すると", fnt2, Brushes.Black, iii + 文字数 + ga2 + nn + 120, 32)
                     End If
                 End If
@@ -205,24 +205,24 @@ Public Class Form63
 
                 iii = 150
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
-                ' fa1 and fa2 are the negated roots, with an explicit "+" when positive, so "(x" &
-                ' fa1 & ")" reads (x-2) for a root of 2.
+                ' f1 and b1 are the negated roots, with an explicit "+" when positive, so "(x" &
+                ' f1 & ")" reads (x-2) for a root of 2.
                 If gf1 * -1 > 0 Then
-                    fa1 = "+" & (gf1 * -1).ToString
+                    f1 = "+" & (gf1 * -1).ToString
                 Else
-                    fa1 = (gf1 * -1).ToString
+                    f1 = (gf1 * -1).ToString
                 End If
                 If gf2 * -1 > 0 Then
-                    fa2 = "+" & (gf2 * -1).ToString
+                    b1 = "+" & (gf2 * -1).ToString
                 Else
-                    fa2 = (gf2 * -1).ToString
+                    b1 = (gf2 * -1).ToString
                 End If
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa1 & ")(", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa1.Length * 30
+                ggb.DrawString(f1 & ")(", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = f1.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 80, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -232,13 +232,13 @@ Public Class Form63
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
                 ' The x of the second bracket goes at this string's estimated width minus 45 px.
-                ' Example: fa1 = "-2" gives 10 characters, so the x lands at 80 + 255.
-                ggb.DrawString(fa1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = (fa1 & ")=0 ,  (").Length * 30 - 45
+                ' Example: f1 = "-2" gives 10 characters, so the x lands at 80 + 255.
+                ggb.DrawString(f1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = (f1 & ")=0 ,  (").Length * 30 - 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
 
-                nn = (fa2 & ")=0").Length * 30
+                nn = (b1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + nn + 50, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -280,10 +280,10 @@ Public Class Form63
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
 
                 ggb.DrawString(gf3 & ")", fnt, Brushes.Black, iii + 50, 23)
-                文字数 = (gf3).Length * 30 + 20
+                文字数 = gf3.Length * 30 + 20
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 文字数 + 50, 23)
                 ggb.DrawString("=" & gf5 & "(", fnt, Brushes.Black, iii + 文字数 + 70, 23)
-                ga2 = (gf5).Length * 30 + 45
+                ga2 = gf5.Length * 30 + 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + ga2 + 70, 15)
 
                 ggb.DrawString(gf3 & ")", fnt, Brushes.Black, iii + 文字数 + ga2 + 100, 23)
@@ -296,7 +296,7 @@ Public Class Form63
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
 
                 ggb.DrawString(gf3 & ")", fnt, Brushes.Black, iii + 50, 23)
-                文字数 = (gf3).Length * 30 + 20
+                文字数 = gf3.Length * 30 + 20
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 文字数 + 50, 23)
 
                 ' gf5 is reused for the moved coefficient -gd1, so the right-side text read from
@@ -314,7 +314,7 @@ Public Class Form63
                 End If
 
                 ggb.DrawString(gf5 & "(", fnt, Brushes.Black, iii + 文字数 + 70, 23)
-                ga2 = (gf5).Length * 30 + 15
+                ga2 = gf5.Length * 30 + 15
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + ga2 + 70, 15)
 
                 ggb.DrawString(gf3 & ")=0", fnt, Brushes.Black, iii + 文字数 + ga2 + 100, 23)
@@ -329,7 +329,7 @@ Public Class Form63
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
 
                 ggb.DrawString(gf3 & ")(", fnt, Brushes.Black, iii + 50, 23)
-                文字数 = (gf3).Length * 30 + 30
+                文字数 = gf3.Length * 30 + 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 50, 15)
                 ' The second bracket joins gf3 and the moved coefficient -gd1 with its sign. For
                 ' example, "+2" and -3 give (x+2-3), and "+2" and 1 give (x+2+1).
@@ -341,22 +341,22 @@ Public Class Form63
                 iii = 150
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 If gf1 * -1 > 0 Then
-                    fa1 = "+" & (gf1 * -1).ToString
+                    f1 = "+" & (gf1 * -1).ToString
                 Else
-                    fa1 = (gf1 * -1).ToString
+                    f1 = (gf1 * -1).ToString
                 End If
                 If gf2 * -1 > 0 Then
-                    fa2 = "+" & (gf2 * -1).ToString
+                    b1 = "+" & (gf2 * -1).ToString
                 Else
-                    fa2 = (gf2 * -1).ToString
+                    b1 = (gf2 * -1).ToString
                 End If
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ' Factors and roots are listed as fa2/gf2 first, the reverse of case 0.
-                ggb.DrawString(fa2 & ")(", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa2.Length * 30
+                ' Factors and roots are listed as b1/gf2 first, the reverse of case 0.
+                ggb.DrawString(b1 & ")(", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = b1.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 80, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -365,12 +365,12 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = (fa2 & ")=0 ,  (").Length * 30 - 45
+                ggb.DrawString(b1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = (b1 & ")=0 ,  (").Length * 30 - 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
 
-                ga2 = (fa1 & ")=0").Length * 30
+                ga2 = (f1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + ga2 + 50, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -402,17 +402,17 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, 0, 23)
                 ggb.DrawString(gf3, fnt, Brushes.Black, 20, 23)
-                iii = (gf3).Length * 30
+                iii = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
                 ggb.DrawString(gf4 & ")", fnt, Brushes.Black, iii + 50, 23)
-                文字数 = (gf4).Length * 30 + 20
+                文字数 = gf4.Length * 30 + 20
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 文字数 + 50, 23)
                 If gd1 = 0 Then
 
                     ggb.DrawString(gf6 & "=0", fnt, Brushes.Black, iii + 文字数 + 70, 23)
                 Else
                     ggb.DrawString(gf5 & "(", fnt, Brushes.Black, iii + 文字数 + 70, 23)
-                    gata = (gf5).Length * 30 + 10
+                    gata = gf5.Length * 30 + 10
                     ggb.DrawString(gf3, fnt, Brushes.Black, iii + 文字数 + gata + 70, 23)
                     ' iii is counted twice because gf3 has now been drawn twice on this row.
                     ggb.DrawString("x", fnmoji, Brushes.Black, iii * 2 + 文字数 + gata + 70, 15)
@@ -427,11 +427,11 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, 0, 23)
                 ggb.DrawString(gf3, fnt, Brushes.Black, 20, 23)
-                iii = (gf3).Length * 30
+                iii = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
 
                 ' magai is -(gb2 + gf1), so the constant gb2 plus magai equals -gf1, which matches
-                ' fa1 on the next row. Example: gb2 = 3 and gf1 = 5 give "-8". When the sum is 0,
+                ' f1 on the next row. Example: gb2 = 3 and gf1 = 5 give "-8". When the sum is 0,
                 ' nothing is added.
                 If (gb2 + gf1) * -1 > 0 Then
                     magai = "+" & ((gb2 + gf1) * -1).ToString
@@ -463,23 +463,23 @@ Public Class Form63
 
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 If gf1 * -1 > 0 Then
-                    fa1 = "+" & (gf1 * -1).ToString
+                    f1 = "+" & (gf1 * -1).ToString
                 Else
-                    fa1 = (gf1 * -1).ToString
+                    f1 = (gf1 * -1).ToString
                 End If
                 If gf2 * -1 > 0 Then
-                    fa2 = "+" & (gf2 * -1).ToString
+                    b1 = "+" & (gf2 * -1).ToString
                 Else
-                    fa2 = (gf2 * -1).ToString
+                    b1 = (gf2 * -1).ToString
                 End If
                 ggb.DrawString("(", fnt, Brushes.Black, 0, 23)
                 ggb.DrawString(gf3, fnt, Brushes.Black, 20, 23)
-                iii = (gf3).Length * 30
+                iii = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa1 & ")(" & gf3, fnt, Brushes.Black, iii + 50, 23)
-                文字数 = (fa1).Length * 30 + 30
+                ggb.DrawString(f1 & ")(" & gf3, fnt, Brushes.Black, iii + 50, 23)
+                文字数 = f1.Length * 30 + 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii * 2 + 文字数 + 50, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii * 2 + 文字数 + 80, 23)
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii * 2 + 文字数 + 80, 23)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -488,15 +488,15 @@ Public Class Form63
                 iii = 80
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(" & gf3, fnt, Brushes.Black, iii, 23)
-                文字数 = (gf3).Length * 30 + 20
+                文字数 = gf3.Length * 30 + 20
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa1 & ")=0 ,  (" & gf3, fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                ggb.DrawString(f1 & ")=0 ,  (" & gf3, fnt, Brushes.Black, iii + 文字数 + 30, 25)
 
-                gata2 = (fa1 & ")=0 ,  (" & gf3).Length * 30 - 100
+                gata2 = (f1 & ")=0 ,  (" & gf3).Length * 30 - 100
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + gata2 + 30, 15)
-                ggb.DrawString(fa2 & ")=0", fnt, Brushes.Black, iii + 文字数 + gata2 + 60, 25)
+                ggb.DrawString(b1 & ")=0", fnt, Brushes.Black, iii + 文字数 + gata2 + 60, 25)
 
-                nn = (fa2 & ")=0").Length * 30
+                nn = (b1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + gata2 + nn + 70, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -588,7 +588,7 @@ Public Class Form63
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 60 + 50, 15)
 
                 ggb.DrawString(gf3 & ")", fnt, Brushes.Black, iii + 60 + 80, 23)
-                文字数 = (gf3).Length * 30 + 20
+                文字数 = gf3.Length * 30 + 20
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 140 + 文字数, 23)
                 ggb.DrawString("=" & gf5, fnt, Brushes.Black, iii + 文字数 + 160, 23)
 
@@ -614,7 +614,7 @@ Public Class Form63
                     gf5 = (gd1 * -1).ToString()
                 End If
                 ggb.DrawString(gf3, fnt, Brushes.Black, iii + 60 + 80, 23)
-                文字数 = gf3.ToString.Length * 30
+                文字数 = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 60 + 80, 15)
                 ggb.DrawString("+" & (gb1 * gb1).ToString & gf5 & "=0", fnt, Brushes.Black, iii + 文字数 + 60 + 110, 23)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
@@ -632,9 +632,9 @@ Public Class Form63
                 ' when the roots fit the equation: 1 - 5 = -4 = 2·1·(-2).
                 gd1 = 2 * gf1 * gf2
                 If gd1 > 0 Then
-                    gf5 = "+" & (gd1).ToString
+                    gf5 = "+" & gd1.ToString
                 Else
-                    gf5 = (gd1).ToString
+                    gf5 = gd1.ToString
                 End If
 
                 ggb.DrawString(gf5 & "=0", fnt, Brushes.Black, iii + 文字数 + 120, 23)
@@ -653,9 +653,9 @@ Public Class Form63
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 40, 23)
                 ' gf3 now holds gb1 itself, which is the x coefficient after dividing by 2.
                 If gb1 > 0 Then
-                    gf3 = "+" & (gb1).ToString
+                    gf3 = "+" & gb1.ToString
                 Else
-                    gf3 = (gb1).ToString
+                    gf3 = gb1.ToString
                 End If
                 If gb1 = 1 Then
                     gf3 = "+"
@@ -664,13 +664,13 @@ Public Class Form63
                     gf3 = "-"
                 End If
                 ggb.DrawString(gf3, fnt, Brushes.Black, iii + 60, 23)
-                文字数 = gf3.ToString.Length * 30
+                文字数 = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 60, 15)
                 gd1 = gf1 * gf2
                 If gd1 > 0 Then
-                    gf5 = "+" & (gd1).ToString
+                    gf5 = "+" & gd1.ToString
                 Else
-                    gf5 = (gd1).ToString
+                    gf5 = gd1.ToString
                 End If
 
                 ggb.DrawString(gf5 & "=0", fnt, Brushes.Black, iii + 文字数 + 90, 23)
@@ -680,21 +680,21 @@ Public Class Form63
                 iii = 100
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 If gf1 * -1 > 0 Then
-                    fa1 = "+" & (gf1 * -1).ToString
+                    f1 = "+" & (gf1 * -1).ToString
                 Else
-                    fa1 = (gf1 * -1).ToString
+                    f1 = (gf1 * -1).ToString
                 End If
                 If gf2 * -1 > 0 Then
-                    fa2 = "+" & (gf2 * -1).ToString
+                    b1 = "+" & (gf2 * -1).ToString
                 Else
-                    fa2 = (gf2 * -1).ToString
+                    b1 = (gf2 * -1).ToString
                 End If
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")(", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa2.Length * 30
+                ggb.DrawString(b1 & ")(", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = b1.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 80, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -703,11 +703,11 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = (fa2 & ")=0 ,  (").Length * 30 - 45
+                ggb.DrawString(b1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = (b1 & ")=0 ,  (").Length * 30 - 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
-                ga2 = (fa1 & ")=0").Length * 30
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                ga2 = (f1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + ga2 + 50, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -728,7 +728,7 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 160)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii, 15)
                 ggb.DrawString("=", fnt, Brushes.Black, iii + 30, 23)
-                ggb.DrawString((gf1).ToString, fnt, Brushes.Black, iii + 60, 23)
+                ggb.DrawString(gf1.ToString, fnt, Brushes.Black, iii + 60, 23)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -748,7 +748,7 @@ Public Class Form63
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 140, 15)
 
                 ggb.DrawString(gf3 & ")", fnt, Brushes.Black, iii + 170, 23)
-                文字数 = (gf3).Length * 30 + 20
+                文字数 = gf3.Length * 30 + 20
                 ggb.DrawString("2", fntsisu, Brushes.Black, iii + 170 + 文字数, 23)
                 ggb.DrawString("=" & gf5, fnt, Brushes.Black, iii + 文字数 + 190, 23)
 
@@ -775,7 +775,7 @@ Public Class Form63
                     gf5 = (gd1 * -1).ToString()
                 End If
                 ggb.DrawString(gf3, fnt, Brushes.Black, iii + 180, 23)
-                文字数 = gf3.ToString.Length * 30
+                文字数 = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 180, 15)
                 ggb.DrawString("+" & (gb1 * gb1).ToString & gf5 & "=0", fnt, Brushes.Black, iii + 文字数 + 210, 23)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
@@ -790,9 +790,9 @@ Public Class Form63
                 ' Rebuilt from the roots as in case 3: 4·1·(-2) = -8 = 4 - 12.
                 gd1 = 4 * gf1 * gf2
                 If gd1 > 0 Then
-                    gf5 = "+" & (gd1).ToString
+                    gf5 = "+" & gd1.ToString
                 Else
-                    gf5 = (gd1).ToString
+                    gf5 = gd1.ToString
                 End If
 
                 ggb.DrawString(gf5 & "=0", fnt, Brushes.Black, iii + 文字数 + 120, 23)
@@ -823,13 +823,13 @@ Public Class Form63
                     gf3 = "-"
                 End If
                 ggb.DrawString(gf3, fnt, Brushes.Black, iii + 60, 23)
-                文字数 = gf3.ToString.Length * 30
+                文字数 = gf3.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 60, 15)
                 gd1 = gf1 * gf2
                 If gd1 > 0 Then
-                    gf5 = "+" & (gd1).ToString
+                    gf5 = "+" & gd1.ToString
                 Else
-                    gf5 = (gd1).ToString
+                    gf5 = gd1.ToString
                 End If
 
                 ggb.DrawString(gf5 & "=0", fnt, Brushes.Black, iii + 文字数 + 90, 23)
@@ -839,21 +839,21 @@ Public Class Form63
                 iii = 100
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 If gf1 * -1 > 0 Then
-                    fa1 = "+" & (gf1 * -1).ToString
+                    f1 = "+" & (gf1 * -1).ToString
                 Else
-                    fa1 = (gf1 * -1).ToString
+                    f1 = (gf1 * -1).ToString
                 End If
                 If gf2 * -1 > 0 Then
-                    fa2 = "+" & (gf2 * -1).ToString
+                    b1 = "+" & (gf2 * -1).ToString
                 Else
-                    fa2 = (gf2 * -1).ToString
+                    b1 = (gf2 * -1).ToString
                 End If
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")(", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa2.Length * 30
+                ggb.DrawString(b1 & ")(", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = b1.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 80, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -862,11 +862,11 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = (fa2 & ")=0 ,  (").Length * 30 - 45
+                ggb.DrawString(b1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = (b1 & ")=0 ,  (").Length * 30 - 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
-                ga2 = (fa1 & ")=0").Length * 30
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                ga2 = (f1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + ga2 + 50, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -887,7 +887,7 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 160)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii, 15)
                 ggb.DrawString("=", fnt, Brushes.Black, iii + 30, 23)
-                ggb.DrawString((gf1).ToString, fnt, Brushes.Black, iii + 60, 23)
+                ggb.DrawString(gf1.ToString, fnt, Brushes.Black, iii + 60, 23)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -905,17 +905,17 @@ Public Class Form63
                         ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                         ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
                         ggb.DrawString(gf5 & ")", fnt, Brushes.Black, iii + 50, 23)
-                        文字数 = (gf5).Length * 30 + 20
+                        文字数 = gf5.Length * 30 + 20
                         ggb.DrawString("2", fntsisu, Brushes.Black, iii + 文字数 + 50, 23)
                         ggb.DrawString("=" & gf4, fnt, Brushes.Black, iii + 文字数 + 70, 23)
                     Else
                         ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                         ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
                         ggb.DrawString(gf5 & ")(", fnt, Brushes.Black, iii + 50, 23)
-                        文字数 = (gf5).Length * 30 + 30
+                        文字数 = gf5.Length * 30 + 30
                         ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 50, 15)
                         ggb.DrawString(gf6 & ")", fnt, Brushes.Black, iii + 文字数 + 80, 23)
-                        gata = (gf6).Length * 30 + 20
+                        gata = gf6.Length * 30 + 20
                         ggb.DrawString("=" & gf4, fnt, Brushes.Black, iii + 文字数 + gata + 80, 23)
 
                     End If
@@ -1014,21 +1014,21 @@ Public Class Form63
                 iii = 100
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 If gf1 * -1 > 0 Then
-                    fa1 = "+" & (gf1 * -1).ToString
+                    f1 = "+" & (gf1 * -1).ToString
                 Else
-                    fa1 = (gf1 * -1).ToString
+                    f1 = (gf1 * -1).ToString
                 End If
                 If gf2 * -1 > 0 Then
-                    fa2 = "+" & (gf2 * -1).ToString
+                    b1 = "+" & (gf2 * -1).ToString
                 Else
-                    fa2 = (gf2 * -1).ToString
+                    b1 = (gf2 * -1).ToString
                 End If
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")(", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = fa2.Length * 30
+                ggb.DrawString(b1 & ")(", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = b1.Length * 30
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数 + 80, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 110, 25)
 
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -1037,12 +1037,12 @@ Public Class Form63
                 ggb.FillRectangle(Brushes.White, 0, 0, 1000, 111)
                 ggb.DrawString("(", fnt, Brushes.Black, iii, 23)
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 20, 15)
-                ggb.DrawString(fa2 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
-                文字数 = (fa2 & ")=0 ,  (").Length * 30 - 45
+                ggb.DrawString(b1 & ")=0 ,  (", fnt, Brushes.Black, iii + 50, 25)
+                文字数 = (b1 & ")=0 ,  (").Length * 30 - 45
                 ggb.DrawString("x", fnmoji, Brushes.Black, iii + 文字数, 15)
-                ggb.DrawString(fa1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
+                ggb.DrawString(f1 & ")=0", fnt, Brushes.Black, iii + 文字数 + 30, 25)
 
-                nn = (fa1 & ")=0").Length * 30
+                nn = (f1 & ")=0").Length * 30
                 ggb.DrawString("だから", fnt2, Brushes.Black, iii + 文字数 + nn + 50, 30)
                 g.DrawImage(bunvas, rect3, rect2, GraphicsUnit.Pixel)
 
@@ -1081,9 +1081,7 @@ Public Class Form63
     ''' Draws a signed fraction buna/bunb into mgbb, or a whole number when |bunb| is 1, optionally
     ''' followed by the text moji. It then stamps mgbb onto bunvas at (xx, yy) and returns the width
     ''' used in pixels. fu = 0 leaves no room for a sign, fu = 1 shows only a minus, and any other
-    ''' value always shows "+" or "-". moji = "0" means nothing follows. The locals g and gg hide
-    ''' the class fields of the same names, so inside this function they are a string and an
-    ''' Integer, not the mgaa and canvas Graphics.
+    ''' value always shows "+" or "-". moji = "0" means nothing follows.
     ''' </summary>
     Function bun(xx As Integer, yy As Integer, buna As Integer, bunb As Integer, fu As Integer, moji As String) As Integer
         ' This white fill makes the top 100 rows of mgbb opaque, so the stamp at the end covers
@@ -1091,30 +1089,30 @@ Public Class Form63
         ' after the call.
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
 
-        Dim sidea, sideb, sideab As Integer
-        Dim g, h As String
+        Dim gonzon, sizesuu, bunsen As Integer
+        Dim suba, subb As String
 
-        Dim gg As Integer
-        g = Math.Abs(CInt(buna)).ToString
-        h = Math.Abs(CInt(bunb)).ToString
+        Dim fugou As Integer
+        suba = Math.Abs(buna).ToString
+        subb = Math.Abs(bunb).ToString
         ' A zero numerator or denominator counts as positive, so no minus is drawn for 0.
         If buna * bunb >= 0 Then
-            gg = 1   '答が+なら１-なら-1
+            fugou = 1   '答が+なら１-なら-1
         Else
-            gg = -1
+            fugou = -1
         End If
         If fu = 0 Then '符号を記入するのに場所が必要か不必要かを判断
-            sidea = 0
+            gonzon = 0
         Else
-            If gg = -1 Then
+            If fugou = -1 Then
                 gb.DrawString("-", fnt, Brushes.Black, 0, 23)
-                sidea = 35
+                gonzon = 35
             Else
                 If fu = 1 Then
-                    sidea = 0
+                    gonzon = 0
                 Else
                     gb.DrawString("+", fnt, Brushes.Black, 0, 23)
-                    sidea = 35
+                    gonzon = 35
                 End If
             End If
         End If
@@ -1122,24 +1120,24 @@ Public Class Form63
         ' A denominator of ±1 gives a whole number. When moji is given, a numerator of 1 is
         ' dropped so that "1x" reads "x".
         If Math.Abs(bunb) = 1 Then
-            If CDbl(g) = 1 Then
+            If CDbl(suba) = 1 Then
                 If moji = "0" Then
-                    gb.DrawString(g, fnt, Brushes.Black, sidea, 23)
-                    sideb = (g).Length * 30
-                    sideab = sidea + sideb
+                    gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                    sizesuu = suba.Length * 30
+                    bunsen = gonzon + sizesuu
                 Else
-                    sideab = sidea
+                    bunsen = gonzon
                 End If
 
             Else
-                gb.DrawString(g, fnt, Brushes.Black, sidea, 23)
-                sideb = (g).Length * 30
-                sideab = sidea + sideb
+                gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                sizesuu = suba.Length * 30
+                bunsen = gonzon + sizesuu
             End If
         Else
             If buna = 0 Then
-                gb.DrawString("0", fnt, Brushes.Black, sidea, 23)
-                sideab = 30
+                gb.DrawString("0", fnt, Brushes.Black, gonzon, 23)
+                bunsen = 30
             Else
 
 
@@ -1147,27 +1145,27 @@ Public Class Form63
                 ' Centers the shorter of numerator and denominator by half the length difference,
                 ' at 30 px per character. Example: "3" over "12" shifts the 3 right by 15 px. The
                 ' result is always a multiple of 15, so the Integer assignment loses nothing.
-                sideb = Math.Abs(h.Length - (g).Length) * 30 / 2
-                If (g.Length > h.Length) = False Then
+                sizesuu = Math.Abs(subb.Length - suba.Length) * 30 / 2
+                If (suba.Length > subb.Length) = False Then
 
-                    gb.DrawString(h, fnt, Brushes.Black, 3 + sidea, 45)
-                    gb.DrawString(g, fnt, Brushes.Black, 3 + sideb + sidea, 0)
+                    gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon, 45)
+                    gb.DrawString(suba, fnt, Brushes.Black, 3 + sizesuu + gonzon, 0)
 
 
                     ' The bar spans the longer text's width plus 13 px, and this width also feeds
                     ' the returned value.
-                    sideb = (h).Length * 30 + 13
+                    sizesuu = subb.Length * 30 + 13
 
                 Else
-                    gb.DrawString(h, fnt, Brushes.Black, 3 + sidea + sideb, 45)
-                    gb.DrawString(g, fnt, Brushes.Black, 3 + sidea, 0)
-                    sideb = (g).Length * 30 + 13
+                    gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon + sizesuu, 45)
+                    gb.DrawString(suba, fnt, Brushes.Black, 3 + gonzon, 0)
+                    sizesuu = suba.Length * 30 + 13
 
                 End If
 
                 ' The bar at y 50 sits between the numerator at y 0 and the denominator at y 45.
-                gb.DrawLine(bunpen, 5 + sidea, 50, sidea + sideb, 50)
-                sideab = (sidea + sideb) - 4
+                gb.DrawLine(bunpen, 5 + gonzon, 50, gonzon + sizesuu, 50)
+                bunsen = gonzon + sizesuu - 4
 
             End If
 
@@ -1176,14 +1174,14 @@ Public Class Form63
         If moji = "0" Then
         Else
 
-            gb.DrawString(moji, fnmoji, Brushes.Black, sideab, 15)
-            sideab = sideab + (moji).Length * 30 + 10
+            gb.DrawString(moji, fnmoji, Brushes.Black, bunsen, 15)
+            bunsen = bunsen + moji.Length * 30 + 10
         End If
 
 
         ' mgbb is drawn at its own size, not scaled.
         ggb.DrawImage(mgbb, xx, yy)
-        Return (sideab)
+        Return bunsen
     End Function
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
