@@ -214,35 +214,35 @@ Public Class Form61
             uekai = 1
             uekaib = 1
 
-            Dim fcanvasall As New Bitmap(800, 100)
-            Dim fcg As Graphics = Graphics.FromImage(fcanvasall)
-            fcg.FillRectangle(Brushes.White, 0, 0, 800, 114)
-            Dim fnm11 As New Font("Times New Roman", 40, FontStyle.Bold)
-            PictureBox1.Image = fcanvasall
-            Dim fcanvas11 As New Bitmap(PictureBox1.Image)
-            Dim fca As New Bitmap(PictureBox1.Width, PictureBox1.Height)
-            Dim fcgg As Graphics = Graphics.FromImage(fca)
-            fcgg.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-            fcgg.DrawImage(fcanvas11, 0, 0, 510, 370)
+            Dim monkon As New Bitmap(800, 100)
+            Dim msp As Graphics = Graphics.FromImage(monkon)
+            msp.FillRectangle(Brushes.White, 0, 0, 800, 114)
+            Dim fnmoji2 As New Font("Times New Roman", 40, FontStyle.Bold)
+            PictureBox1.Image = monkon
+            Dim monkonb As New Bitmap(PictureBox1.Image)
+            Dim canvasb As New Bitmap(PictureBox1.Width, PictureBox1.Height)
+            Dim g1 As Graphics = Graphics.FromImage(canvasb)
+            g1.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+            g1.DrawImage(monkonb, 0, 0, 510, 370)
             Dim fpen As New Pen(Color.Black, 5)
 
-            Dim fpro As New Random
+            Dim rand As New Random
             Dim sel As Integer
             Dim tase As Integer
-            sel = fpro.Next(0, 2)
-            moncase = fpro.Next(0, 6)
+            sel = rand.Next(0, 2)
+            moncase = rand.Next(0, 6)
 
             Select Case moncase
                 Case 0
                     ' Each root is ±1 to ±10, with an even chance of either sign, so no generated
                     ' root is 0.
-                    If fpro.Next(0, 4) < 2 Then fa1 = fpro.Next(1, 11) Else fa1 = fpro.Next(1, 11) * -1
-                    If fpro.Next(0, 4) < 2 Then fa2 = fpro.Next(1, 11) Else fa2 = fpro.Next(1, 11) * -1
-                    If fpro.Next(0, 4) < 2 Then ba1 = fpro.Next(1, 11) Else ba1 = fpro.Next(1, 11) * -1
+                    If rand.Next(0, 4) < 2 Then fa1 = rand.Next(1, 11) Else fa1 = rand.Next(1, 11) * -1
+                    If rand.Next(0, 4) < 2 Then fa2 = rand.Next(1, 11) Else fa2 = rand.Next(1, 11) * -1
+                    If rand.Next(0, 4) < 2 Then ba1 = rand.Next(1, 11) Else ba1 = rand.Next(1, 11) * -1
                     ' Half the time the x term on the right side is dropped, leaving only a
                     ' constant there.
-                    If fpro.Next(0, 4) < 2 Then ba1 = ba1 Else ba1 = 0
-                    If fpro.Next(0, 4) < 2 Then ba2 = fpro.Next(1, 11) Else ba2 = fpro.Next(1, 11) * -1
+                    If rand.Next(0, 4) < 2 Then ba1 = ba1 Else ba1 = 0
+                    If rand.Next(0, 4) < 2 Then ba2 = rand.Next(1, 11) Else ba2 = rand.Next(1, 11) * -1
                     ' Case 0 shows x² + da1·x + da2 = ba1·x + ba2. Moving the right side over
                     ' leaves x² − (fa1+fa2)x + fa1·fa2 = 0, so the roots are fa1 and fa2. Example:
                     ' fa1 = 2, fa2 = 3, ba1 = 1, ba2 = 4 gives x² − 4x + 10 = x + 4.
@@ -302,15 +302,15 @@ Public Class Form61
                         End If
                     End If
 
-                    fcgg.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
 
                 Case 1
                     ' Case 1 shows (x − fa2)² = (fa1 − fa2)(x − fa2), whose roots are fa2 and fa1.
                     ' The loop rejects fa1 = fa2, which would make the right side 0. Example: fa1
                     ' = 5, fa2 = 2 gives (x − 2)² = 3(x − 2).
                     Do
-                        If fpro.Next(0, 4) < 2 Then fa1 = fpro.Next(1, 11) Else fa1 = fpro.Next(1, 11) * -1
-                        If fpro.Next(0, 4) < 2 Then fa2 = fpro.Next(1, 11) Else fa2 = fpro.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa1 = rand.Next(1, 11) Else fa1 = rand.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa2 = rand.Next(1, 11) Else fa2 = rand.Next(1, 11) * -1
                         ba1 = fa2 * -1
                         da1 = fa1 + ba1
                     Loop While da1 = 0
@@ -329,7 +329,7 @@ Public Class Form61
                     sdis3 = d1.Length * 30 + 45
                     ggb.DrawString("x", fnmoji, Brushes.Black, 70 + sdis1 + sdis2 + sdis3, 15)
                     ggb.DrawString(b1 & ")", fnt, Brushes.Black, 100 + sdis1 + sdis2 + sdis3, 23)
-                    fcgg.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
                     If fa1 > fa2 Then
                         kota1 = fa1
                         kota2 = fa2
@@ -341,10 +341,10 @@ Public Class Form61
                     kota4 = 1
 
                 Case 2
-                    If fpro.Next(0, 4) < 2 Then fa1 = fpro.Next(1, 11) Else fa1 = fpro.Next(1, 11) * -1
-                    If fpro.Next(0, 4) < 2 Then fa2 = fpro.Next(1, 11) Else fa2 = fpro.Next(1, 11) * -1
-                    ba1 = fpro.Next(1, 10)
-                    If fpro.Next(0, 4) < 2 Then ba2 = fpro.Next(1, 11) Else ba2 = fpro.Next(1, 11) * -1
+                    If rand.Next(0, 4) < 2 Then fa1 = rand.Next(1, 11) Else fa1 = rand.Next(1, 11) * -1
+                    If rand.Next(0, 4) < 2 Then fa2 = rand.Next(1, 11) Else fa2 = rand.Next(1, 11) * -1
+                    ba1 = rand.Next(1, 10)
+                    If rand.Next(0, 4) < 2 Then ba2 = rand.Next(1, 11) Else ba2 = rand.Next(1, 11) * -1
                     ' Case 2 treats X = ba1·x + ba2 as the unknown. X² + da1·X + da2 = 0 then has
                     ' roots ba2 + fa1 and ba2 + fa2. Example with ba1 = 1: fa1 = 2, fa2 = 3, ba2 =
                     ' 1 gives (x + 1)² − 7(x + 1) + 12 = 0, so x = 2 or 3.
@@ -406,15 +406,15 @@ Public Class Form61
                     Next
                     kota2 = kota2 / yaku
                     kota4 = kota4 / yaku
-                    fcgg.DrawImage(bunvas, 20, 8, 450, 160)
+                    g1.DrawImage(bunvas, 20, 8, 450, 160)
 
                 Case 3
                     ' Case 3 shows x² + (x − s)² = fa1² + fa2² with s = fa1 + fa2, which reduces
                     ' to x² − s·x + fa1·fa2 = 0. The loop rejects s = 0 so the bracket always has
                     ' a constant. Example: fa1 = 1, fa2 = 3 gives x² + (x − 4)² = 10.
                     Do
-                        If fpro.Next(0, 4) < 2 Then fa1 = fpro.Next(1, 11) Else fa1 = fpro.Next(1, 11) * -1
-                        If fpro.Next(0, 4) < 2 Then fa2 = fpro.Next(1, 11) Else fa2 = fpro.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa1 = rand.Next(1, 11) Else fa1 = rand.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa2 = rand.Next(1, 11) Else fa2 = rand.Next(1, 11) * -1
                     Loop While fa1 + fa2 = 0
                     ba1 = (fa1 + fa2) * -1
                     da1 = fa1 * fa1 + fa2 * fa2
@@ -439,14 +439,14 @@ Public Class Form61
                     sdis2 = b1.Length * 30 + 20
                     ggb.DrawString("2", fntsisu, Brushes.Black, 140 + sdis1 + sdis2, 23)
                     ggb.DrawString("=" & d1, fnt, Brushes.Black, 160 + sdis1 + sdis2, 23)
-                    fcgg.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
 
                 Case 4
                     ' Case 4 shows 3x² + (x − 2s)² = 4s² − 4·fa1·fa2, which reduces to 4(x² − s·x
                     ' + fa1·fa2) = 0. Example: fa1 = 1, fa2 = 2 gives 3x² + (x − 6)² = 28.
                     Do
-                        If fpro.Next(0, 4) < 2 Then fa1 = fpro.Next(1, 11) Else fa1 = fpro.Next(1, 11) * -1
-                        If fpro.Next(0, 4) < 2 Then fa2 = fpro.Next(1, 11) Else fa2 = fpro.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa1 = rand.Next(1, 11) Else fa1 = rand.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa2 = rand.Next(1, 11) Else fa2 = rand.Next(1, 11) * -1
                     Loop While fa1 + fa2 = 0
                     ba1 = (fa1 + fa2) * -2
                     da1 = 4 * (fa1 + fa2) * (fa1 + fa2) - 4 * fa1 * fa2
@@ -472,16 +472,16 @@ Public Class Form61
                     sdis2 = b1.Length * 30 + 20
                     ggb.DrawString("2", fntsisu, Brushes.Black, 170 + sdis1 + sdis2, 23)
                     ggb.DrawString("=" & d1, fnt, Brushes.Black, 190 + sdis1 + sdis2, 23)
-                    fcgg.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
 
                 Case 5
                     ' Case 5 shows (x − da1)(x − da2) = ba2. Expanding it leaves x² − (fa1+fa2)x +
                     ' fa1·fa2 = 0. The loop keeps both bracket constants non-zero. Example: fa1 =
                     ' 2, fa2 = 5, ba1 = 1 gives (x − 3)(x − 4) = 2.
                     Do
-                        If fpro.Next(0, 4) < 2 Then fa1 = fpro.Next(1, 11) Else fa1 = fpro.Next(1, 11) * -1
-                        If fpro.Next(0, 4) < 2 Then fa2 = fpro.Next(1, 11) Else fa2 = fpro.Next(1, 11) * -1
-                        If fpro.Next(0, 4) < 2 Then ba1 = fpro.Next(1, 11) Else ba1 = fpro.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa1 = rand.Next(1, 11) Else fa1 = rand.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then fa2 = rand.Next(1, 11) Else fa2 = rand.Next(1, 11) * -1
+                        If rand.Next(0, 4) < 2 Then ba1 = rand.Next(1, 11) Else ba1 = rand.Next(1, 11) * -1
                         da1 = fa1 + ba1
                         da2 = fa2 - ba1
                     Loop Until da1 <> 0 And da2 <> 0
@@ -519,10 +519,10 @@ Public Class Form61
                         sdis3 = d2.Length * 30 + 20
                         ggb.DrawString("=" & b2, fnt, Brushes.Black, 80 + sdis1 + sdis2 + sdis3, 23)
                     End If
-                    fcgg.DrawImage(bunvas, 20, 8, 490, 160)
+                    g1.DrawImage(bunvas, 20, 8, 490, 160)
             End Select
 
-            PictureBox1.Image = fca
+            PictureBox1.Image = canvasb
             TextBox1.Text = fa1
             TextBox2.Text = fa2
             TextBox4.Text = ""
@@ -564,10 +564,10 @@ Public Class Form61
             If kaitohan = False And kaisetu Then monsu += 1
             kaitohan = False
             kaisetu = False
-            fcg.Dispose()
-            fnm11.Dispose()
-            fcanvas11.Dispose()
-            fcgg.Dispose()
+            msp.Dispose()
+            fnmoji2.Dispose()
+            monkonb.Dispose()
+            g1.Dispose()
             fpen.Dispose()
         End If
     End Sub
@@ -605,47 +605,47 @@ Public Class Form61
     ''' the right, wrong and next-problem panels the same way.
     ''' </summary>
     Sub kaitomae()
-        Dim mimg As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim mgr As Graphics = Graphics.FromImage(mimg)
-        Dim fnt As New Font("Arial", 20)
-        mgr.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124) '###色を塗る
-        mgr.DrawString("答えを入れ", fnt, Brushes.SlateGray, 13, 25) '###文字を描画する
-        mgr.DrawString("解答クリック", fnt, Brushes.DimGray, 10, 65) '###文字を描画する
-        mgr.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = mimg
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.PaleTurquoise, 0, 0, 170, 124) '###色を塗る
+        mspbb.DrawString("答えを入れ", fnmoji3, Brushes.SlateGray, 13, 25) '###文字を描画する
+        mspbb.DrawString("解答クリック", fnmoji3, Brushes.DimGray, 10, 65) '###文字を描画する
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub kaitogosei()
-        Dim mimg As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim mgr As Graphics = Graphics.FromImage(mimg)
-        Dim fnt As New Font("Arial", 40, FontStyle.Bold)
-        mgr.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124) '###色を塗る
-        mgr.DrawString("正解", fnt, Brushes.Violet, 16, 36) '###文字を描画する
-        mgr.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = mimg
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 40, FontStyle.Bold)
+        mspbb.FillEllipse(Brushes.LightCyan, 0, 0, 170, 124) '###色を塗る
+        mspbb.DrawString("正解", fnmoji3, Brushes.Violet, 16, 36) '###文字を描画する
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub kaitogomati()
-        Dim mimg As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim mgr As Graphics = Graphics.FromImage(mimg)
-        Dim fnt As New Font("Arial", 30)
-        mgr.FillEllipse(Brushes.Yellow, 0, 0, 170, 124) '###色を塗る
-        mgr.FillRectangle(Brushes.Yellow, 10, 10, 150, 104) '###色を塗る
-        mgr.DrawString("間違い", fnt, Brushes.Gray, 16, 39) '###文字を描画する
-        mgr.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = mimg
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 30)
+        mspbb.FillEllipse(Brushes.Yellow, 0, 0, 170, 124) '###色を塗る
+        mspbb.FillRectangle(Brushes.Yellow, 10, 10, 150, 104) '###色を塗る
+        mspbb.DrawString("間違い", fnmoji3, Brushes.Gray, 16, 39) '###文字を描画する
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub tokikata()
-        Dim mimg As New Bitmap(PictureBox3.Width, PictureBox3.Height)
-        Dim mgr As Graphics = Graphics.FromImage(mimg)
-        Dim fnt As New Font("Arial", 20)
-        mgr.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124) '###色を塗る
-        mgr.DrawString("次の問題を", fnt, Brushes.SlateGray, 13, 25) '###文字を描画する
-        mgr.DrawString("　クリック", fnt, Brushes.DimGray, 20, 65) '###文字を描画する
-        mgr.Dispose()
-        fnt.Dispose()
-        PictureBox3.Image = mimg
+        Dim monkon3 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        Dim mspbb As Graphics = Graphics.FromImage(monkon3)
+        Dim fnmoji3 As New Font("Arial", 20)
+        mspbb.FillRectangle(Brushes.Moccasin, 0, 0, 170, 124) '###色を塗る
+        mspbb.DrawString("次の問題を", fnmoji3, Brushes.SlateGray, 13, 25) '###文字を描画する
+        mspbb.DrawString("　クリック", fnmoji3, Brushes.DimGray, 20, 65) '###文字を描画する
+        mspbb.Dispose()
+        fnmoji3.Dispose()
+        PictureBox3.Image = monkon3
     End Sub
     Sub monde()
         If kirokuhyouji Then Form62.Show()
@@ -746,8 +746,8 @@ Public Class Form61
             ' The entry has passed every check that lets the learner fix it and try again, so
             ' from here on the problem is graded and Enter no longer grades it.
             han = False
-            Dim tje As Boolean
-            Dim tjf As Boolean
+            Dim han1 As Boolean
+            Dim han2 As Boolean
             If p5 = False Then
                 ' In single-root mode the one entry, integer or fraction, is copied to the right
                 ' side with its entry mode and sign. It is then graded against both kota1/kota3
@@ -784,11 +784,11 @@ Public Class Form61
                 ' converted to numbers implicitly here.
                 If kota1 = TextBox7.Text * kotafugoa And kota3 = TextBox6.Text And Not TextBox6.Text = 1 Then
                     mong.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
-                    tje = True
+                    han1 = True
                     Button1.Focus()
                 Else
                     mong.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
-                    tje = False
+                    han1 = False
                     If CheckBox1.Checked Then
                         Form63.Show()
                         Form63.Focus()
@@ -806,17 +806,17 @@ Public Class Form61
                 ' Text and Integer are compared as numbers, so an entry such as "3.0" matches 3.
                 If TextBox5.Text = kota1 And kota3 = 1 Then
                     mong.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
-                    tje = True
+                    han1 = True
                     Button1.Focus()
                 Else
                     ' A zero entry is accepted against a zero root without the denominator check.
                     If TextBox5.Text = 0 And kota1 = 0 Then
                         mong.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
-                        tje = True
+                        han1 = True
                         Button1.Focus()
                     Else
                         mong.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
-                        tje = False
+                        han1 = False
                     End If
                     If CheckBox1.Checked Then
                         Form63.Show()
@@ -834,11 +834,11 @@ Public Class Form61
                 End If
                 If kota2 = TextBox9.Text * kotafugob And kota4 = TextBox8.Text And Not TextBox8.Text = 1 Then
                     mong.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
-                    tjf = True
+                    han2 = True
                     Button1.Focus()
                 Else
                     mong.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
-                    tjf = False
+                    han2 = False
                     If CheckBox1.Checked Then
                         Form63.Show()
                         Form63.Focus()
@@ -855,16 +855,16 @@ Public Class Form61
                 End If
                 If TextBox3.Text = kota2 And kota4 = 1 Then
                     mong.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
-                    tjf = True
+                    han2 = True
                     Button1.Focus()
                 Else
                     If TextBox3.Text = 0 And kota2 = 0 Then
                         mong.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
-                        tjf = True
+                        han2 = True
                         Button1.Focus()
                     Else
                         mong.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
-                        tjf = False
+                        han2 = False
                     End If
                     If CheckBox1.Checked Then
                         Form63.Show()
@@ -874,8 +874,8 @@ Public Class Form61
             End If
 
             ' When both sides are wrong, each entry is checked against the other root, but only to
-            ' repaint its cell. tje and tjf stay False, so the problem still counts as wrong.
-            If tje = False And tjf = False Then
+            ' repaint its cell. han1 and han2 stay False, so the problem still counts as wrong.
+            If han1 = False And han2 = False Then
                 If uekai = 2 Then
                     If kota2 = TextBox7.Text * kotafugoa And kota4 = TextBox6.Text And Not TextBox6.Text = 1 Then
                         mong.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
@@ -901,7 +901,7 @@ Public Class Form61
             End If
             ' The correct count rises only when both sides are right. One wrong side counts the
             ' whole problem as a miss.
-            If tje And tjf Then
+            If han1 And han2 Then
                 Label8.Text = (Integer.Parse(Label8.Text) + 1).ToString
                 kaitogosei()
             Else
@@ -1485,30 +1485,30 @@ Public Class Form61
     ''' it drew.
     ''' </summary>
     Function bun(ByVal xx As Integer, ByVal yy As Integer, ByVal buna As Integer, ByVal bunb As Integer, ByVal fu As Integer, ByVal moji As String) As Integer '###傷分数表示
-        Dim bun11 As Integer
-        Dim bun22 As Integer
+        Dim gonzon As Integer
+        Dim bunsen As Integer
         Dim ji1 As Integer
         Dim ji2 As Integer
-        Dim ji3 As Integer
-        Dim moe As Integer
+        Dim nagasa As Integer
+        Dim fugou As Integer
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
-        Dim bunap As String = Math.Abs(buna).ToString
-        Dim bunbp As String = Math.Abs(bunb).ToString
-        If buna * bunb > 0 Then moe = 1 Else moe = -1
+        Dim suba As String = Math.Abs(buna).ToString
+        Dim subb As String = Math.Abs(bunb).ToString
+        If buna * bunb > 0 Then fugou = 1 Else fugou = -1
         ' fu 0 draws no sign, fu 1 draws only a minus, and any other value draws "+" or "-". The
         ' sign comes from buna × bunb.
         If fu = 0 Then
-            bun11 = 0
+            gonzon = 0
         Else
-            If moe = -1 Then
+            If fugou = -1 Then
                 gb.DrawString("-", fnt, Brushes.Black, 0, 23)
-                bun11 = 35
+                gonzon = 35
             Else
                 If fu = 1 Then
-                    bun11 = 0
+                    gonzon = 0
                 Else
                     gb.DrawString("+", fnt, Brushes.Black, 0, 23)
-                    bun11 = 35
+                    gonzon = 35
                 End If
             End If
         End If
@@ -1516,44 +1516,44 @@ Public Class Form61
         ' A denominator of ±1 is drawn as a whole number. A numerator of 1 is left out when a
         ' letter follows.
         If Math.Abs(bunb) = 1 Then
-            If bunap = 1 Then
+            If suba = 1 Then
                 If moji = "0" Then
-                    gb.DrawString(bunap, fnt, Brushes.Black, bun11, 23)
-                    ji1 = bunap.Length * 30
-                    bun22 = bun11 + ji1
+                    gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                    ji1 = suba.Length * 30
+                    bunsen = gonzon + ji1
                 Else
-                    bun22 = bun11
+                    bunsen = gonzon
                 End If
             Else
-                gb.DrawString(bunap, fnt, Brushes.Black, bun11, 23)
-                ji1 = bunap.Length * 30
-                bun22 = bun11 + ji1
+                gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                ji1 = suba.Length * 30
+                bunsen = gonzon + ji1
             End If
         Else
             ' The shorter part is centred by half the length difference, at 30 px per digit.
             ' Example: 1 over 12 puts the 1 15 px to the right.
-            ji3 = Math.Abs(bunbp.Length - bunap.Length) * 30 / 2
-            If bunap.Length <= bunbp.Length Then
-                gb.DrawString(bunbp, fnt, Brushes.Black, 3 + bun11, 45)
-                gb.DrawString(bunap, fnt, Brushes.Black, 3 + ji3 + bun11, 0)
-                ji2 = bunbp.Length * 30 + 13
+            nagasa = Math.Abs(subb.Length - suba.Length) * 30 / 2
+            If suba.Length <= subb.Length Then
+                gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon, 45)
+                gb.DrawString(suba, fnt, Brushes.Black, 3 + nagasa + gonzon, 0)
+                ji2 = subb.Length * 30 + 13
             Else
-                gb.DrawString(bunbp, fnt, Brushes.Black, 3 + bun11 + ji3, 45)
-                gb.DrawString(bunap, fnt, Brushes.Black, 3 + bun11, 0)
-                ji2 = bunap.Length * 30 + 13
+                gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon + nagasa, 45)
+                gb.DrawString(suba, fnt, Brushes.Black, 3 + gonzon, 0)
+                ji2 = suba.Length * 30 + 13
             End If
-            gb.DrawLine(bunpen, 5 + bun11, 50, bun11 + ji2, 50)
-            bun22 = bun11 + ji2 - 4
+            gb.DrawLine(bunpen, 5 + gonzon, 50, gonzon + ji2, 50)
+            bunsen = gonzon + ji2 - 4
         End If
         If moji = "0" Then
         Else
-            gb.DrawString(moji, fnmoji, Brushes.Black, bun22, 15)
+            gb.DrawString(moji, fnmoji, Brushes.Black, bunsen, 15)
             ' Example: buna 3, bunb 1, fu 2, moji "x" draw "+" at 0, "3" at 35 and "x" at 65, and
             ' return 105.
-            bun22 = bun22 + (moji.Length) * 30 + 10
+            bunsen = bunsen + moji.Length * 30 + 10
         End If
         ggb.DrawImage(mgbb, xx, yy)
-        Return bun22
+        Return bunsen
     End Function
 
     ''' <summary>
