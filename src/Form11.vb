@@ -602,8 +602,8 @@ Public Class Form11
 
         Dim fnmoji4 As New Font("ＭＳ Ｐゴシック", 20)
         Dim fnmoji5 As New Font("Times New Roman", 40, FontStyle.Regular Or FontStyle.Italic Or FontStyle.Bold)
-        Dim pinker As Boolean
-        Dim pinker2 As Boolean
+        Dim han1 As Boolean
+        Dim han2 As Boolean
         '空白チェック
         If p5 = False Then
             ' A blank entry undoes the button swap above so the answer can be finished and graded
@@ -641,10 +641,10 @@ Public Class Form11
         ' whole-number side that matches either root.
         If uekai = 2 Or uekaib = 2 OrElse Single.Parse(TextBox5.Text) >= Single.Parse(TextBox3.Text) Then
         Else
-            Dim kotahour As Integer
-            kotahour = kota1
+            Dim w As Integer
+            w = kota1
             kota1 = kota2
-            kota2 = kotahour
+            kota2 = w
         End If
 
         '左の点数計算
@@ -664,11 +664,11 @@ Public Class Form11
                 ' 709 to 922. Cyan marks a right answer and yellow a wrong one.
                 gb.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
 
-                pinker = True
+                han1 = True
                 Button1.Focus()
             Else
                 gb.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
-                pinker = False
+                han1 = False
                 If CheckBox1.Checked = True Then
                     Form13.Show()
                     Form13.Focus()
@@ -685,16 +685,16 @@ Public Class Form11
             ' An integer answer scores when it equals kota1 and the root's denominator kota3 is 1.
             If CDbl(TextBox5.Text) = kota1 And kota3 = 1 Then
                 gb.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
-                pinker = True
+                han1 = True
                 Button1.Focus()
             Else
                 If CDbl(TextBox5.Text) = 0 And kota1 = 0 Then
                     gb.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
-                    pinker = True
+                    han1 = True
                     Button1.Focus()
                 Else
                     gb.FillRectangle(Brushes.Yellow, 495, 0, 214, 111)
-                    pinker = False
+                    han1 = False
                 End If
                 If CheckBox1.Checked = True Then
                     Form13.Show()
@@ -715,11 +715,11 @@ Public Class Form11
             If kota2 = CDbl(TextBox9.Text) * kotafugob And kota4 = CDbl(TextBox8.Text) And CDbl(TextBox8.Text) <> 1 Then
                 gb.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
 
-                pinker2 = True
+                han2 = True
                 Button1.Focus()
             Else
                 gb.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
-                pinker2 = False
+                han2 = False
                 If CheckBox1.Checked = True Then
                     Form13.Show()
                     Form13.Focus()
@@ -736,16 +736,16 @@ Public Class Form11
 
             If CDbl(TextBox3.Text) = kota2 And kota4 = 1 Then
                 gb.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
-                pinker2 = True
+                han2 = True
                 Button1.Focus()
             Else
                 If CDbl(TextBox3.Text) = 0 And kota2 = 0 Then
                     gb.FillRectangle(Brushes.LightCyan, 709, 0, 213, 111)
-                    pinker2 = True
+                    han2 = True
                     Button1.Focus()
                 Else
                     gb.FillRectangle(Brushes.Yellow, 709, 0, 213, 111)
-                    pinker2 = False
+                    han2 = False
                 End If
                 If CheckBox1.Checked = True Then
                     Form13.Show()
@@ -754,8 +754,8 @@ Public Class Form11
             End If
         End If
         ' When neither side scored, each cell is tested against the other root and painted cyan if
-        ' it matches. pinker and pinker2 stay False, so the problem still counts as wrong.
-        If pinker = False And pinker2 = False Then '何にもされてないのに
+        ' it matches. han1 and han2 stay False, so the problem still counts as wrong.
+        If han1 = False And han2 = False Then '何にもされてないのに
             If uekai = 2 Then
                 If kota2 = CDbl(TextBox7.Text) * kotafugoa And kota4 = CDbl(TextBox6.Text) And CDbl(TextBox6.Text) <> 1 Then
                     gb.FillRectangle(Brushes.LightCyan, 495, 0, 214, 111)
@@ -783,7 +783,7 @@ Public Class Form11
             End If
         End If
 
-        If pinker = True And pinker2 = True Then
+        If han1 = True And han2 = True Then
             Label8.Text = (Integer.Parse(Label8.Text) + 1).ToString
             kaitogosei()
         Else
@@ -1430,14 +1430,8 @@ Public Class Form11
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100) '分数の画像の
         'fu=0:符号なし 1:+のみ 2:-のみ
 
-        Dim buna_first As Integer
-        Dim bunb_first As Integer
-
-        buna_first = Math.Abs(buna)
-        bunb_first = Math.Abs(bunb)
-
-        Dim buna_s As String = buna_first.ToString
-        Dim bunb_s As String = bunb_first.ToString
+        Dim buna_s As String = Math.Abs(buna).ToString
+        Dim bunb_s As String = Math.Abs(bunb).ToString
 
         Dim fugo As Integer
 
