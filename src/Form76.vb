@@ -115,9 +115,9 @@ Public Class Form76
         If b2 = 0 Then s2 = ""
 
         If c1 > 0 Then
-            s3 = "+" + (c1).ToString
+            s3 = "+" + c1.ToString
         Else
-            s3 = (c1).ToString
+            s3 = c1.ToString
         End If
         If c1 = 0 Then s3 = ""
 
@@ -386,7 +386,7 @@ Public Class Form76
             ' The shorter of numerator and denominator is shifted by half the digit difference at
             ' 30 px per digit. For 3/12 the shift is 15.
             y = Math.Abs(s2.Length - s1.Length) * 30 / 2
-            If (s1.Length) <= (s2.Length) Then
+            If s1.Length <= s2.Length Then
                 gb.DrawString(s2, fnt, Brushes.Black, 3 + sx, 45)
                 gb.DrawString(s1, fnt, Brushes.Black, 3 + y + sx, 0)
                 z = s2.Length * 30 + 13
@@ -446,7 +446,7 @@ Public Class Form76
         PictureBox4.Hide()
     End Sub
 
-    Private Sub Form57_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form76_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TextBox1.Show()
         TextBox2.Show()
 
@@ -474,8 +474,7 @@ Public Class Form76
         g.DrawString(sn, fnbig, Brushes.Black, 38, 0)
         g.DrawLine(rutopen, 38, 5, 27 * sn.Length + 20 + 38, 5)
         ggb.DrawImage(mgaa, itix, itiy)
-        Dim itix2 As Integer = 38 + 27 * sn.Length + 10
-        ruto = itix2
+        ruto = 38 + 27 * sn.Length + 10
     End Function
 
     ''' <summary>
@@ -501,7 +500,7 @@ Public Class Form76
         Dim sz As String
         Dim ichi As Integer
 
-        Dim nn, gg As Integer
+        Dim nn, gonzon As Integer
         ' With the caller's a = 1, b in -20..20 and c in -99..99, d stays in -396..796. So every
         ' divisor search below, up to 100, covers all inputs.
         Select Case d
@@ -539,22 +538,22 @@ Public Class Form76
                         ' The value shown is -n2/n1, so the minus is drawn when n2 is positive.
                         If n2 > 0 Then
                             gb.DrawString("-", fnt, Brushes.Black, 62, 26)
-                            gg = 30
+                            gonzon = 30
                         Else
-                            gg = 0
+                            gonzon = 0
                         End If
                         If s12.Length > s11.Length Then
                             cn1 = (s12.Length - s11.Length) * 27 / 2
-                            gb.DrawString(s12, fnt, Brushes.Black, 66 + gg, 1)
-                            gb.DrawString(s11, fnt, Brushes.Black, 66 + gg + cn1, 56)
-                            gb.DrawLine(rutopen, 72 + gg, 53, 66 + gg + s12.Length * 27 + 10, 53)
-                            zz1 = 66 + gg + s12.Length * 27 + 10
+                            gb.DrawString(s12, fnt, Brushes.Black, 66 + gonzon, 1)
+                            gb.DrawString(s11, fnt, Brushes.Black, 66 + gonzon + cn1, 56)
+                            gb.DrawLine(rutopen, 72 + gonzon, 53, 66 + gonzon + s12.Length * 27 + 10, 53)
+                            zz1 = 66 + gonzon + s12.Length * 27 + 10
                         Else
                             cn1 = (s11.Length - s12.Length) * 27 / 2
-                            gb.DrawString(s12, fnt, Brushes.Black, 66 + gg + cn1, 1)
-                            gb.DrawString(s11, fnt, Brushes.Black, 66 + gg, 56)
-                            gb.DrawLine(rutopen, 72 + gg, 53, 66 + gg + s11.Length * 27 + 10, 53)
-                            zz1 = 66 + gg + s11.Length * 27 + 10
+                            gb.DrawString(s12, fnt, Brushes.Black, 66 + gonzon + cn1, 1)
+                            gb.DrawString(s11, fnt, Brushes.Black, 66 + gonzon, 56)
+                            gb.DrawLine(rutopen, 72 + gonzon, 53, 66 + gonzon + s11.Length * 27 + 10, 53)
+                            zz1 = 66 + gonzon + s11.Length * 27 + 10
                         End If
 
                     End If
@@ -610,22 +609,22 @@ Public Class Form76
                             ' 0. In the d = 0 branch the sign is flipped instead.
                             If bn < 0 Then
                                 gb.DrawString("-", fnt, Brushes.Black, 62, 26)
-                                gg = 30
+                                gonzon = 30
                             Else
-                                gg = 0
+                                gonzon = 0
                             End If
                             If s12.Length > s11.Length Then
                                 cn1 = (s12.Length - s11.Length) * 27 / 2
-                                gb.DrawString(s12, fnt, Brushes.Black, 66 + gg, 1)
-                                gb.DrawString(s11, fnt, Brushes.Black, 66 + gg + cn1, 56)
-                                gb.DrawLine(rutopen, 72 + gg, 53, 66 + gg + s12.Length * 27 + 10, 53)
-                                zz1 = 66 + gg + s12.Length * 27 + 10
+                                gb.DrawString(s12, fnt, Brushes.Black, 66 + gonzon, 1)
+                                gb.DrawString(s11, fnt, Brushes.Black, 66 + gonzon + cn1, 56)
+                                gb.DrawLine(rutopen, 72 + gonzon, 53, 66 + gonzon + s12.Length * 27 + 10, 53)
+                                zz1 = 66 + gonzon + s12.Length * 27 + 10
                             Else
                                 cn1 = (s11.Length - s12.Length) * 27 / 2
-                                gb.DrawString(s12, fnt, Brushes.Black, 66 + gg + cn1, 1)
-                                gb.DrawString(s11, fnt, Brushes.Black, 66 + gg, 56)
-                                gb.DrawLine(rutopen, 72 + gg, 53, 66 + gg + s11.Length * 27 + 10, 53)
-                                zz1 = 66 + gg + s11.Length * 27 + 10
+                                gb.DrawString(s12, fnt, Brushes.Black, 66 + gonzon + cn1, 1)
+                                gb.DrawString(s11, fnt, Brushes.Black, 66 + gonzon, 56)
+                                gb.DrawLine(rutopen, 72 + gonzon, 53, 66 + gonzon + s11.Length * 27 + 10, 53)
+                                zz1 = 66 + gonzon + s11.Length * 27 + 10
                             End If
 
                         End If
@@ -662,22 +661,22 @@ Public Class Form76
                         Else
                             If kuri < 0 Then
                                 gb.DrawString("-", fnt, Brushes.Black, ichi + 62, 26)
-                                gg = 30
+                                gonzon = 30
                             Else
-                                gg = 0
+                                gonzon = 0
                             End If
                             If s12.Length > s11.Length Then
                                 cn1 = (s12.Length - s11.Length) * 27 / 2
-                                gb.DrawString(s12, fnt, Brushes.Black, (ichi + 66 + gg), 1)
-                                gb.DrawString(s11, fnt, Brushes.Black, ichi + 66 + gg + cn1, 56)
-                                gb.DrawLine(rutopen, ichi + 72 + gg, 53, ichi + 66 + gg + s12.Length * 27 + 10, 53)
-                                zz1 = ichi + 66 + gg + s12.Length * 27 + 10
+                                gb.DrawString(s12, fnt, Brushes.Black, ichi + 66 + gonzon, 1)
+                                gb.DrawString(s11, fnt, Brushes.Black, ichi + 66 + gonzon + cn1, 56)
+                                gb.DrawLine(rutopen, ichi + 72 + gonzon, 53, ichi + 66 + gonzon + s12.Length * 27 + 10, 53)
+                                zz1 = ichi + 66 + gonzon + s12.Length * 27 + 10
                             Else
                                 cn1 = (s11.Length - s12.Length) * 27 / 2
-                                gb.DrawString(s12, fnt, Brushes.Black, ichi + 66 + gg + cn1, 1)
-                                gb.DrawString(s11, fnt, Brushes.Black, (ichi + 66 + gg), 56)
-                                gb.DrawLine(rutopen, ichi + 72 + gg, 53, ichi + 66 + gg + s11.Length * 27 + 10, 53)
-                                zz1 = ichi + 66 + gg + s11.Length * 27 + 10
+                                gb.DrawString(s12, fnt, Brushes.Black, ichi + 66 + gonzon + cn1, 1)
+                                gb.DrawString(s11, fnt, Brushes.Black, ichi + 66 + gonzon, 56)
+                                gb.DrawLine(rutopen, ichi + 72 + gonzon, 53, ichi + 66 + gonzon + s11.Length * 27 + 10, 53)
+                                zz1 = ichi + 66 + gonzon + s11.Length * 27 + 10
                             End If
                         End If
                     End If
@@ -716,24 +715,24 @@ Public Class Form76
                     If n2 = 1 Then
                         gb.DrawString(sz, fnt, Brushes.Black, 62, 26)
 
-                        gg = sz.Length * 30
+                        gonzon = sz.Length * 30
                         ' The ± sign is a "-" drawn just below a "+" at the same x.
-                        gb.DrawString("-", fnt, Brushes.Black, gg + 62, 36)
-                        gb.DrawString("+", fnt, Brushes.Black, gg + 62, 20)
+                        gb.DrawString("-", fnt, Brushes.Black, gonzon + 62, 36)
+                        gb.DrawString("+", fnt, Brushes.Black, gonzon + 62, 20)
                         If knum = 1 Then
-                            gb.DrawString("√", fnt, Brushes.Black, gg + 92, 26)
-                            gb.DrawString(d3.ToString, fnt, Brushes.Black, gg + 123, 26)
+                            gb.DrawString("√", fnt, Brushes.Black, gonzon + 92, 26)
+                            gb.DrawString(d3.ToString, fnt, Brushes.Black, gonzon + 123, 26)
                             nka = d3.ToString.Length * 27
-                            gb.DrawLine(rutopen, gg + 130, 31, gg + 130 + nka + 10, 31)
-                            zz1 = gg + 130 + nka + 10
+                            gb.DrawLine(rutopen, gonzon + 130, 31, gonzon + 130 + nka + 10, 31)
+                            zz1 = gonzon + 130 + nka + 10
                         Else
-                            gb.DrawString(knum.ToString, fnt, Brushes.Black, gg + 92, 26)
+                            gb.DrawString(knum.ToString, fnt, Brushes.Black, gonzon + 92, 26)
                             zz = knum.ToString.Length * 30
-                            gb.DrawString("√", fnt, Brushes.Black, gg + zz + 92, 26)
-                            gb.DrawString(d3.ToString, fnt, Brushes.Black, gg + zz + 123, 26)
+                            gb.DrawString("√", fnt, Brushes.Black, gonzon + zz + 92, 26)
+                            gb.DrawString(d3.ToString, fnt, Brushes.Black, gonzon + zz + 123, 26)
                             nka = d3.ToString.Length * 27
-                            gb.DrawLine(rutopen, gg + zz + 130, 31, gg + zz + 130 + nka + 10, 31)
-                            zz1 = gg + zz + 130 + nka + 10
+                            gb.DrawLine(rutopen, gonzon + zz + 130, 31, gonzon + zz + 130 + nka + 10, 31)
+                            zz1 = gonzon + zz + 130 + nka + 10
                         End If
                     Else
                         ' With b reduced to 0 the numerator is only ±knum√d3, drawn on the top row
@@ -745,11 +744,11 @@ Public Class Form76
                                 gb.DrawString("√", fnt, Brushes.Black, 92, 1)
                                 gb.DrawString(d3.ToString, fnt, Brushes.Black, 123, 1)
                                 nka = d3.ToString.Length * 27
-                                gb.DrawLine(rutopen, (130), 6, 130 + nka + 10, 6)
+                                gb.DrawLine(rutopen, 130, 6, 130 + nka + 10, 6)
                                 gb.DrawLine(rutopen, 105, 53, 130 + nka + 15, 53)
                                 cn1 = (25 + nka + 20 - s11.Length * 27) / 2
                                 gb.DrawString(s11, fnt, Brushes.Black, 92 + cn1, 56)
-                                zz1 = gg + 130 + nka + 10
+                                zz1 = gonzon + 130 + nka + 10
                             Else
                                 gb.DrawString(knum.ToString, fnt, Brushes.Black, 97, 1)
                                 zz = knum.ToString.Length * 30
@@ -766,31 +765,31 @@ Public Class Form76
                             End If
                         Else
                             gb.DrawString(sz, fnt, Brushes.Black, 65, 1)
-                            gg = sz.Length * 30
-                            gb.DrawString("-", fnt, Brushes.Black, gg + 65, 11)
-                            gb.DrawString("+", fnt, Brushes.Black, gg + 65, -5)
+                            gonzon = sz.Length * 30
+                            gb.DrawString("-", fnt, Brushes.Black, gonzon + 65, 11)
+                            gb.DrawString("+", fnt, Brushes.Black, gonzon + 65, -5)
                             If knum = 1 Then
-                                gb.DrawString("√", fnt, Brushes.Black, gg + 95, 1)
-                                gb.DrawString(d3.ToString, fnt, Brushes.Black, gg + 126, 1)
+                                gb.DrawString("√", fnt, Brushes.Black, gonzon + 95, 1)
+                                gb.DrawString(d3.ToString, fnt, Brushes.Black, gonzon + 126, 1)
 
 
                                 nka = d3.ToString.Length * 27
-                                gb.DrawLine(rutopen, gg + 133, 6, gg + 133 + nka + 10, 6)
-                                gb.DrawLine(rutopen, 75, 53, gg + 133 + nka + 15, 53)
-                                cn1 = (gg + 25 + nka + 20 + 30 - s11.Length * 27) / 2
+                                gb.DrawLine(rutopen, gonzon + 133, 6, gonzon + 133 + nka + 10, 6)
+                                gb.DrawLine(rutopen, 75, 53, gonzon + 133 + nka + 15, 53)
+                                cn1 = (gonzon + 25 + nka + 20 + 30 - s11.Length * 27) / 2
                                 gb.DrawString(s11, fnt, Brushes.Black, 65 + cn1, 56)
-                                zz1 = gg + 130 + nka + 10
+                                zz1 = gonzon + 130 + nka + 10
                             Else
-                                gb.DrawString(knum.ToString, fnt, Brushes.Black, gg + 97, 1)
+                                gb.DrawString(knum.ToString, fnt, Brushes.Black, gonzon + 97, 1)
                                 zz = knum.ToString.Length * 30
-                                gb.DrawString("√", fnt, Brushes.Black, gg + zz + 97, 1)
-                                gb.DrawString(d3.ToString, fnt, Brushes.Black, gg + zz + 128, 1)
+                                gb.DrawString("√", fnt, Brushes.Black, gonzon + zz + 97, 1)
+                                gb.DrawString(d3.ToString, fnt, Brushes.Black, gonzon + zz + 128, 1)
                                 nka = d3.ToString.Length * 27
-                                gb.DrawLine(rutopen, gg + zz + 135, 6, gg + zz + 135 + nka + 10, 6)
-                                gb.DrawLine(rutopen, 75, 53, gg + zz + 130 + nka + 15, 53)
-                                cn1 = (gg + zz + 15 + nka - s11.Length * 27) / 2
+                                gb.DrawLine(rutopen, gonzon + zz + 135, 6, gonzon + zz + 135 + nka + 10, 6)
+                                gb.DrawLine(rutopen, 75, 53, gonzon + zz + 130 + nka + 15, 53)
+                                cn1 = (gonzon + zz + 15 + nka - s11.Length * 27) / 2
                                 gb.DrawString(s11, fnt, Brushes.Black, 92 + cn1, 56)
-                                zz1 = gg + zz + 135 + nka + 10
+                                zz1 = gonzon + zz + 135 + nka + 10
                             End If
                         End If
                     End If
