@@ -106,7 +106,7 @@ Partial Class Form21
         '
         Me.TextBox5.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox5.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 39.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.TextBox5.ImeMode = System.Windows.Forms.ImeMode.[NoControl]
+        Me.TextBox5.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.TextBox5.Location = New System.Drawing.Point(595, 123)
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.Size = New System.Drawing.Size(87, 53)
@@ -183,7 +183,7 @@ Partial Class Form21
         '
         Me.TextBox3.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox3.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 39.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.TextBox3.ImeMode = System.Windows.Forms.ImeMode.[NoControl]
+        Me.TextBox3.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.TextBox3.Location = New System.Drawing.Point(802, 123)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.Size = New System.Drawing.Size(87, 53)
@@ -444,7 +444,7 @@ Partial Class Form21
         '
         Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox7.Font = New System.Drawing.Font("MS UI Gothic", 39.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.TextBox7.ImeMode = System.Windows.Forms.ImeMode.[NoControl]
+        Me.TextBox7.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.TextBox7.Location = New System.Drawing.Point(638, 94)
         Me.TextBox7.Name = "TextBox7"
         Me.TextBox7.Size = New System.Drawing.Size(90, 53)
@@ -496,7 +496,7 @@ Partial Class Form21
         '
         Me.TextBox6.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox6.Font = New System.Drawing.Font("MS UI Gothic", 39.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.TextBox6.ImeMode = System.Windows.Forms.ImeMode.[NoControl]
+        Me.TextBox6.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.TextBox6.Location = New System.Drawing.Point(638, 152)
         Me.TextBox6.Name = "TextBox6"
         Me.TextBox6.Size = New System.Drawing.Size(90, 53)
@@ -507,7 +507,7 @@ Partial Class Form21
         '
         Me.TextBox8.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox8.Font = New System.Drawing.Font("MS UI Gothic", 39.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.TextBox8.ImeMode = System.Windows.Forms.ImeMode.[NoControl]
+        Me.TextBox8.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.TextBox8.Location = New System.Drawing.Point(845, 152)
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.Size = New System.Drawing.Size(90, 53)
@@ -518,7 +518,7 @@ Partial Class Form21
         '
         Me.TextBox9.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TextBox9.Font = New System.Drawing.Font("MS UI Gothic", 39.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.TextBox9.ImeMode = System.Windows.Forms.ImeMode.[NoControl]
+        Me.TextBox9.ImeMode = System.Windows.Forms.ImeMode.NoControl
         Me.TextBox9.Location = New System.Drawing.Point(845, 94)
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.Size = New System.Drawing.Size(90, 53)
