@@ -45,7 +45,7 @@ Public Module Ui
     ''' Runs a step while a timer closes any message box it raises, so a refused entry shows as a
     ''' failed check rather than a wait.
     ''' </summary>
-    Public Sub Dismissing(stepRun As Action)
+    Public Sub Dismissing(body As Action)
         Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each d As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
@@ -53,7 +53,7 @@ Public Module Ui
                                Next
                            End Sub
         t.Start()
-        stepRun()
+        body()
         t.Dispose()
     End Sub
     ''' <summary>

@@ -92,10 +92,10 @@ Public Class Unit3Tests
                    f.TextBox18.Text &= st.Substring(1, st.IndexOf("√") - 1)
                    Press(f.TextBox18, Keys.R)
                    Dim tail = st.Substring(st.IndexOf("√") + 1)
-                   Dim sign = tail.IndexOfAny({"+"c, "-"c})
-                   f.TextBox18.Text &= tail.Substring(0, sign)
-                   Press(f.TextBox18, If(tail(sign) = "+"c, Keys.Add, Keys.Subtract))
-                   f.TextBox19.Text &= tail.Substring(sign + 1)
+                   Dim signAt = tail.IndexOfAny({"+"c, "-"c})
+                   f.TextBox18.Text &= tail.Substring(0, signAt)
+                   Press(f.TextBox18, If(tail(signAt) = "+"c, Keys.Add, Keys.Subtract))
+                   f.TextBox19.Text &= tail.Substring(signAt + 1)
                    f.TextBox17.Text = f.kota5.ToString
                    Press(f.TextBox17, Keys.Enter)
                    Assert.Equal(right + 1, CInt(f.Label8.Text))
@@ -236,11 +236,11 @@ Public Class Unit3Tests
                    f.TextBox18.Text &= "3"
                    Press(f.TextBox18, Keys.R)
                    f.TextBox18.Text &= "5"
-                   Dim leave = GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   Dim lostFocus = GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                   lostFocus.Invoke(f.TextBox18, {EventArgs.Empty})
                    Dim width = f.TextBox19.Width
-                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
-                   leave.Invoke(f.TextBox18, {EventArgs.Empty})
+                   lostFocus.Invoke(f.TextBox18, {EventArgs.Empty})
+                   lostFocus.Invoke(f.TextBox18, {EventArgs.Empty})
                    Assert.Equal(width, f.TextBox19.Width)
 
                    Press(f.TextBox18, Keys.Add)
