@@ -1257,10 +1257,10 @@ Public Class Form21
     Function bun(ByVal xx As Integer, ByVal yy As Integer, ByVal buna As Integer, ByVal bunb As Integer, ByVal fu As Integer, ByVal moji As String) As Integer
         gb.FillRectangle(Brushes.White, 0, 0, 1000, 100)
         Dim nagasa As Integer
-        Dim cc As Integer
-        Dim bd, ad As Integer
-        Dim bunum As String = Math.Abs(buna).ToString
-        Dim bunbo As String = Math.Abs(bunb).ToString
+        Dim gonzon As Integer
+        Dim sizesuu, bunsen As Integer
+        Dim suba As String = Math.Abs(buna).ToString
+        Dim subb As String = Math.Abs(bunb).ToString
         Dim fugou As Integer
         ' The sign comes from the product of numerator and denominator. A zero numerator gives a
         ' product of 0, which counts as negative here.
@@ -1272,17 +1272,17 @@ Public Class Form21
         ' fu = 0 draws no sign, fu = 1 draws only "-", and any other value also draws "+" for
         ' positive values.
         If fu = 0 Then
-            cc = 0
+            gonzon = 0
         Else
             If fugou = -1 Then
                 gb.DrawString("-", fnt, Brushes.Black, 0, 23)
-                cc = 35
+                gonzon = 35
             Else
                 If fu = 1 Then
-                    cc = 0
+                    gonzon = 0
                 Else
                     gb.DrawString("+", fnt, Brushes.Black, 0, 23)
-                    cc = 35
+                    gonzon = 35
                 End If
             End If
         End If
@@ -1290,43 +1290,43 @@ Public Class Form21
         ' A denominator of ±1 draws no bar. A coefficient of 1 is left out when followed by a
         ' variable.
         If Math.Abs(bunb) = 1 Then
-            If bunum = 1 Then
+            If suba = 1 Then
                 If moji = "0" Then
-                    gb.DrawString(bunum, fnt, Brushes.Black, cc, 23)
-                    bd = bunum.Length * 30
-                    ad = cc + bd
+                    gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                    sizesuu = suba.Length * 30
+                    bunsen = gonzon + sizesuu
                 Else
-                    ad = cc
+                    bunsen = gonzon
                 End If
             Else
-                gb.DrawString(bunum, fnt, Brushes.Black, cc, 23)
-                bd = bunum.Length * 30
-                ad = cc + bd
+                gb.DrawString(suba, fnt, Brushes.Black, gonzon, 23)
+                sizesuu = suba.Length * 30
+                bunsen = gonzon + sizesuu
             End If
 
         Else
             ' Centers the shorter part over or under the longer. For example, "3" over "12" gives
             ' nagasa = 1·30/2 = 15.
-            nagasa = Math.Abs(bunbo.Length - bunum.Length) * 30 / 2
-            If bunum.Length <= bunbo.Length Then
-                gb.DrawString(bunbo, fnt, Brushes.Black, 3 + cc, 45)
-                gb.DrawString(bunum, fnt, Brushes.Black, 3 + nagasa + cc, 0)
-                bd = bunbo.Length * 30 + 13
+            nagasa = Math.Abs(subb.Length - suba.Length) * 30 / 2
+            If suba.Length <= subb.Length Then
+                gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon, 45)
+                gb.DrawString(suba, fnt, Brushes.Black, 3 + nagasa + gonzon, 0)
+                sizesuu = subb.Length * 30 + 13
             Else
-                gb.DrawString(bunbo, fnt, Brushes.Black, 3 + cc + nagasa, 45)
-                gb.DrawString(bunum, fnt, Brushes.Black, 3 + cc, 0)
-                bd = bunum.Length * 30 + 13
+                gb.DrawString(subb, fnt, Brushes.Black, 3 + gonzon + nagasa, 45)
+                gb.DrawString(suba, fnt, Brushes.Black, 3 + gonzon, 0)
+                sizesuu = suba.Length * 30 + 13
             End If
-            gb.DrawLine(bunpen, 5 + cc, 50, cc + bd, 50)
-            ad = cc + bd - 4
+            gb.DrawLine(bunpen, 5 + gonzon, 50, gonzon + sizesuu, 50)
+            bunsen = gonzon + sizesuu - 4
         End If
         If moji = "0" Then
         Else
-            gb.DrawString(moji, fnmoji, Brushes.Black, ad, 15)
-            ad = ad + moji.Length * 30 + 10
+            gb.DrawString(moji, fnmoji, Brushes.Black, bunsen, 15)
+            bunsen = bunsen + moji.Length * 30 + 10
         End If
         ggb.DrawImage(mgbb, xx, yy)
-        Return ad
+        Return bunsen
 
     End Function
 
